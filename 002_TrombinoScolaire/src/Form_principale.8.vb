@@ -1,0 +1,209 @@
+Imports System.IO
+Imports TrombinoCommun
+Imports TrombinoCommun.Cl_Commun
+
+Partial Public Class Form_principale
+    Inherits TrombinoCommun.Form_principale
+
+#Region "Declarations"
+
+#End Region
+
+#Region "Affichage de la liste complète"
+
+    ''' <summary>
+    ''' Affiche la liste completes des élèves (toutes les classes) de l'établissement
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub afficher_liste_complete_thread()
+        Try
+            'Déclarations
+            Dim act1 As OleDb.OleDbDataReader
+            Dim sql, code_xml, valeur_inscription, couleur_fond As String
+
+            'Initialisations
+            code_xml = "<document>"
+            valeur_inscription = ""
+            Dim ajout_hauteur_signatures As Integer = 40 + (Cl_Commun.taille_polices_listes * IIf(Cl_Commun.taille_polices_listes > 10, 2, 1))
+            Dim ajout_pied As Integer = 25 + Cl_Commun.taille_polices_listes
+            Dim largeur_presentation As Integer = 600
+            Dim largeur_numero As Integer = 100
+            Dim largeur_nom As Integer = 140
+            Dim largeur_prenom As Integer = 140
+            Dim largeur_classe As Integer = 120
+            Cl_Commun.liste_ouverte_en_cours = True
+
+            'Partie 1 : afficher l'entete de la liste : nom(s) et classe de l'école
+            sql = "SELECT * FROM infos_etablissement;"
+            act1 = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
+            If (act1.Read) Then
+                valeur_inscription = "<table width=""100%"" height=""" & CStr(ajout_pied) & """ halign=""center"" valign=""bottom"">"
+                valeur_inscription &= "<tr>"
+                valeur_inscription &= "<td>"
+                'Ligne 1
+                valeur_inscription &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
+                    IIf(act1.Item("libelle").Equals(System.DBNull.Value), "", act1.Item("libelle").ToString) & " - " &
+                    IIf(act1.Item("ville").Equals(System.DBNull.Value), "", act1.Item("ville").ToString) & "</font>"
+                'Ligne 2
+                valeur_inscription &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
+                    langue.texte("anneeScolaire") & " " & IIf(act1.Item("annee_scolaire").Equals(System.DBNull.Value), "", act1.Item("annee_scolaire").ToString) & "</font>"
+                valeur_inscription &= "</td></tr></table>"
+            End If
+            act1.Close()
+
+            'Définition du nombre de lignes par page et de la hauteur des lignes
+            Dim compteur_eleves As Integer = 0
+            Dim paupieres_par_page As Integer = 63
+            Dim ligne_max_cadre_inscription As Integer = 15
+            Dim num_page As Integer = 1
+            Dim compteur_eleves_total As Integer = 0
+
+            'Compter le nombre d'élèves dans l'établissement
+            sql = "SELECT count(*) as nb_eleves FROM eleves;"
+            act1 = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
+            If (act1.Read) Then
+                compteur_eleves_total += Integer.Parse(act1.Item("nb_eleves").ToString)
+            End If
+            act1.Close()
+
+            sql = "SELECT numero, numero_photo, nom, prenom, classe FROM eleves "
+            Dim nom_liste As String
+            If (opt_liste_complete_tri_numero.Checked) Then
+                sql &= " ORDER BY trim(numero), nom, prenom, classe;"
+                nom_liste = langue.texte("listeElevesTriParNumero")
+            Else
+                sql &= " ORDER BY nom, prenom, classe;"
+                nom_liste = langue.texte("listeElevesTriAlpha")
+            End If
+            act1 = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
+            Do While (act1.Read)
+                If (compteur_eleves Mod paupieres_par_page = 0) Then
+                    'Début et entete
+                    code_xml &= "<page>"
+                    code_xml &= "<table width=""" & largeur_presentation & """ halign=""center"" valign=""top"">"
+                    'Entete
+                    code_xml &= "<tr height=""" & ajout_hauteur_signatures & """><td valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & nom_liste & "</font>"
+
+                    code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>page " & num_page & "/" & Math.Ceiling((compteur_eleves_total / paupieres_par_page)) & "</font></td></tr>"
+                    'Créer la ligne
+                    code_xml &= "<tr>"
+                    'Bordures gauche haut avec numero
+                    code_xml &= "<td valign=""middle"" width=""" & largeur_numero & """ height=""20"" border-width=""1""><font font-style=""bold""> Numero</font></td>"
+                    'Bordures gauche haut avec numero Photo
+                    code_xml &= "<td valign=""middle"" width=""" & largeur_numero & """ height=""20"" border-width=""1""><font font-style=""bold""> Numero Photo</font></td>"
+                    'Bordures du haut sans numero
+                    code_xml &= "<td valign=""middle"" width=""" & largeur_nom & """ border-width=""1""><font font-style=""bold""> Nom</font></td>"
+                    code_xml &= "<td valign=""middle"" width=""" & largeur_prenom & """ border-width=""1""><font font-style=""bold""> Prenom</font></td>"
+                    code_xml &= "<td valign=""middle"" width=""" & largeur_classe & """ border-width=""1""><font font-style=""bold""> Classe</font></td>"
+                    code_xml &= "</tr>"
+                    num_page += 1
+                End If
+
+                'Partie 3 : afficher la liste des données
+                code_xml &= "<tr>"
+
+                If ((compteur_eleves = compteur_eleves_total - 1) Or ((compteur_eleves + 1) Mod paupieres_par_page = 0)) Then
+                    couleur_fond = "border-bottom-width=""1"""
+                Else
+                    couleur_fond = "border-bottom-width=""0"""
+                End If
+                'Columns
+                'Numero
+                code_xml &= "<td width=""" & largeur_numero & """ " & couleur_fond & " border-left-width=""1"" valign=""middle"" border-width=""0"" height=""" & ligne_max_cadre_inscription & """>" &
+                "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
+                IIf(act1.Item("numero").Equals(System.DBNull.Value), "", act1.Item("numero").ToString) & "</font></td>"
+                'Numero photo
+                code_xml &= "<td width=""" & largeur_numero & """ " & couleur_fond & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
+                "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
+                IIf(act1.Item("numero_photo").Equals(System.DBNull.Value), "", act1.Item("numero_photo").ToString) & "</font></td>"
+                'Nom
+                code_xml &= "<td width=""" & largeur_nom & """ " & couleur_fond & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
+                "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
+                act1.Item("nom").ToString & "</font></td>"
+                'prenom
+                code_xml &= "<td width=""" & largeur_prenom & """ " & couleur_fond & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
+                "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
+                IIf(act1.Item("prenom").Equals(System.DBNull.Value), "", act1.Item("prenom").ToString) & "</font></td>"
+                'Classe
+                code_xml &= "<td width=""" & largeur_classe & """ " & couleur_fond & " border-left-width=""1"" border-right-width=""1"" valign=""middle"" border-width=""0"">" &
+                "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
+                IIf(act1.Item("classe").Equals(System.DBNull.Value), "", act1.Item("classe").ToString) & "</font></td>"
+
+                'Fin de la ligne
+                code_xml &= "</tr>"
+
+                If ((compteur_eleves + 1) Mod paupieres_par_page = 0) Then
+                    code_xml &= "</table>"
+                    code_xml &= valeur_inscription
+                    If (infos_application.est_demo) Then
+                        If (Not File.Exists(Cl_Commun.nom_image_pour_listes)) Then
+                            Cl_Fonctions.affiche_erreur(langue.texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & langue.texte("estNecessaire") & " " & infos_application.titre_application & ".", "", "afficher_liste_complete_thread", Name, True)
+                            Exit Try
+                        Else
+                            code_xml &= "<img height=""1100"" width=""650"" src=""" & Cl_Commun.nom_image_pour_listes & """/>"
+                        End If
+                    End If
+                    code_xml &= "</page>"
+                End If
+                compteur_eleves += 1
+            Loop
+            act1.Close()
+
+            If (Not code_xml.EndsWith("</page>")) Then
+                code_xml &= "</table>"
+                code_xml &= valeur_inscription
+                If (infos_application.est_demo) Then
+                    If (Not File.Exists(Cl_Commun.nom_image_pour_listes)) Then
+                        Cl_Fonctions.affiche_erreur(langue.texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & langue.texte("estNecessaire") & " " & infos_application.titre_application & ".", "", "afficher_liste_complete_thread", Name, True)
+                        Exit Try
+                    Else
+                        code_xml &= "<img height=""1100"" width=""650"" src=""" & Cl_Commun.nom_image_pour_listes & """/>"
+                    End If
+                End If
+                code_xml &= "</page>"
+            End If
+            'Fermer le code XML
+            code_xml &= "</document>"
+
+            'Afficher le report de l'école
+            Dim report As New XMLReport(code_xml, False, 0, 0)
+
+        Catch ex As Exception
+            Cl_Fonctions.affiche_erreur(langue.texte("erreurAffichageListeComplete"), ex.Message, "afficher_liste_complete_thread", Name, True)
+        End Try
+
+        'Cacher le label en cours de chargement
+        Me.Invoke(New delegate_type(AddressOf cacher_lbl_ouverture_liste))
+
+        Cl_Commun.liste_ouverte_en_cours = False
+    End Sub
+
+#End Region
+
+#Region "Affiche la liste individuelle"
+
+    ''' <summary>
+    ''' Genère la liste individuelle pour les élèves sélectionnés
+    ''' </summary>
+    ''' <param name="numeros_eleves"></param>
+    ''' <remarks></remarks>
+    Private Sub afficher_liste_individuelle_thread(numeros_eleves As List(Of String), noms_classes As List(Of String), est_qualite_normale As Boolean)
+        Try
+            If (opt_liste_individuelle_informations.Checked) Then
+                afficher_liste_individuelle_informations_thread(numeros_eleves, noms_classes, est_qualite_normale)
+            Else
+                afficher_liste_individuelle_semestre_trimestre_thread(numeros_eleves, noms_classes, est_qualite_normale)
+            End If
+        Catch ex As Exception
+            Cl_Fonctions.affiche_erreur(langue.texte("erreurChoixListeIndividuelle"), ex.Message, "afficher_liste_individuelle_thread", Name, True)
+        End Try
+
+        'Cacher le label en cours de chargement
+        Me.Invoke(New delegate_type(AddressOf cacher_lbl_ouverture_liste))
+
+        Cl_Commun.liste_ouverte_en_cours = False
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,359 @@
+Imports System.Data.OleDb
+Imports System.IO
+
+Partial Public Class Form_principale
+    Inherits TrombinoCommun.Form_principale
+
+
+#Region "Déclarations des variables"
+
+#Region "Liste des élèves par ordre alphabétique"
+
+#Region "informations élèves"
+    Private Sub afficher_liste_individuelle_informations_thread(
+ByVal numeros_eleves As List(Of String),
+ByVal noms_classes As List(Of String),
+ByVal est_qualite_normale As Boolean)
+
+        Try
+
+            Dim strTaille_page As String = "<document>"
+            Dim str_entete_etablissement As String = ""
+            Dim int_hauteur_entete As Integer = 25 + Cl_Commun.taille_polices_listes
+            Dim str_tri As String = TrombinoCommun.Cl_Commun.langue.get_texte("listeElevesTri") & " "
+
+            Cl_Commun.liste_ouverte_en_cours = True
+
+
+            'Entete-----------------------------------------
+
+            Dim str_sql As String = "SELECT * FROM infos_etablissement;"
+            Dim dtr As OleDbDataReader = TrombinoCommun.Cl_Fonctions.ExecuterSQLRetour(TrombinoCommun.Cl_Commun.base_eleve, str_sql, False)
+
+
+            If (dtr.Read) Then
+
+
+                str_entete_etablissement = "<table width=""100%"" height=""" & int_hauteur_entete & """ halign=""center"" valign=""bottom"">"
+                str_entete_etablissement = str_entete_etablissement &
+                "<tr>"
+                str_entete_etablissement = str_entete_etablissement &
+                "<td>"
+                str_entete_etablissement = str_entete_etablissement &
+                    "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
+                    IIf(dtr("libelle").Equals(DBNull.Value), "", dtr("libelle").ToString()) & " - " &
+                    IIf(dtr("ville").Equals(DBNull.Value), "", dtr("ville").ToString()) & "</font>"
+                str_entete_etablissement = str_entete_etablissement &
+                    "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
+                    TrombinoCommun.Cl_Commun.langue.get_texte("anneeScolaire") & " " &
+                    IIf(dtr("annee_scolaire").Equals(DBNull.Value), "", dtr("annee_scolaire").ToString()) & "</font>"
+                str_entete_etablissement = str_entete_etablissement &
+                "</td>" &
+                "</tr>" &
+                                "</table>"
+
+            End If
+            dtr.Close()
+
+            Dim LstEleves As New TrombinoCommun.Cl_Eleves
+            Dim Eleve As New TrombinoCommun.Cl_Eleve
+
+            If opt_liste_individuelle_eleve.Checked = True Or opt_liste_individuelle_choix_eleves.Checked = True Then
+                'Eleves sélectionnés
+                LstEleves.ChargerElevesNumeros(numeros_eleves, TrombinoCommun.Cl_Commun.base_eleve)
+            Else
+                LstEleves.ChargerElevesClasses(noms_classes, TrombinoCommun.Cl_Commun.base_eleve)
+            End If
+
+            If opt_liste_individuelle_tri_numero.Checked = True Then
+                LstEleves.Trier(1, 4, 6, 7)
+            Else
+                LstEleves.Trier(4, 6, 7)
+            End If
+
+
+            Dim largeur_page As Integer = TrombinoCommun.Cl_Fonctions.get_nombre_pixels(TrombinoCommun.Cl_Commun.largeur_page_A4_mm)
+
+
+            Dim hauteur_page As Integer = TrombinoCommun.Cl_Fonctions.get_nombre_pixels(TrombinoCommun.Cl_Commun.hauteur_page_A4_mm)
+
+
+            'Taille des cellules
+            Dim larg_cel_photo As Integer = 200
+            Dim larg_cel_bordure As Integer = 160
+
+            For Each Eleve In LstEleves
+                strTaille_page = strTaille_page & "<page>"
+
+                strTaille_page = strTaille_page & "<table>"
+
+                strTaille_page = strTaille_page & "<tr height=""" & larg_cel_photo & """>"
+
+                strTaille_page = strTaille_page &
+                    "<td width=""" & larg_cel_bordure & """></td>"
+
+                strTaille_page = strTaille_page &
+                    "<td width=""" & (largeur_page - larg_cel_bordure - larg_cel_bordure) & """ halign=""center"">"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""18"" font-style=""bold"">" & Eleve.nom & " " & Eleve.prenom & "</font>"
+
+
+                strTaille_page = strTaille_page &
+                    "<font size=""12"" font-style=""bold"">Classe : " & Eleve.classe & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "</td>"
+
+                strTaille_page = strTaille_page &
+                    "<td width=""" & larg_cel_bordure & """ halign=""right"">"
+
+                Dim str_path_pic As String
+
+
+                If est_qualite_normale = True Then
+                    str_path_pic = Eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.normale, Cl_Commun.index_photo_en_cours)
+                Else
+                    str_path_pic = Eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.petite, Cl_Commun.index_photo_en_cours)
+                End If
+
+                If File.Exists(str_path_pic) Then
+
+                    Dim image As New Bitmap(str_path_pic)
+
+                    Dim strhauteur As String = ""
+                    Dim strlargeur As String = ""
+                    Dim hauteur_initiale As Integer = image.Height
+                    Dim largeur_initiale As Integer = image.Width
+
+                    Dim largeur_redim As Integer
+                    Dim hauteur_redim As Integer
+
+                    largeur_redim = larg_cel_bordure
+                    hauteur_redim = larg_cel_photo
+
+                    If largeur_initiale > larg_cel_bordure Or hauteur_initiale > larg_cel_photo Then
+
+                        If larg_cel_photo < hauteur_initiale * (larg_cel_bordure / largeur_initiale) Then
+                            'ON FIXE LA HAUTEUR
+                            hauteur_redim = larg_cel_photo
+                            largeur_redim = largeur_initiale * hauteur_redim / hauteur_initiale
+                        ElseIf larg_cel_bordure < largeur_initiale * (larg_cel_photo / hauteur_initiale) Then
+                            'ON FIXE LA LARGEUR
+                            largeur_redim = larg_cel_bordure
+                            hauteur_redim = hauteur_initiale * largeur_redim / largeur_initiale
+                        Else
+                            If (larg_cel_bordure / largeur_initiale > larg_cel_photo / hauteur_initiale) Then
+                                'LARGEUR
+                                hauteur_redim = larg_cel_photo
+                                largeur_redim = largeur_initiale * hauteur_redim / hauteur_initiale
+                            Else
+                                'HAUTEUR
+                                largeur_redim = larg_cel_bordure
+                                hauteur_redim = hauteur_initiale * largeur_redim / largeur_initiale
+                            End If
+                        End If
+
+                        strhauteur = "height=""" & hauteur_redim & """"
+                        strlargeur = "width=""" & largeur_redim & """"
+
+                    End If
+
+                    strTaille_page = strTaille_page &
+                    "<img " & strhauteur & " " & strlargeur & " src=""" & str_path_pic & """/>"
+
+                End If
+
+
+                strTaille_page = strTaille_page &
+                    "</td>"
+
+                strTaille_page = strTaille_page &
+                    "</tr>"
+
+                strTaille_page = strTaille_page &
+                    "<tr height=""" & (hauteur_page - larg_cel_photo) & """>"
+
+                strTaille_page = strTaille_page &
+                    "<td width=""" & largeur_page & """>"
+
+                'INFOS PERSO---------------------------------------
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"" font-style=""bold"">" & TrombinoCommun.Cl_Commun.langue.get_texte("infoPerso") & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("dateNaissanceLibelle") & " : " &
+                        Eleve.date_naissance & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("lieuNaissanceLibelle") & " : " &
+                        Eleve.lieu_naissance & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("sexeLibelle") & " : " &
+                        IIf(Eleve.sexe_garcon = True, TrombinoCommun.Cl_Commun.langue.get_texte("sexeGarconLibelleCourt"),
+                        TrombinoCommun.Cl_Commun.langue.get_texte("sexeFilleLibelleCourt")) & "</font>"
+
+                'INFOS SCOLAIRE---------------------------------------
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"" font-style=""bold"">" & TrombinoCommun.Cl_Commun.langue.get_texte("infoScolaire") & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("numeroLibelleEtablissement") & " : " &
+                        Eleve.numero & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("numeroINELibelle") & " : " &
+                        Eleve.numero_ine & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("langue1Libelle") & " : " &
+                        Eleve.langue1 & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("langue2Libelle") & " : " &
+                        Eleve.langue2 & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("regimeLibelle") & " : " &
+                        Eleve.regime & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" &
+                        IIf(Eleve.redouble = True, TrombinoCommun.Cl_Commun.langue.get_texte("redoubleLibelle"), "") & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("formationOrigineLibelle") & " : " &
+                        Eleve.formation_origine & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("etablissementOrigineLibelle") & " : " &
+                        Eleve.etablissement_origine & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("villeOrigineLibelle") & " : " &
+                        Eleve.ville_origine & "</font>"
+
+                'INFOS REPRESENTANT LEGAL---------------------------------------
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"" font-style=""bold"">" & TrombinoCommun.Cl_Commun.langue.get_texte("infoRepresentantLegal") & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("nomLibelle") & " : " &
+                        Eleve.nom_responsable_legal & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("prenomLibelle") & " : " &
+                        Eleve.prenom_responsable_legal & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("adresse1RLLibelle2") & " :</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">     " & Eleve.adresse1_responsable_legal & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">     " & Eleve.adresse2_responsable_legal & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">     " &
+                        Eleve.code_postal_responsable_legal & " " &
+                        Eleve.ville_responsable_legal & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("telDomicileRLLibelle2") & " : " &
+                        Eleve.tel_domicile_responsable_legal & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("telPortableRLLibelle2") & " : " &
+                        Eleve.tel_portable_responsable_legal & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("telTravailRLLibelle2") & " : " &
+                        Eleve.tel_travail_responsable_legal & "</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font font-color=""white"">.</font>"
+
+                strTaille_page = strTaille_page &
+                    "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("CSPRLLibelle2") & " : " &
+                        Eleve.csp_responsable_legal & "</font>"
+
+
+                strTaille_page = strTaille_page &
+                    "</td>"
+
+                strTaille_page = strTaille_page &
+                    "</tr>"
+
+                strTaille_page = strTaille_page &
+                    "</table>"
+
+                strTaille_page = strTaille_page & str_entete_etablissement
+
+                If TrombinoCommun.Cl_Commun.infos_application.est_demo = True Then
+
+                    'On n'a pas besoin de la licence pour cette fonction
+                    If File.Exists(Cl_Commun.nom_image_pour_listes) = False Then
+                        TrombinoCommun.Cl_Fonctions.affiche_erreur(TrombinoCommun.Cl_Commun.langue.get_texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & TrombinoCommun.Cl_Commun.langue.get_texte("estNecessaire") & " " & TrombinoCommun.Cl_Commun.infos_application.titre_application & ".", "", "afficher_liste_individuelle_thread", Me.Name, True)
+                        Exit Sub
+                    End If
+
+
+                    strTaille_page = strTaille_page &
+                                "<img height=""" & hauteur_page & """ width=""" & largeur_page & """ src=""" & Cl_Commun.nom_image_pour_listes & """/>"
+
+                End If
+
+                strTaille_page = strTaille_page & "</page>"
+
+            Next
+
+            strTaille_page = strTaille_page & "</document>"
+
+
+            Dim rpt As New TrombinoCommun.XMLReport(strTaille_page, False)
+
+
+        Catch ex As Exception
+            TrombinoCommun.Cl_Fonctions.affiche_erreur(TrombinoCommun.Cl_Commun.langue.get_texte("erreurAffichageListeIndividuelleInfo"), ex.Message, "afficher_liste_individuelle_informations_thread", Me.Name, True)
+        End Try
+
+    End Sub
+#End Region
+
+#End Region
+
+#End Region
+
+End Class

@@ -1,0 +1,64 @@
+Partial Class Form_principale
+    Inherits TrombinoCommun.Form_principale
+
+    Friend WithEvents img_listes As System.Windows.Forms.PictureBox
+    Friend WithEvents img_configuration As System.Windows.Forms.PictureBox
+    Friend WithEvents pnl_configuration As System.Windows.Forms.Panel
+    Friend WithEvents txt_repertoire_travail As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_repertoire_travail As System.Windows.Forms.Label
+    Friend WithEvents coch_mise_a_jour_auto As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_titre_configuration As System.Windows.Forms.Label
+    Friend WithEvents pnl_listes As System.Windows.Forms.Panel
+    Friend WithEvents lbl_titre_listes As System.Windows.Forms.Label
+    Friend WithEvents pnl_eleves As System.Windows.Forms.Panel
+    Friend WithEvents lbl_titre_eleves As System.Windows.Forms.Label
+    Friend WithEvents pnl_eleves_detail As System.Windows.Forms.Panel
+    Friend WithEvents pnl_photos As System.Windows.Forms.Panel
+    Friend WithEvents lbl_classe As System.Windows.Forms.Label
+    Friend WithEvents grp_informations_personnelles As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_nom As System.Windows.Forms.Label
+    Friend WithEvents lbl_prenom As System.Windows.Forms.Label
+    Friend WithEvents txt_nom As System.Windows.Forms.TextBox
+    Friend WithEvents txt_prenom As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_date_naissance As System.Windows.Forms.Label
+    Friend WithEvents lbl_lieu_naissance As System.Windows.Forms.Label
+    Friend WithEvents txt_lieu_naissance As System.Windows.Forms.TextBox
+    Friend WithEvents txt_date_naissance As System.Windows.Forms.TextBox
+    Friend WithEvents grp_informations_scolaires As System.Windows.Forms.GroupBox
+    Friend WithEvents grp_representant_legal As System.Windows.Forms.GroupBox
+    Friend WithEvents img_photo_eleve As System.Windows.Forms.PictureBox
+    Friend WithEvents lbl_numero As System.Windows.Forms.Label
+    Friend WithEvents txt_numero As System.Windows.Forms.TextBox
+    Friend WithEvents txt_formation_origine As System.Windows.Forms.TextBox
+    Friend WithEvents txt_etablissement_origine As System.Windows.Forms.TextBox
+    Friend WithEvents txt_ville_origine As System.Windows.Forms.TextBox
+    Friend WithEvents coch_redouble As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_langue_vivante1 As System.Windows.Forms.Label
+    Friend WithEvents lbl_langue_vivante2 As System.Windows.Forms.Label
+    Friend WithEvents lbl_regime As System.Windows.Forms.Label
+    Friend WithEvents mnu_fichier_barre As System.Windows.Forms.MenuItem
+    Friend WithEvents lbl_formation_origine As System.Windows.Forms.Label
+    Friend WithEvents lbl_etablissement_origine As System.Windows.Forms.Label
+    Friend WithEvents lbl_ville_origine As System.Windows.Forms.Label
+    Friend WithEvents txt_prenom_representant_legal As System.Windows.Forms.TextBox
+    Friend WithEvents txt_nom_representant_legal As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_prenom_representant_legal As System.Windows.Forms.Label
+    Friend WithEvents lbl_nom_representant_legal As System.Windows.Forms.Label
+    Friend WithEvents txt_tel_mobile As System.Windows.Forms.TextBox
+    Friend WithEvents txt_tel_domicile As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_tel_mobile As System.Windows.Forms.Label
+    Friend WithEvents lbl_tel_domicile As System.Windows.Forms.Label
+    Friend WithEvents txt_tel_travail As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_tel_travail As System.Windows.Forms.Label
+    Friend WithEvents lbl_csp As System.Windows.Forms.Label
+    Friend WithEvents txt_ville As System.Windows.Forms.TextBox
+    Friend WithEvents txt_code_postal As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_ville As System.Windows.Forms.Label
+    Friend WithEvents lbl_code_postal As System.Windows.Forms.Label
+    Friend WithEvents txt_adresse2 As System.Windows.Forms.TextBox
+    Friend WithEvents txt_adresse1 As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_adresse2 As System.Windows.Forms.Label
+    Friend WithEvents lbl_adresse1 As System.Windows.Forms.Label
+    Friend WithEvents lst_csp As System.Windows.Forms.ComboBox
+
+End Class
