@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 Imports System.IO
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' Icon panel for one database file. Only one sibling is meant to hold est_selection at a time.

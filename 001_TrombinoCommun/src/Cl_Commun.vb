@@ -5,7 +5,8 @@ Imports TrombinoCommun.Cl_Commun
 ''' Variables initialisées dès le départ du logiciel : la disponibilité en lecture des répertoires a été vérifiée.
 ''' </summary>
 <CLSCompliant(True)> _
-Public Class Cl_Commun
+Public MustInherit Class Cl_Commun
+    Inherits Cl_InfosApplication
     <CLSCompliant(True)>
     Public Enum TypePhoto
         Normal

@@ -418,6 +418,10 @@ Imports System.Runtime.InteropServices
         tel_portable_responsable_legal
         regime
         redouble
+        ''' <summary>
+        ''' Aucun tri : même valeur que num_auto, que Cl_Eleves n'ajoute pas à ORDER BY.
+        ''' </summary>
+        aucun = 0
     End Enum
 #End Region
 
@@ -550,7 +554,7 @@ Imports System.Runtime.InteropServices
 
 #Region "Chargement de l'eleve"
     'Chargement eleve
-    Public Sub Charger(ByVal numAuto As Long, ByVal connexionBaseEleve As System.Data.OleDb.OleDbConnection)
+    Public Sub Charger(ByVal numAuto As Long, ByVal connexionBaseEleve As OleDb.OleDbConnection)
         Dim RS As OleDb.OleDbDataReader
         ' numAuto is a Long, so only digits can reach the SQL text.
         Dim sql As String = "SELECT * FROM eleves WHERE num_auto = " & numAuto.ToString & ";"
@@ -562,7 +566,7 @@ Imports System.Runtime.InteropServices
     End Sub
 
     'Chargement eleve
-    Public Sub Charger(ByVal numero As String, ByVal connexionBaseEleve As System.Data.OleDb.OleDbConnection)
+    Public Sub Charger(ByVal numero As String, ByVal connexionBaseEleve As OleDb.OleDbConnection)
         Dim RS As OleDb.OleDbDataReader
         ' Single quotes are doubled so the value stays inside the SQL literal, for example
         ' O'Neil becomes 'O''Neil'. A numero of Nothing throws here.

@@ -1,7 +1,7 @@
 Imports System
 Imports System.IO
 Imports System.Drawing
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Net.Mail
 Imports System.Net
 Imports System.Windows.Forms
@@ -992,11 +992,11 @@ Public Class Cl_Fonctions
     ''' <summary>
     ''' Exécute une requête SQL avec retour, et renvoi les données de la requête
     ''' </summary>
-    Public Shared Function ExecuterSQLRetour(ByVal connexion As System.Data.OleDb.OleDbConnection, ByVal sql As String, Optional ByVal ignorer_erreur As Boolean = False) As OleDbDataReader
+    Public Shared Function ExecuterSQLRetour(ByVal connexion As OleDb.OleDbConnection, ByVal sql As String, Optional ByVal ignorer_erreur As Boolean = False) As OleDbDataReader
         Dim commande As OleDbCommand
-        Dim reader As System.Data.OleDb.OleDbDataReader
+        Dim reader As OleDb.OleDbDataReader
         Try
-            commande = New System.Data.OleDb.OleDbCommand()
+            commande = New OleDb.OleDbCommand()
             commande.Connection = connexion
             commande.CommandText = sql
             ' The caller owns the reader and must close it. On failure Nothing is returned, with

@@ -1,4 +1,4 @@
-Imports System.Data.Oledb
+Imports OleDb
 ''' <summary>
 ''' This form keeps the main window it was opened from, so it can refresh that window's class list
 ''' and select the new student.

@@ -71,9 +71,9 @@ Public Class Form_etablissement
             ElseIf txt_annee_scolaire.Text = "" Then
                 affiche_information(langue.get_texte("SaisirAnneeScolaire"), "enregistrer_infos_etablissement", Me.Name)
             Else
-                ' The code is checked only for licences in groups.image92. For other licences any
+                ' The code is checked only for licences in groups.obnonex. For other licences any
                 ' text, including an empty one, is saved when the column exists.
-                If licence_appartient_groupe(groupes.image92) Then
+                If licence_appartient_groupe(groupes.obnonex) Then
                     If String.IsNullOrEmpty(txt_code.Text) Then
                         affiche_erreur(langue.get_texte("codeEtablissementInvalide"), "", "choisir_type_importation", Me.Name, True)
                         bonneValeur = False

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Threading
-Imports System.Data.OleDb
+Imports OleDb
 Imports ClosedXML.Excel
 Imports System.Math
 

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Class Form_rechercher
     Dim frm_principale As Form_principale

@@ -4,7 +4,7 @@ Imports TrombinoCommun
 ''' Overrides the application-wide identity values: title, directory flag, version and demo flag.
 ''' </summary>
 Public Class Cl_Commun
-    Inherits Cl_InfosApplication
+    Inherits TrombinoCommun.Cl_Commun
 
     'titre de la fenetre et fichier installeur
     Public Overrides ReadOnly Property titre_application() As String

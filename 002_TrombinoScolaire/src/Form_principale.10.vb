@@ -147,9 +147,9 @@ Partial Public Class Form_principale
 
                 code = code & "<td>"
                 If est_qualite_normale Then
-                    chemin_photo_eleve = eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.Grande_Normale, Cl_Commun.index_photo_en_cours)
+                    chemin_photo_eleve = eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.Normal, Cl_Commun.index_photo_en_cours)
                 Else
-                    chemin_photo_eleve = eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.moyenne_basse, Cl_Commun.index_photo_en_cours)
+                    chemin_photo_eleve = eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.Reduit, Cl_Commun.index_photo_en_cours)
                 End If
                 If IO.File.Exists(chemin_photo_eleve) Then
                     'Traitement des photos

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports TrombinoCommun
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Class Form_principale
     Inherits TrombinoCommun.Form_principale
@@ -90,12 +90,12 @@ Partial Public Class Form_principale
                 Dim l_eleve As New Cl_Eleve
 
                 If Not String.IsNullOrEmpty(nom_option) Then
-                    lesEleves.ChargerElevesOption(rd("uneoption").ToString, rd("debut_classe").ToString, Cl_Commun.base_eleve, Cl_Eleve.champ.id_eleve, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.prenom)
+                    lesEleves.ChargerElevesOption(rd("uneoption").ToString, rd("debut_classe").ToString, Cl_Commun.base_eleve, Cl_Eleve.champ.num_auto, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.prenom)
                 Else
                     If String.IsNullOrEmpty(rd("classe").ToString) Then
-                        lesEleves.ChargerElevesClasse(Cl_Eleve.pas_de_classe, Cl_Commun.base_eleve, Cl_Eleve.champ.id_eleve, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.prenom)
+                        lesEleves.ChargerElevesClasse(Cl_Eleve.pas_de_classe, Cl_Commun.base_eleve, Cl_Eleve.champ.num_auto, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.prenom)
                     Else
-                        lesEleves.ChargerElevesClasse(rd("classe").ToString, Cl_Commun.base_eleve, Cl_Eleve.champ.id_eleve, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.prenom)
+                        lesEleves.ChargerElevesClasse(rd("classe").ToString, Cl_Commun.base_eleve, Cl_Eleve.champ.num_auto, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.prenom)
                     End If
                 End If
 
@@ -166,7 +166,7 @@ Partial Public Class Form_principale
                     'Ajout de la photo
                     cod_html &= "<td halign=""center"" valign=""top"">"
                     Dim chemin_photo As String
-                    If est_qualite_normale Then chemin_photo = l_eleve.get_chemin_photo(Cl_Commun.TypePhoto.Normale, Cl_Commun.index_photo_en_cours) Else chemin_photo = l_eleve.get_chemin_photo(Cl_Commun.TypePhoto.Signalitique, Cl_Commun.index_photo_en_cours)
+                    If est_qualite_normale Then chemin_photo = l_eleve.get_chemin_photo(Cl_Commun.TypePhoto.Normal, Cl_Commun.index_photo_en_cours) Else chemin_photo = l_eleve.get_chemin_photo(Cl_Commun.TypePhoto.Reduit, Cl_Commun.index_photo_en_cours)
                     If File.Exists(chemin_photo) Then
                         Dim la_photo As New System.Drawing.Bitmap(chemin_photo)
                         Dim hauteur_parametre As String = ""

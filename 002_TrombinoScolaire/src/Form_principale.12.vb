@@ -9,7 +9,7 @@ Imports ppt = Microsoft.Office.Interop.PowerPoint
 Imports word = Microsoft.Office.Interop.Word
 Imports System.Runtime.InteropServices
 
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Class Form_principale
     Inherits TrombinoCommun.Form_principale
@@ -63,7 +63,7 @@ Partial Public Class Form_principale
 
             Dim chaine_sql As String = "SELECT * FROM infos_etablissement;"
 
-            Dim resultat As System.Data.OleDb.OleDbDataReader
+            Dim resultat As OleDb.OleDbDataReader
             resultat = TrombinoCommun.Cl_Fonctions.ExecuterSQLRetour(TrombinoCommun.Cl_Commun.base_eleve, chaine_sql, False)
 
             Dim titre As String = ""
@@ -204,10 +204,10 @@ Partial Public Class Form_principale
                     res &= "<td halign=""center"" valign=""middle"" width=""" & largeur_photo & """>"
 
                     If est_qualite_normale Then
-                        chemin_photo = eleve.get_chemin_photo(Cl_Commun.TypePhoto.Trombine, _
+                        chemin_photo = eleve.get_chemin_photo(Cl_Commun.TypePhoto.Normal, _
                                                                  Cl_Commun.index_photo_en_cours)
                     Else
-                        chemin_photo = eleve.get_chemin_photo(Cl_Commun.TypePhoto.Petite, _
+                        chemin_photo = eleve.get_chemin_photo(Cl_Commun.TypePhoto.Reduit, _
                                                                  Cl_Commun.index_photo_en_cours)
                     End If
 

@@ -1,5 +1,5 @@
 Imports TrombinoCommun
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Class Form_principale
     Inherits TrombinoCommun.Form_principale
@@ -76,9 +76,9 @@ Partial Public Class Form_principale
                 End If
 
                 If opt_liste_classe_tri_numero.Checked = True Then
-                    les_eleves.Trier(Cl_Eleve.champ.numero_dans_classe, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.aucun)
+                    les_eleves.Trier(Cl_Eleve.champ.numero, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.aucun)
                 Else
-                    les_eleves.Trier(Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.numero_dans_classe, Cl_Eleve.champ.aucun)
+                    les_eleves.Trier(Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.numero, Cl_Eleve.champ.aucun)
                 End If
 
                 For Each un_eleve In les_eleves
@@ -131,9 +131,9 @@ Partial Public Class Form_principale
                     Dim chemin_photo As String
                     'si la liste généré en pdf ou en word, on choisit en version normale, sinon version réduite (pour ne pas dépasser la limite de 350 000 caractères)
                     If est_qualite_normale Then
-                        chemin_photo = un_eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.photo_normale, Cl_Commun.index_photo_en_cours)
+                        chemin_photo = un_eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.Normal, Cl_Commun.index_photo_en_cours)
                     Else
-                        chemin_photo = un_eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.photo_petite, Cl_Commun.index_photo_en_cours)
+                        chemin_photo = un_eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.Reduit, Cl_Commun.index_photo_en_cours)
                     End If
                     If System.IO.File.Exists(chemin_photo) Then
                         Dim bmpsource As New Bitmap(chemin_photo)
@@ -281,7 +281,7 @@ Partial Public Class Form_principale
                 img_loupe.Top = img_photo_eleve.Top + img_photo_eleve.Height - img_loupe.Height - 1
                 img_loupe.Left = img_photo_eleve.Left + 1
 
-                Dim stream_loupe As New System.IO.MemoryStream(System.IO.File.ReadAllBytes(TrombinoCommun.Cl_Fonctions.repertoire_images & TrombinoCommun.Cl_Commun.nom_img_loupe))
+                Dim stream_loupe As New System.IO.MemoryStream(System.IO.File.ReadAllBytes(TrombinoCommun.Cl_Fonctions.get_repertoire_images() & TrombinoCommun.Cl_Commun.nom_img_loupe))
                 img_loupe.Image = Image.FromStream(stream_loupe, True, False)
             End If
         Catch ex As Exception

@@ -2,7 +2,7 @@ Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.ComponentModel
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Drawing.Text
 Imports TrombinoCommun
 

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports TrombinoCommun
 Partial Public Class Form_principale
     Inherits TrombinoCommun.Form_principale

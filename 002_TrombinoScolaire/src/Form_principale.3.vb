@@ -275,7 +275,7 @@ Partial Public Class Form_principale
         activer_enregistrement_eleve(True)
     End Sub
 
-    Private Sub opt_garcon_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub opt_garcon_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles opt_garcon.CheckedChanged
         activer_enregistrement_eleve(False)
     End Sub
 
@@ -663,7 +663,7 @@ Partial Public Class Form_principale
                 Dim import As New TrombinoCommun.Form_importer(dlg_importer.FileName, False, "")
                 ' The new base is opened only when the import reports success. Otherwise the form
                 ' stays without a base.
-                If import.est_importation_ok() Then ouvrir_base_eleve(import.nom_nouvelle_base, True)
+                If import.est_importation_ok() Then ouvrir_base_eleve(import.get_nom_nouvelle_base(), True)
             End If
         Catch ex As Exception
             TrombinoCommun.Cl_Fonctions.affiche_erreur(TrombinoCommun.Cl_Commun.langue.get_texte("erreurOuvertureImportationBDDEleve"), ex.Message, "importer_fichier", Me.Name, True)

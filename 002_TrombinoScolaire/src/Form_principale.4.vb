@@ -577,22 +577,22 @@ Partial Public Class Form_principale
 
                 Call charger_donnees_eleves_memorisees(True)
 
-                Dim path_photo As String = Cl_Commun.eleve_en_cours.get_chemin_photo(Cl_Commun.TypePhoto.scolaire, Cl_Commun.index_photo_en_cours)
+                Dim path_photo As String = Cl_Commun.eleve_en_cours.get_chemin_photo(Cl_Commun.TypePhoto.Normal, Cl_Commun.index_photo_en_cours)
 
                 If Not File.Exists(path_photo) Then
-                    path_photo = Cl_Commun.eleve_en_cours.get_chemin_photo(Cl_Commun.TypePhoto.trombino, Cl_Commun.index_photo_en_cours)
+                    path_photo = Cl_Commun.eleve_en_cours.get_chemin_photo(Cl_Commun.TypePhoto.Reduit, Cl_Commun.index_photo_en_cours)
                 End If
 
                 'photo élève
                 Call afficher_photo(path_photo)
 
                 'photo classe
-                path_photo = Cl_Commun.eleve_en_cours.get_chemin_photo_classe(Cl_Commun.TypePhoto.scolaire)
+                path_photo = Cl_Commun.eleve_en_cours.get_chemin_photo_classe(Cl_Commun.TypePhoto.Normal)
 
                 ' The class photo follows the same rule: school first, then trombino, with the
                 ' fallback not checked.
                 If Not File.Exists(path_photo) Then
-                    path_photo = Cl_Commun.eleve_en_cours.get_chemin_photo_classe(Cl_Commun.TypePhoto.trombino)
+                    path_photo = Cl_Commun.eleve_en_cours.get_chemin_photo_classe(Cl_Commun.TypePhoto.Reduit)
                 End If
 
                 Call afficher_photo_classe(path_photo)

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.IO
 Imports Microsoft.Win32
 Imports TrombinoCommun
@@ -49,8 +49,8 @@ Partial Public Class Form_principale
                     Dim eleves As New Cl_Eleves
                     eleves.ChargerElevesClasse(lst_classes.SelectedValue.ToString,
                                                 base_eleve,
-                                                Cl_Eleve.champ.date_saisie,
-                                                Cl_Eleve.champ.date_naiss,
+                                                Cl_Eleve.champ.nom,
+                                                Cl_Eleve.champ.prenom,
                                                 Cl_Eleve.champ.aucun,
                                                 Cl_Eleve.champ.aucun)
 
@@ -444,7 +444,7 @@ Partial Public Class Form_principale
                 supprimer_photos_eleve()
 
                 'la photo normale
-                chemin_photo = eleve_en_cours.get_chemin_photo(TypePhoto.normale, index_photo_en_cours)
+                chemin_photo = eleve_en_cours.get_chemin_photo(TypePhoto.Normal, index_photo_en_cours)
 
                 If File.Exists(chemin_photo) = True Then
                     ' File.Copy without overwrite throws if the target exists, so any remaining
@@ -461,7 +461,7 @@ Partial Public Class Form_principale
 
                 ' The reduced photo is copied from the normal photo after its rotation, so both
                 ' files share the same orientation.
-                Dim chemin_photo_reduite As String = eleve_en_cours.get_chemin_photo(TypePhoto.reduite, index_photo_en_cours)
+                Dim chemin_photo_reduite As String = eleve_en_cours.get_chemin_photo(TypePhoto.Reduit, index_photo_en_cours)
 
                 ' The same rule applies here: File.Copy fails on an existing target.
                 If File.Exists(chemin_photo_reduite) = True Then
@@ -550,11 +550,11 @@ Partial Public Class Form_principale
         Try
             If Not base_eleve Is Nothing Then
                 'affichage depuis l'image avec zoom
-                Dim chemin_image As String = eleve_en_cours.get_chemin_photo(TypePhoto.normale, index_photo_en_cours)
+                Dim chemin_image As String = eleve_en_cours.get_chemin_photo(TypePhoto.Normal, index_photo_en_cours)
 
                 'si pas de photo normale, on prend la photo reduite
                 If File.Exists(chemin_image) = False Then
-                    chemin_image = eleve_en_cours.get_chemin_photo(TypePhoto.reduite, index_photo_en_cours)
+                    chemin_image = eleve_en_cours.get_chemin_photo(TypePhoto.Reduit, index_photo_en_cours)
                 End If
 
                 If File.Exists(chemin_image) = True Then

@@ -3,7 +3,7 @@ Imports System.IO
 Imports TrombinoCommun.Cl_Commun
 Imports TrombinoCommun.Cl_Fonctions
 Imports TrombinoCommun
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Class Form_principale
     Inherits TrombinoCommun.Form_principale
@@ -93,14 +93,14 @@ Partial Public Class Form_principale
                 If Me.dlg_importer.ShowDialog() = DialogResult.OK Then
                     ' The path is read before the connection is closed so the import form receives
                     ' the base that was open.
-                    Dim nom_bdd_actuel As String = chemin_base_eleve_en_cours
+                    Dim nom_bdd_actuel As String = get_chemin_base_eleve_en_cours()
                     Me.fermer_connexion_base_eleves()
                     Dim form_importation As Form_importer = New Form_importer(Me.dlg_importer.FileName, True, nom_bdd_actuel)
 
                     ' If the import is not reported as successful, nothing is reopened and the
                     ' window stays with no base loaded.
                     If form_importation.est_importation_ok() Then
-                        Call Me.ouvrir_base_eleve(form_importation.nom_nouvelle_base, True)
+                        Call Me.ouvrir_base_eleve(form_importation.get_nom_nouvelle_base(), True)
                     End If
                 End If
             End If
@@ -594,7 +594,7 @@ Partial Public Class Form_principale
     ''' Générer le fichier de configuration
     ''' </summary>
     Public Overrides Sub generer_fichier_configuration()
-        Call TrombinoCommun.Cl_Configuration.generer_fichier_configuration()
+        Call Cl_Configuration.generer_fichier_configuration()
     End Sub
 #End Region
 

@@ -1,5 +1,5 @@
 Imports TrombinoCommun
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.IO
 
 
@@ -375,7 +375,7 @@ Partial Public Class Form_principale
                     repertoire_photo_ouvert &= "\"
                 End If
 
-                If (repertoire_photo_ouvert = repertoire_photo) Then
+                If (repertoire_photo_ouvert = get_repertoire_photo()) Then
                     'supprimer les photos de la liste
                     For i_photo As Integer = pnl_liste_photos.Controls.Count - 1 To 0 Step -1
                         Dim photo_eleve As Cl_Photo = pnl_liste_photos.Controls(i_photo)
@@ -460,7 +460,7 @@ Partial Public Class Form_principale
                 liste_images = get_fichiers_images_dans_repertoire(repertoire_photo_ouvert, False)
 
                 'trier les images
-                liste_images = trier_fichiers(liste_images, CritereTri.DATE_NOM)
+                liste_images = trier_fichiers(liste_images, CritereTri.DateFichier)
 
                 'Afficher les photos
                 pnl_liste_photos.Controls.Clear()

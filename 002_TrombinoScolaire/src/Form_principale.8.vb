@@ -46,7 +46,7 @@ Partial Public Class Form_principale
                     IIf(act1.Item("ville").Equals(System.DBNull.Value), "", act1.Item("ville").ToString) & "</font>"
                 'Ligne 2
                 valeur_inscription &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
-                    langue.texte("anneeScolaire") & " " & IIf(act1.Item("annee_scolaire").Equals(System.DBNull.Value), "", act1.Item("annee_scolaire").ToString) & "</font>"
+                    langue.get_texte("anneeScolaire") & " " & IIf(act1.Item("annee_scolaire").Equals(System.DBNull.Value), "", act1.Item("annee_scolaire").ToString) & "</font>"
                 valeur_inscription &= "</td></tr></table>"
             End If
             act1.Close()
@@ -70,10 +70,10 @@ Partial Public Class Form_principale
             Dim nom_liste As String
             If (opt_liste_complete_tri_numero.Checked) Then
                 sql &= " ORDER BY trim(numero), nom, prenom, classe;"
-                nom_liste = langue.texte("listeElevesTriParNumero")
+                nom_liste = langue.get_texte("listeElevesTriParNumero")
             Else
                 sql &= " ORDER BY nom, prenom, classe;"
-                nom_liste = langue.texte("listeElevesTriAlpha")
+                nom_liste = langue.get_texte("listeElevesTriAlpha")
             End If
             act1 = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
             Do While (act1.Read)
@@ -137,7 +137,7 @@ Partial Public Class Form_principale
                     code_xml &= valeur_inscription
                     If (infos_application.est_demo) Then
                         If (Not File.Exists(Cl_Commun.nom_image_pour_listes)) Then
-                            Cl_Fonctions.affiche_erreur(langue.texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & langue.texte("estNecessaire") & " " & infos_application.titre_application & ".", "", "afficher_liste_complete_thread", Name, True)
+                            Cl_Fonctions.affiche_erreur(langue.get_texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & langue.get_texte("estNecessaire") & " " & infos_application.titre_application & ".", "", "afficher_liste_complete_thread", Name, True)
                             Exit Try
                         Else
                             code_xml &= "<img height=""1100"" width=""650"" src=""" & Cl_Commun.nom_image_pour_listes & """/>"
@@ -154,7 +154,7 @@ Partial Public Class Form_principale
                 code_xml &= valeur_inscription
                 If (infos_application.est_demo) Then
                     If (Not File.Exists(Cl_Commun.nom_image_pour_listes)) Then
-                        Cl_Fonctions.affiche_erreur(langue.texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & langue.texte("estNecessaire") & " " & infos_application.titre_application & ".", "", "afficher_liste_complete_thread", Name, True)
+                        Cl_Fonctions.affiche_erreur(langue.get_texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & langue.get_texte("estNecessaire") & " " & infos_application.titre_application & ".", "", "afficher_liste_complete_thread", Name, True)
                         Exit Try
                     Else
                         code_xml &= "<img height=""1100"" width=""650"" src=""" & Cl_Commun.nom_image_pour_listes & """/>"
@@ -169,7 +169,7 @@ Partial Public Class Form_principale
             Dim report As New XMLReport(code_xml, False, 0, 0)
 
         Catch ex As Exception
-            Cl_Fonctions.affiche_erreur(langue.texte("erreurAffichageListeComplete"), ex.Message, "afficher_liste_complete_thread", Name, True)
+            Cl_Fonctions.affiche_erreur(langue.get_texte("erreurAffichageListeComplete"), ex.Message, "afficher_liste_complete_thread", Name, True)
         End Try
 
         'Cacher le label en cours de chargement
@@ -195,7 +195,7 @@ Partial Public Class Form_principale
                 afficher_liste_individuelle_semestre_trimestre_thread(numeros_eleves, noms_classes, est_qualite_normale)
             End If
         Catch ex As Exception
-            Cl_Fonctions.affiche_erreur(langue.texte("erreurChoixListeIndividuelle"), ex.Message, "afficher_liste_individuelle_thread", Name, True)
+            Cl_Fonctions.affiche_erreur(langue.get_texte("erreurChoixListeIndividuelle"), ex.Message, "afficher_liste_individuelle_thread", Name, True)
         End Try
 
         'Cacher le label en cours de chargement

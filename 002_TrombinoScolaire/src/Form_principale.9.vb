@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.IO
 
 Partial Public Class Form_principale
@@ -60,15 +60,15 @@ ByVal est_qualite_normale As Boolean)
 
             If opt_liste_individuelle_eleve.Checked = True Or opt_liste_individuelle_choix_eleves.Checked = True Then
                 'Eleves sélectionnés
-                LstEleves.ChargerElevesNumeros(numeros_eleves, TrombinoCommun.Cl_Commun.base_eleve)
+                LstEleves.ChargerElevesNumeros(numeros_eleves, TrombinoCommun.Cl_Commun.base_eleve, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun)
             Else
-                LstEleves.ChargerElevesClasses(noms_classes, TrombinoCommun.Cl_Commun.base_eleve)
+                LstEleves.ChargerElevesClasses(noms_classes, TrombinoCommun.Cl_Commun.base_eleve, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun)
             End If
 
             If opt_liste_individuelle_tri_numero.Checked = True Then
                 LstEleves.Trier(1, 4, 6, 7)
             Else
-                LstEleves.Trier(4, 6, 7)
+                LstEleves.Trier(4, 6, 7, Cl_Eleve.champ.aucun)
             End If
 
 
@@ -112,9 +112,9 @@ ByVal est_qualite_normale As Boolean)
 
 
                 If est_qualite_normale = True Then
-                    str_path_pic = Eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.normale, Cl_Commun.index_photo_en_cours)
+                    str_path_pic = Eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.Normal, Cl_Commun.index_photo_en_cours)
                 Else
-                    str_path_pic = Eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.petite, Cl_Commun.index_photo_en_cours)
+                    str_path_pic = Eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.Reduit, Cl_Commun.index_photo_en_cours)
                 End If
 
                 If File.Exists(str_path_pic) Then

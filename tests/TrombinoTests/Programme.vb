@@ -1,0 +1,86 @@
+''' <summary>
+''' Met en place ce que le programme trouve au démarrage : les fichiers posés à côté de l'exe, les
+''' informations de l'application, la langue et un dossier de travail propre aux tests. Répond aux
+''' fenêtres modales qu'ouvre une action.
+''' </summary>
+Public Module Programme
+
+    Private pret As Boolean = False
+    Public ReadOnly dossier_tests As String = Path.Combine(Path.GetTempPath(), "trombino-tests-" & Process.GetCurrentProcess().Id)
+
+    Public Sub Preparer()
+        If pret Then Return
+        ' Le programme lit francais.lng, modele.mdb, Tpictures.dll et images\ dans Application.StartupPath,
+        ' qui est ici le dossier de l'hôte de test.
+        Dim source As String = AppDomain.CurrentDomain.BaseDirectory
+        For Each nom As String In {"francais.lng", "modele.mdb", "Tpictures.dll"}
+            File.Copy(Path.Combine(source, nom), Path.Combine(Application.StartupPath, nom), True)
+        Next
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "images"))
+        For Each image As String In Directory.GetFiles(Path.Combine(source, "images"))
+            File.Copy(image, Path.Combine(Application.StartupPath, "images", Path.GetFileName(image)), True)
+        Next
+        Directory.CreateDirectory(dossier_tests)
+        TrombinoCommun.Cl_Commun.infos_application = New TrombinoScolaire.Cl_Commun
+        TrombinoScolaire.Cl_Commun.chemin_fichier_configuration = Path.Combine(dossier_tests, "trombinoscolaire.ini")
+        TrombinoCommun.Cl_Commun.langue = New Cl_Langue("francais", TrombinoCommun.Cl_Commun.infos_application.titre_application)
+        TrombinoCommun.Cl_Commun.repertoire_travail = dossier_tests & "/"
+        pret = True
+    End Sub
+
+    ''' <summary>
+    ''' Une base neuve copiée de modele.mdb dans dossier_tests\nom\nom.mdb, avec son dossier photos,
+    ''' ouverte comme base en cours. Rend le chemin de la base.
+    ''' </summary>
+    Public Function NouvelleBase(ByVal nom As String) As String
+        Preparer()
+        Dim dossier As String = Path.Combine(dossier_tests, nom)
+        If Directory.Exists(dossier) Then Directory.Delete(dossier, True)
+        Directory.CreateDirectory(Path.Combine(dossier, "photos"))
+        Dim chemin As String = Path.Combine(dossier, nom & ".mdb")
+        File.Copy(Path.Combine(Application.StartupPath, "modele.mdb"), chemin)
+        Cl_InfosApplication.repertoire_en_cours = dossier
+        TrombinoCommun.Cl_Commun.base_eleve = Cl_Fonctions.ouvrir_connexion_access(chemin)
+        Return chemin
+    End Function
+
+    ''' <summary>
+    ''' Lance action ; chaque fenêtre modale qu'elle ouvre est passée à reponse, qui la ferme ou
+    ''' clique pour l'utilisateur. Rend le texte (titre et libellés) de chacune de ces fenêtres.
+    ''' </summary>
+    Public Function Repondre(ByVal action As Action, Optional ByVal reponse As Action(Of Form) = Nothing) As List(Of String)
+        Dim vues As New List(Of String)
+        Dim deja As New HashSet(Of Form)
+        Dim minuterie As New Timer With {.Interval = 50}
+        AddHandler minuterie.Tick,
+            Sub()
+                For Each fenetre As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If fenetre.Modal AndAlso fenetre.Visible AndAlso deja.Add(fenetre) Then
+                        vues.Add(textes(fenetre))
+                        If reponse Is Nothing Then fenetre.Close() Else reponse(fenetre)
+                        deja.Remove(fenetre)
+                    End If
+                Next
+            End Sub
+        minuterie.Start()
+        Try
+            action()
+        Finally
+            minuterie.Stop()
+            minuterie.Dispose()
+        End Try
+        Return vues
+    End Function
+
+    Private Function textes(ByVal controle As Control) As String
+        Dim texte As String = controle.Text
+        ' Le message d'un MsgBox de Mono est dessiné, non porté par un contrôle.
+        Dim message = controle.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If message IsNot Nothing Then texte &= " " & CStr(message.GetValue(controle))
+        For Each enfant As Control In controle.Controls
+            texte &= " " & textes(enfant)
+        Next
+        Return texte
+    End Function
+
+End Module
