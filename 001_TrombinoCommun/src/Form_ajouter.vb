@@ -123,7 +123,7 @@ Public Class Form_ajouter
                     reader_maxnum = ExecuterSQLRetour(base_eleve, osql, False)
                     ' If the query returns no row, no student is selected in the main window.
                     If reader_maxnum.Read Then
-                        frm_principale.get_objet_lst_eleves.SelectedValue = reader_maxnum("max_num").ToString
+                        frm_principale.get_objet_lst_eleves.SelectedValue = CInt(reader_maxnum("max_num"))
                     End If
                     reader_maxnum.Close()
                     ' The dialog closes only after a successful insert. An empty field or a
