@@ -683,10 +683,11 @@ Imports System.Runtime.InteropServices
 #Region "Fonctions"
     'Renvoie le contenu d'une propriete donnee
     Public Function GetPropriete(ByVal nomPropriete As champ) As String
-        ' Looks up a public property whose name is the enum member's text. If no property has
-        ' that name, GetProperty returns Nothing and GetValue throws.
+        ' Looks up a public property whose name is the enum member's text. aucun has no
+        ' property and gives "", so it neither sorts nor differs.
         Dim type As Type = Me.GetType()
         Dim propriete As Reflection.PropertyInfo = type.GetProperty(nomPropriete.ToString)
+        If propriete Is Nothing Then Return ""
         ' CStr turns booleans into "True"/"False" and num_auto into its digits.
         Dim valeur As String = CStr(propriete.GetValue(Me, Nothing))
         Return valeur

@@ -1,3 +1,6 @@
+' Les tests partagent l'état du programme (base en cours, langue) et ses fenêtres : un à la fois.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Met en place ce que le programme trouve au démarrage : les fichiers posés à côté de l'exe, les
 ''' informations de l'application, la langue et un dossier de travail propre aux tests. Répond aux
@@ -13,12 +16,10 @@ Public Module Programme
         ' Le programme lit francais.lng, modele.mdb, Tpictures.dll et images\ dans Application.StartupPath,
         ' qui est ici le dossier de l'hôte de test.
         Dim source As String = AppDomain.CurrentDomain.BaseDirectory
-        For Each nom As String In {"francais.lng", "modele.mdb", "Tpictures.dll"}
-            File.Copy(Path.Combine(source, nom), Path.Combine(Application.StartupPath, nom), True)
-        Next
         Directory.CreateDirectory(Path.Combine(Application.StartupPath, "images"))
-        For Each image As String In Directory.GetFiles(Path.Combine(source, "images"))
-            File.Copy(image, Path.Combine(Application.StartupPath, "images", Path.GetFileName(image)), True)
+        For Each fichier As String In {"francais.lng", "modele.mdb", "Tpictures.dll"}.Select(Function(nom) Path.Combine(source, nom)).Concat(Directory.GetFiles(Path.Combine(source, "images")))
+            Dim copie As String = Application.StartupPath & fichier.Substring(source.TrimEnd("/"c).Length)
+            If Not File.Exists(copie) OrElse File.GetLastWriteTimeUtc(copie) < File.GetLastWriteTimeUtc(fichier) Then File.Copy(fichier, copie, True)
         Next
         Directory.CreateDirectory(dossier_tests)
         TrombinoCommun.Cl_Commun.infos_application = New TrombinoScolaire.Cl_Commun
