@@ -284,13 +284,13 @@ Public Class Form_exporter_eleves
                 ' The birth date is written as text using French culture, whatever language the
                 ' interface uses.
                 page_xlx.Cell(ligne_courante, 5).Value = eleve.date_naissance.ToString(New System.Globalization.CultureInfo("fr-fr"))
-                page_xlx.Cell(ligne_courante, 6).Value = IIf(eleve.sexe_garcon, Cl_Commun.langue.get_texte("sexeGarconLibelle"), Cl_Commun.langue.get_texte("sexeFilleLibelle"))
+                page_xlx.Cell(ligne_courante, 6).Value = CStr(IIf(eleve.sexe_garcon, Cl_Commun.langue.get_texte("sexeGarconLibelle"), Cl_Commun.langue.get_texte("sexeFilleLibelle")))
 
                 If format_export_simple = False Then
                     ' format COMPLET.
                     page_xlx.Cell(ligne_courante, 7).Value = eleve.regime
                     ' Pupils who are not repeating get an empty cell rather than a "no" value.
-                    page_xlx.Cell(ligne_courante, 8).Value = IIf(eleve.redouble, Cl_Commun.langue.get_texte("valeurRedouble2"), String.Empty)
+                    page_xlx.Cell(ligne_courante, 8).Value = CStr(IIf(eleve.redouble, Cl_Commun.langue.get_texte("valeurRedouble2"), String.Empty))
                     page_xlx.Cell(ligne_courante, 9).Value = eleve.numero_ine
                     page_xlx.Cell(ligne_courante, 10).Value = eleve.lieu_naissance
                     page_xlx.Cell(ligne_courante, 11).Value = eleve.langue1

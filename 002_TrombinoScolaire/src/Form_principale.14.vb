@@ -291,6 +291,7 @@ Partial Public Class Form_principale
         mnu_eleve_supprimer.Text = Cl_Commun.langue.get_texte("menuEleveSupprimer")
         mnu_eleve_rechercher.Text = Cl_Commun.langue.get_texte("menuEleveRechercher")
         mnu_eleve_etablissement.Text = Cl_Commun.langue.get_texte("menuEleveEtablissement")
+        mnu_eleve_exporter.Text = Cl_Commun.langue.get_texte("menuEleveExporter")
         mnu_photos.Text = Cl_Commun.langue.get_texte("menuPhotos")
         mnu_photos_exporter.Text = Cl_Commun.langue.get_texte("menuPhotosExporter")
         mnu_photos_supprimer.Text = Cl_Commun.langue.get_texte("menuPhotosSupprimerPhoto")

@@ -55,6 +55,7 @@ Partial Public Class Form_principale
     Friend WithEvents lbl_numero_ine As System.Windows.Forms.Label
     Friend WithEvents txt_numero_ine As System.Windows.Forms.TextBox
     Friend WithEvents mnu_eleve_etablissement As System.Windows.Forms.MenuItem
+    Friend WithEvents mnu_eleve_exporter As System.Windows.Forms.MenuItem
     Friend WithEvents lbl_ouverture_liste As System.Windows.Forms.Label
     Friend WithEvents lbl_liste_classe As System.Windows.Forms.Label
     Friend WithEvents lbl_ouverture_liste2 As System.Windows.Forms.Label

@@ -100,6 +100,18 @@ Partial Public Class Form_principale
     End Sub
 
     ''' <summary>
+    ''' lorsqu'on clique sur le menu "Eleve" > "Exporter la liste des élèves"
+    ''' </summary>
+    Private Sub mnu_eleve_exporter_Click(sender As Object, e As EventArgs) Handles mnu_eleve_exporter.Click
+        Try
+            Dim fenetre_exporter As New TrombinoCommun.Form_exporter_eleves(Me, TrombinoCommun.Cl_Commun.infos_application)
+            fenetre_exporter.ShowDialog()
+        Catch ex As Exception
+            TrombinoCommun.Cl_Fonctions.affiche_erreur(TrombinoCommun.Cl_Commun.langue.get_texte("erreurOuvertureFenetre") + " """ + TrombinoCommun.Cl_Commun.langue.get_texte("titreExporterListeEleves") + """. " + TrombinoCommun.Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "mnu_eleve_exporter_Click", Me.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' lorsqu'on clique sur le menu "Photos" > "Exporter"
     ''' </summary>
     Private Sub mnu_photos_exporter_Click(sender As Object, e As EventArgs) Handles mnu_photos_exporter.Click

@@ -25,6 +25,7 @@ Partial Class Form_principale
         Me.mnu_eleve_rechercher = New System.Windows.Forms.MenuItem
         Me.mnu_eleve_barre = New System.Windows.Forms.MenuItem
         Me.mnu_eleve_etablissement = New System.Windows.Forms.MenuItem
+        Me.mnu_eleve_exporter = New System.Windows.Forms.MenuItem
         Me.mnu_photos = New System.Windows.Forms.MenuItem
         Me.mnu_photos_supprimer = New System.Windows.Forms.MenuItem
         Me.mnu_photos_exporter = New System.Windows.Forms.MenuItem
@@ -277,7 +278,7 @@ Partial Class Form_principale
         '
         Me.mnu_eleve.Enabled = False
         Me.mnu_eleve.Index = 1
-        Me.mnu_eleve.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnu_eleve_ajouter, Me.mnu_eleve_enregistrer, Me.mnu_eleve_modifier_classe, Me.mnu_eleve_supprimer, Me.mnu_eleve_rechercher, Me.mnu_eleve_barre, Me.mnu_eleve_etablissement})
+        Me.mnu_eleve.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnu_eleve_ajouter, Me.mnu_eleve_enregistrer, Me.mnu_eleve_modifier_classe, Me.mnu_eleve_supprimer, Me.mnu_eleve_rechercher, Me.mnu_eleve_barre, Me.mnu_eleve_etablissement, Me.mnu_eleve_exporter})
         Me.mnu_eleve.Text = ""
         '
         'mnu_eleve_ajouter
@@ -316,6 +317,11 @@ Partial Class Form_principale
         '
         Me.mnu_eleve_etablissement.Index = 6
         Me.mnu_eleve_etablissement.Text = ""
+        '
+        'mnu_eleve_exporter
+        '
+        Me.mnu_eleve_exporter.Index = 7
+        Me.mnu_eleve_exporter.Text = ""
         '
         'mnu_photos
         '
