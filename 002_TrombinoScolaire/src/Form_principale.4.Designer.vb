@@ -349,6 +349,7 @@ Partial Class Form_principale
         'mnu_aide_aide
         '
         Me.mnu_aide_aide.Index = 0
+        Me.mnu_aide_aide.Shortcut = System.Windows.Forms.Shortcut.F1
         Me.mnu_aide_aide.Text = ""
         '
         'mnu_aide_a_propos_de
