@@ -7,25 +7,26 @@ Imports TrombinoCommun.Cl_Commun
 ''' son instance par défaut (My.Forms), celle que le programme démarre et que lit Form_principale.15.
 ''' </summary>
 Public Class ElevesTests
+    Implements IDisposable
 
-    Private Shared fenetre As TrombinoScolaire.Form_principale
+    ''' <summary>
+    ''' Après chaque test, la base est fermée, n'est plus celle à rouvrir au démarrage, et la
+    ''' fenêtre principale est défaite : le test suivant en démarre une neuve.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim fenetre = TrombinoScolaire.My.MyProject.Forms.Form_principale
+        fenetre.fermer_connexion_base_eleves()
+        fenetre.Dispose()
+        TrombinoScolaire.Cl_Commun.fichier_a_ouvrir_auto = ""
+        repertoire_travail = Programme.dossier_tests & "/"
+    End Sub
 
     ''' <summary>La fenêtre principale, montrée comme au démarrage (Load → charger_formulaire).</summary>
-    Private Shared Function Principale() As TrombinoScolaire.Form_principale
+    Private Shared Function F() As TrombinoScolaire.Form_principale
         Programme.Preparer()
-        If fenetre Is Nothing Then
-            Dim projet = GetType(TrombinoScolaire.Form_principale).Assembly.GetType("TrombinoScolaire.My.MyProject")
-            Dim formulaires = projet.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-            fenetre = formulaires.GetType().GetProperty("Form_principale").GetValue(formulaires)
-            fenetre.Show()
-            Application.DoEvents()
-        End If
+        Dim fenetre = TrombinoScolaire.My.MyProject.Forms.Form_principale
+        If Not fenetre.Visible Then Programme.Repondre(Sub() fenetre.Show())
         Return fenetre
-    End Function
-
-    ''' <summary>Un contrôle ou un menu (Friend) de la fenêtre principale.</summary>
-    Private Shared Function C(ByVal nom As String) As Object
-        Return GetType(TrombinoScolaire.Form_principale).GetProperty(nom, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Principale())
     End Function
 
     Private Shared Function Trouver(ByVal fen As Form, ByVal nom As String) As Control
@@ -48,10 +49,10 @@ Public Class ElevesTests
     ''' ne se relance pas pendant qu'il tourne) : les messages qu'elles montrent sont fermés. Rend
     ''' le texte de ces messages.
     ''' </summary>
-    Private Shared Function Dialogue(Of T As Form)(ByVal menu As String, ByVal actions As Action(Of Form)) As List(Of String)
+    Private Shared Function Dialogue(Of T As Form)(ByVal menu As MenuItem, ByVal actions As Action(Of Form)) As List(Of String)
         Dim faites As New HashSet(Of Form)
         Dim erreur As Exception = Nothing
-        Dim vues = Programme.Repondre(Sub() CType(C(menu), MenuItem).PerformClick(),
+        Dim vues = Programme.Repondre(Sub() menu.PerformClick(),
                                       Sub(fen)
                                           If Not TypeOf fen Is T Then
                                               fen.Close()
@@ -115,18 +116,17 @@ Public Class ElevesTests
 
     ''' <summary>Ouvre la base dans la fenêtre principale (J2) ; rend les messages montrés.</summary>
     Private Shared Function Ouvrir(ByVal chemin As String) As List(Of String)
-        Dim f = Principale()
-        f.fermer_connexion_base_eleves()
+        F.fermer_connexion_base_eleves()
         Return Programme.Repondre(Sub()
-                                      f.ouvrir_base_eleve(chemin, True)
-                                      Attendre(Function() CType(C("lst_eleves"), ComboBox).SelectedIndex > -1)
+                                      F.ouvrir_base_eleve(chemin, True)
+                                      Attendre(Function() F.lst_eleves.SelectedIndex > -1)
                                   End Sub)
     End Function
 
     ''' <summary>Ouvre un collège neuf et y choisit la classe 6A (Bernard Emma, Dubois Hugo, Martin Lucas).</summary>
     Private Shared Sub Ouvrir6A(ByVal nom As String)
         Ouvrir(College(nom))
-        CType(C("lst_classes"), ComboBox).SelectedValue = "6A"
+        F.lst_classes.SelectedValue = "6A"
     End Sub
 
     <Fact>
@@ -138,11 +138,12 @@ Public Class ElevesTests
         File.Copy(source, Path.Combine(travail, "College", "College.mdb"))
         Directory.CreateDirectory(Path.Combine(travail, "SansPhotos"))
         File.Copy(source, Path.Combine(travail, "SansPhotos", "SansPhotos.mdb"))
+        F()
         repertoire_travail = travail & "/"
         Dim listes As New List(Of String)
         Programme.Repondre(Sub()
-                               CType(C("mnu_fichier_ouvrir"), MenuItem).PerformClick()
-                               Attendre(Function() CType(C("lst_eleves"), ComboBox).SelectedIndex > -1)
+                               F.mnu_fichier_ouvrir.PerformClick()
+                               Attendre(Function() F.lst_eleves.SelectedIndex > -1)
                            End Sub,
                            Sub(fen)
                                If TypeOf fen Is Form_ouvrir Then
@@ -154,7 +155,7 @@ Public Class ElevesTests
                                End If
                            End Sub)
         Assert.Equal({"College.mdb"}, listes)
-        Assert.Equal("Trombino Scolaire - Collège Test", Principale().Text)
+        Assert.Equal("Trombino Scolaire - Collège Test", F().Text)
         Assert.Equal("College", Path.GetFileName(Cl_InfosApplication.repertoire_en_cours))
     End Sub
 
@@ -163,15 +164,15 @@ Public Class ElevesTests
         Dim vues = Ouvrir(College("j2"))
         Assert.Single(vues)
         Assert.Contains(langue.get_texte("attentionElevesSansClasse"), vues(0))
-        Assert.Equal("Trombino Scolaire - Collège Test", Principale().Text)
-        Assert.True(CType(C("mnu_eleve"), MenuItem).Enabled)
-        Assert.True(CType(C("mnu_photos"), MenuItem).Enabled)
-        Dim noms = Function(liste As String) CType(CType(C(liste), ComboBox).DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()).ToArray()
-        Assert.Equal({"[Sans classe]", "6A", "6B"}, noms("lst_classes"))
-        Assert.Equal({"Externe", "Interne"}, noms("lst_regimes"))
-        Assert.Contains("Allemand", noms("lst_langues_vivantes1"))
-        Assert.Equal("Durand Manon", CType(C("lst_eleves"), ComboBox).Text)
-        Assert.Equal("Durand", CType(C("txt_nom"), TextBox).Text)
+        Assert.Equal("Trombino Scolaire - Collège Test", F().Text)
+        Assert.True(F.mnu_eleve.Enabled)
+        Assert.True(F.mnu_photos.Enabled)
+        Dim noms = Function(liste As ComboBox) CType(liste.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()).ToArray()
+        Assert.Equal({"[Sans classe]", "6A", "6B"}, noms(F.lst_classes))
+        Assert.Equal({"Externe", "Interne"}, noms(F.lst_regimes))
+        Assert.Contains("Allemand", noms(F.lst_langues_vivantes1))
+        Assert.Equal("Durand Manon", F.lst_eleves.Text)
+        Assert.Equal("Durand", F.txt_nom.Text)
     End Sub
 
     <Fact>
@@ -181,7 +182,7 @@ Public Class ElevesTests
             Cl_Fonctions.ExecuterSQL(base_eleve, sql)
         Next
         Assert.Single(Ouvrir(chemin))
-        Assert.Equal("Durand", CType(C("txt_nom"), TextBox).Text)
+        Assert.Equal("Durand", F.txt_nom.Text)
         Assert.Equal(DBNull.Value, Valeur("SELECT numero_photo FROM eleves WHERE numero = '1001'"))
         Assert.Equal(DBNull.Value, Valeur("SELECT particule FROM eleves WHERE numero = '1001'"))
         Assert.Equal(False, Valeur("SELECT est_frere_soeur FROM eleves WHERE numero = '1001'"))
@@ -190,16 +191,16 @@ Public Class ElevesTests
 
     <Fact>
     Public Sub J17_Les_images_de_cote_changent_de_panneau()
-        Principale()
-        Dim visibles = Function() String.Join(" ", {"pnl_eleves", "pnl_eleves_detail", "pnl_photo_classe", "pnl_listes", "pnl_configuration"}.Where(Function(p) CType(C(p), Panel).Visible))
+        F()
+        Dim visibles = Function() String.Join(" ", {F.pnl_eleves, F.pnl_eleves_detail, F.pnl_photo_classe, F.pnl_listes, F.pnl_configuration}.Where(Function(p) p.Visible).Select(Function(p) p.Name))
         Dim vues = Programme.Repondre(Sub()
-                                          Cliquer(C("img_photos"))
+                                          Cliquer(F.img_photos)
                                           Assert.Equal("pnl_eleves pnl_photo_classe", visibles())
-                                          Cliquer(C("img_listes"))
+                                          Cliquer(F.img_listes)
                                           Assert.Equal("pnl_listes", visibles())
-                                          Cliquer(C("img_configuration"))
+                                          Cliquer(F.img_configuration)
                                           Assert.Equal("pnl_configuration", visibles())
-                                          Cliquer(C("img_eleves"))
+                                          Cliquer(F.img_eleves)
                                           Assert.Equal("pnl_eleves pnl_eleves_detail", visibles())
                                       End Sub)
         Assert.Empty(vues)
@@ -208,25 +209,25 @@ Public Class ElevesTests
     <Fact>
     Public Sub J18_Parcourir_une_classe_montre_l_eleve_ses_photos_et_regle_les_boutons()
         Ouvrir6A("j18")
-        Dim nom = Function() CType(C("txt_nom"), TextBox).Text
-        Dim actif = Function(bouton As String) CType(C(bouton), Control).Enabled
-        Dim photo = Function() CType(C("img_photo_eleve"), PictureBox).Image IsNot Nothing
+        Dim nom = Function() F.txt_nom.Text
+        Dim actif = Function(bouton As Control) bouton.Enabled
+        Dim photo = Function() F.img_photo_eleve.Image IsNot Nothing
         Dim vues = Programme.Repondre(Sub()
-                                          Assert.Equal("Bernard Emma", CType(C("lst_eleves"), ComboBox).Text)
+                                          Assert.Equal("Bernard Emma", F.lst_eleves.Text)
                                           Assert.Equal("Bernard", nom())
                                           Assert.True(photo())
-                                          Assert.NotNull(CType(C("img_photo_classe"), PictureBox).Image)
-                                          Assert.False(actif("btn_eleve_precedent") Or actif("btn_eleve_premier"))
-                                          Cliquer(C("btn_eleve_suivant"))
+                                          Assert.NotNull(F.img_photo_classe.Image)
+                                          Assert.False(actif(F.btn_eleve_precedent) Or actif(F.btn_eleve_premier))
+                                          Cliquer(F.btn_eleve_suivant)
                                           Assert.Equal("Dubois", nom())
                                           Assert.True(photo())
-                                          Assert.True(actif("btn_eleve_precedent") And actif("btn_eleve_premier"))
-                                          Cliquer(C("btn_eleve_dernier"))
+                                          Assert.True(actif(F.btn_eleve_precedent) And actif(F.btn_eleve_premier))
+                                          Cliquer(F.btn_eleve_dernier)
                                           Assert.Equal("Martin", nom())
-                                          Assert.False(actif("btn_eleve_suivant") Or actif("btn_eleve_dernier"))
-                                          Cliquer(C("btn_eleve_precedent"))
+                                          Assert.False(actif(F.btn_eleve_suivant) Or actif(F.btn_eleve_dernier))
+                                          Cliquer(F.btn_eleve_precedent)
                                           Assert.Equal("Dubois", nom())
-                                          Cliquer(C("btn_eleve_premier"))
+                                          Cliquer(F.btn_eleve_premier)
                                           Assert.Equal("Bernard", nom())
                                       End Sub)
         Assert.Empty(vues)
@@ -236,7 +237,7 @@ Public Class ElevesTests
     Public Sub J7_Ajouter_propose_un_numero_refuse_nom_vide_et_numero_pris_puis_selectionne_l_eleve()
         Ouvrir6A("j7")
         Dim numero As String = Nothing
-        Dim vues = Dialogue(Of Form_ajouter)("mnu_eleve_ajouter",
+        Dim vues = Dialogue(Of Form_ajouter)(F.mnu_eleve_ajouter,
                                              Sub(fen)
                                                  Cliquer(Trouver(fen, "btn_generer_numero"))
                                                  numero = Trouver(fen, "txt_numero").Text
@@ -253,37 +254,37 @@ Public Class ElevesTests
         Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("numeroDejaExistant")))
         Assert.Equal("6A", Valeur("SELECT classe FROM eleves WHERE numero = '1006' AND nom = 'Nouveau'"))
         Assert.Equal(1, Valeur("SELECT COUNT(*) FROM eleves WHERE numero = '1001'"))
-        Assert.Equal("6A", CType(C("lst_classes"), ComboBox).Text)
-        Assert.Equal("Nouveau Jules", CType(C("lst_eleves"), ComboBox).Text)
-        Assert.Equal("Nouveau", CType(C("txt_nom"), TextBox).Text)
+        Assert.Equal("6A", F.lst_classes.Text)
+        Assert.Equal("Nouveau Jules", F.lst_eleves.Text)
+        Assert.Equal("Nouveau", F.txt_nom.Text)
     End Sub
 
     <Fact>
     Public Sub J8_Enregistrer_ecrit_chaque_champ_et_refuse_une_date_de_naissance_invalide()
         Ouvrir6A("j8")
-        Dim enregistrer = CType(C("mnu_eleve_enregistrer"), MenuItem)
+        Dim enregistrer = F.mnu_eleve_enregistrer
         Assert.False(enregistrer.Enabled)
-        CType(C("opt_garcon"), RadioButton).Checked = True
+        F.opt_garcon.Checked = True
         Assert.True(enregistrer.Enabled)
-        CType(C("txt_date_naissance"), TextBox).Text = "pas une date"
+        F.txt_date_naissance.Text = "pas une date"
         Dim refus = Programme.Repondre(Sub() enregistrer.PerformClick())
         Assert.Single(refus)
         Assert.Contains(langue.get_texte("dateNaissanceFormat"), refus(0))
         Assert.Equal("05/07/2013", Valeur("SELECT date_naissance FROM eleves WHERE numero = '1002'"))
-        CType(C("txt_date_naissance"), TextBox).Text = "06/07/2013"
-        CType(C("txt_lieu_naissance"), TextBox).Text = "Paris"
-        CType(C("txt_ville"), TextBox).Text = "Lyon"
+        F.txt_date_naissance.Text = "06/07/2013"
+        F.txt_lieu_naissance.Text = "Paris"
+        F.txt_ville.Text = "Lyon"
         Assert.Empty(Programme.Repondre(Sub() enregistrer.PerformClick()))
         Assert.Equal(True, Valeur("SELECT sexe_garcon FROM eleves WHERE numero = '1002'"))
         Assert.Equal("06/07/2013 Paris Lyon Allemand Interne 6A", Valeur("SELECT date_naissance & ' ' & lieu_naissance & ' ' & ville_responsable_legal & ' ' & langue1 & ' ' & regime & ' ' & classe FROM eleves WHERE numero = '1002'"))
         Assert.False(enregistrer.Enabled)
-        Assert.Equal("Bernard Emma", CType(C("lst_eleves"), ComboBox).Text)
+        Assert.Equal("Bernard Emma", F.lst_eleves.Text)
     End Sub
 
     <Fact>
     Public Sub J9_Modifier_la_classe_deplace_l_eleve_et_refuse_une_classe_vide()
         Ouvrir6A("j9")
-        Dim vues = Dialogue(Of TrombinoScolaire.Form_modifier_classe)("mnu_eleve_modifier_classe",
+        Dim vues = Dialogue(Of TrombinoScolaire.Form_modifier_classe)(F.mnu_eleve_modifier_classe,
                                                                       Sub(fen)
                                                                           Trouver(fen, "lst_classes").Text = ""
                                                                           Cliquer(Trouver(fen, "btn_modifier"))
@@ -292,8 +293,8 @@ Public Class ElevesTests
                                                                       End Sub)
         Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("saisirClasse")))
         Assert.Equal("6B", Valeur("SELECT classe FROM eleves WHERE numero = '1002'"))
-        Assert.Equal("6B", CType(C("lst_classes"), ComboBox).Text)
-        Assert.Equal("Bernard Emma", CType(C("lst_eleves"), ComboBox).Text)
+        Assert.Equal("6B", F.lst_classes.Text)
+        Assert.Equal("Bernard Emma", F.lst_eleves.Text)
     End Sub
 
     <Fact>
@@ -301,20 +302,20 @@ Public Class ElevesTests
         Ouvrir6A("j10")
         Dim photos As String = Path.Combine(Cl_InfosApplication.repertoire_en_cours, "photos")
         Photo(Path.Combine(photos, "1002-1_reduit.jpg"))
-        Dim vues = Programme.Repondre(Sub() CType(C("mnu_eleve_supprimer"), MenuItem).PerformClick(),
+        Dim vues = Programme.Repondre(Sub() F.mnu_eleve_supprimer.PerformClick(),
                                       Sub(fen) fen.DialogResult = DialogResult.Yes)
         Assert.Single(vues)
         Assert.Contains("Bernard Emma (1002)", vues(0))
         Assert.Equal(0, Valeur("SELECT COUNT(*) FROM eleves WHERE numero = '1002'"))
         Assert.Empty(Directory.GetFiles(photos, "1002-*"))
-        Assert.Equal("Dubois Hugo", CType(C("lst_eleves"), ComboBox).Text)
+        Assert.Equal("Dubois Hugo", F.lst_eleves.Text)
     End Sub
 
     <Fact>
     Public Sub J11_Rechercher_avec_etoile_trie_et_ouvre_l_eleve_choisi()
         Ouvrir(College("j11"))
         Dim trouves As New List(Of String)
-        Dim vues = Dialogue(Of Form_rechercher)("mnu_eleve_rechercher",
+        Dim vues = Dialogue(Of Form_rechercher)(F.mnu_eleve_rechercher,
                                                 Sub(fen)
                                                     Cliquer(Trouver(fen, "btn_rechercher"))
                                                     Dim liste = CType(Trouver(fen, "lst_recherche"), ListBox)
@@ -327,15 +328,15 @@ Public Class ElevesTests
                                                 End Sub)
         Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("saisirUnCritere")))
         Assert.Equal({"Bernard Emma  (1002)  -  6A", "Martin Lucas  (1001)  -  6A", "Durand Manon  (1005)  -  "}, trouves)
-        Assert.Equal("6A", CType(C("lst_classes"), ComboBox).Text)
-        Assert.Equal("Martin", CType(C("txt_nom"), TextBox).Text)
+        Assert.Equal("6A", F.lst_classes.Text)
+        Assert.Equal("Martin", F.txt_nom.Text)
     End Sub
 
     <Fact>
     Public Sub J12_Etablissement_montre_et_enregistre_la_fiche()
         Ouvrir(College("j12"))
         Dim libelle As String = Nothing
-        Dim vues = Dialogue(Of Form_etablissement)("mnu_eleve_etablissement",
+        Dim vues = Dialogue(Of Form_etablissement)(F.mnu_eleve_etablissement,
                                                    Sub(fen)
                                                        libelle = Trouver(fen, "txt_libelle").Text
                                                        Trouver(fen, "txt_ville").Text = "Villeurbanne"
