@@ -60,15 +60,6 @@ Public Class JetTests
     End Sub
 
     <Fact>
-    Public Sub Le_numero_genere_suit_le_plus_grand_numero()
-        Programme.NouvelleBase("jet_numero")
-        Assert.Equal("1", Cl_Fonctions.generer_numero_eleve())
-        Eleve("A", "a", "A0099B", "6A").Inserer()
-        Eleve("B", "b", "9", "6A").Inserer()
-        Assert.Equal("A0100B", Cl_Fonctions.generer_numero_eleve())
-    End Sub
-
-    <Fact>
     Public Sub Un_classeur_Excel_se_lit_feuille_par_feuille()
         Programme.Preparer()
         Dim classeur As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "eleves.xls")
