@@ -111,6 +111,16 @@ Public Class Form_importer
     Private Sub dtg_import_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles dtg_import.Paint
         dessiner_datagrid()
     End Sub
+    ''' <summary>
+    ''' Mono's DataGrid raises no Paint: the combos are placed when the grid shows, above the
+    ''' grid's own edit box.
+    ''' </summary>
+    Private Sub dtg_import_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtg_import.VisibleChanged
+        If dtg_import.Visible And listes_deroulantes_champs IsNot Nothing Then
+            dessiner_datagrid()
+            listes_deroulantes_champs(0).BringToFront()
+        End If
+    End Sub
     Private Sub coch_ignore_premiere_ligne_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles coch_ignore_premiere_ligne.CheckedChanged
         ignorer_premiere_ligne()
     End Sub
@@ -582,6 +592,8 @@ Public Class Form_importer
                 Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneDonneesDansFichier"), "importer_fichier_dbf", Me.Name)
                 est_fichier_contient_des_donnees = False
             Else
+                ' The test above has read the first record: the preview reads the table again.
+                reader = Cl_Fonctions.ExecuterSQLRetour(access_connexion, sql, False)
                 Me.remplir_datagrid(reader.FieldCount)
 
                 Dim i_ligne_courante As Integer = 0
@@ -947,9 +959,11 @@ Public Class Form_importer
                     initialiser_nouvelle_base_eleve()
                     If importation_ok Then
                         access_connexion_ecriture = Cl_Fonctions.ouvrir_connexion_access(nom_nouvelle_base)
+                        ' The test above has read the first record: the import reads the table
+                        ' again, and skips one record for the title line, as the preview does.
+                        reader = Cl_Fonctions.ExecuterSQLRetour(access_connexion_lecture, sql, False)
                         If coch_ignore_premiere_ligne.Checked Then
                             If reader.Read Then
-                                reader.Read()
                                 numero_ligne += 1
                             End If
                         End If
@@ -1652,11 +1666,13 @@ Public Class Form_importer
             For i_champ = 0 To nb_champs - 1
                 liste_donnees.Columns.Add(New DataColumn("champ" & i_champ.ToString, GetType(System.String)))
             Next
-            Me.dtg_import.DataSource = liste_donnees
 
             ReDim listes_deroulantes_champs(nb_champs - 1)
             ReDim champs_defaults(nb_champs - 1)
             liste_donnees.Rows.Add(liste_donnees.NewRow)
+            ' Bound once it holds the mapping row: Mono's DataGrid, bound to an empty table, has
+            ' no row for that first one.
+            Me.dtg_import.DataSource = liste_donnees
             For i_champ = 0 To nb_champs - 1
                 ' Every column starts mapped to the empty key, so nothing is imported until the
                 ' user picks fields.
@@ -1680,11 +1696,12 @@ Public Class Form_importer
                 listes_deroulantes_champs(i_champ).Left = 0
                 listes_deroulantes_champs(i_champ).Width = dtg_import.GetCellBounds(LIGNE_NOMS_CHAMPS, 0).Width
                 listes_deroulantes_champs(i_champ).Height = dtg_import.GetCellBounds(LIGNE_NOMS_CHAMPS, 0).Height
+                ' Added before it is bound: under Mono a combo bound with no parent yet stays empty.
+                Me.dtg_import.Controls.Add(listes_deroulantes_champs(i_champ))
                 listes_deroulantes_champs(i_champ).DataSource = champs_defaults(i_champ)
                 listes_deroulantes_champs(i_champ).ValueMember = "Id"
                 listes_deroulantes_champs(i_champ).DisplayMember = "Nom"
                 AddHandler listes_deroulantes_champs(i_champ).SelectedIndexChanged, AddressOf changer_texte_liste_deroulante
-                Me.dtg_import.Controls.Add(listes_deroulantes_champs(i_champ))
             Next
 
         Catch ex As Exception
