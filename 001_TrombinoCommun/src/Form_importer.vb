@@ -1118,13 +1118,14 @@ Public Class Form_importer
                                             nom_champ = lst_champs(i_champ)
                                             If nom_champ <> "" And nom_champ <> "numero" Then
                                                 sql = sql & nom_champ & " = " & valeur_transformee(nom_champ, tableau_champs(i_champ)) & ", "
-                                                If nom_champ = "numero" Then
-                                                    numero = valeur_transformee(nom_champ, tableau_champs(i_champ))
-                                                ElseIf nom_champ = "nom" Then
-                                                    nom = valeur_transformee(nom_champ, tableau_champs(i_champ))
-                                                ElseIf nom_champ = "prenom" Then
-                                                    prenom = valeur_transformee(nom_champ, tableau_champs(i_champ))
-                                                End If
+                                            End If
+                                            ' numero is the key matched, kept out of SET.
+                                            If nom_champ = "numero" Then
+                                                numero = valeur_transformee(nom_champ, tableau_champs(i_champ))
+                                            ElseIf nom_champ = "nom" Then
+                                                nom = valeur_transformee(nom_champ, tableau_champs(i_champ))
+                                            ElseIf nom_champ = "prenom" Then
+                                                prenom = valeur_transformee(nom_champ, tableau_champs(i_champ))
                                             End If
                                         Next
                                         sql = sql.Substring(0, sql.Length - 2)
@@ -1496,7 +1497,8 @@ Public Class Form_importer
                             champ_source = lst_champs(numero_ligne)
                             nom_champ = lst_champs(numero_ligne)
                             donnee_transformee = valeur_transformee(champ_source, valeurs(numero_ligne))
-                            sql_beg += nom_champ & " = " & donnee_transformee & ", "
+                            ' As for an insert, a column not used stays out of the statement.
+                            If champ_source <> Nothing Then sql_beg += nom_champ & " = " & donnee_transformee & ", "
                             If nom_champ = "numero" Then
                                 numero = donnee_transformee
                             End If

@@ -283,6 +283,7 @@ Partial Public Class Form_principale
         mnu_fichier_importer.Text = Cl_Commun.langue.get_texte("menuFichierImporter")
         mnu_fichier_update.Text = Cl_Commun.langue.get_texte("menuFichierMAJBDDEleves")
         mnu_fichier_importer_trombino_photo.Text = Cl_Commun.langue.get_texte("menuFichierImporterDepuisTrombino")
+        mnu_fichier_nouvelle_base.Text = Cl_Commun.langue.get_texte("menuFichierNouvelleBase")
         mnu_fichier_quitter.Text = Cl_Commun.langue.get_texte("menuFichierQuitter")
         mnu_eleve.Text = Cl_Commun.langue.get_texte("menuEleve")
         mnu_eleve_ajouter.Text = Cl_Commun.langue.get_texte("menuEleveAjouter")

@@ -3,6 +3,7 @@ Partial Class Form_principale
 
     Friend WithEvents opt_liste_individuelle_informations As System.Windows.Forms.RadioButton
     Friend WithEvents mnu_fichier_importer_trombino_photo As System.Windows.Forms.MenuItem
+    Friend WithEvents mnu_fichier_nouvelle_base As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
     Friend WithEvents dlg_parcourir_importation As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents mnu_fichier_update As System.Windows.Forms.MenuItem

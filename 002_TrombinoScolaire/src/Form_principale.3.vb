@@ -51,6 +51,13 @@ Partial Public Class Form_principale
     End Sub
 
     ''' <summary>
+    ''' lorsqu'on clique sur le menu "Fichier" > "Nouvelle base vide"
+    ''' </summary>
+    Private Sub mnu_fichier_nouvelle_base_Click(sender As Object, e As EventArgs) Handles mnu_fichier_nouvelle_base.Click
+        creer_base_vide()
+    End Sub
+
+    ''' <summary>
     ''' lorsqu'on clique sur le menu "Fichier" > "Quitter"
     ''' </summary>
     Private Sub mnu_fichier_quitter_Click(sender As Object, e As EventArgs) Handles mnu_fichier_quitter.Click
@@ -667,6 +674,20 @@ Partial Public Class Form_principale
             End If
         Catch ex As Exception
             TrombinoCommun.Cl_Fonctions.affiche_erreur(TrombinoCommun.Cl_Commun.langue.get_texte("erreurOuvertureImportationBDDEleve"), ex.Message, "importer_fichier", Me.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' créer une base vide : l'assistant d'importation sans fichier, puis la nouvelle base est
+    ''' ouverte comme après une importation
+    ''' </summary>
+    Private Sub creer_base_vide()
+        Try
+            fermer_connexion_base_eleves()
+            Dim import As New TrombinoCommun.Form_importer("", False, "")
+            If import.est_importation_ok() Then ouvrir_base_eleve(import.get_nom_nouvelle_base(), True)
+        Catch ex As Exception
+            TrombinoCommun.Cl_Fonctions.affiche_erreur(TrombinoCommun.Cl_Commun.langue.get_texte("erreurGenerationBaseVide"), ex.Message, "creer_base_vide", Me.Name, True)
         End Try
     End Sub
 

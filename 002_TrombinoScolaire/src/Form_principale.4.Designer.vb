@@ -15,6 +15,7 @@ Partial Class Form_principale
         Me.mnu_fichier_update = New System.Windows.Forms.MenuItem
         Me.MenuItem2 = New System.Windows.Forms.MenuItem
         Me.mnu_fichier_importer_trombino_photo = New System.Windows.Forms.MenuItem
+        Me.mnu_fichier_nouvelle_base = New System.Windows.Forms.MenuItem
         Me.mnu_fichier_barre = New System.Windows.Forms.MenuItem
         Me.mnu_fichier_quitter = New System.Windows.Forms.MenuItem
         Me.mnu_eleve = New System.Windows.Forms.MenuItem
@@ -233,7 +234,7 @@ Partial Class Form_principale
         'mnu_fichier
         '
         Me.mnu_fichier.Index = 0
-        Me.mnu_fichier.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnu_fichier_ouvrir, Me.mnu_fichier_importer, Me.mnu_fichier_update, Me.MenuItem2, Me.mnu_fichier_importer_trombino_photo, Me.mnu_fichier_barre, Me.mnu_fichier_quitter})
+        Me.mnu_fichier.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnu_fichier_ouvrir, Me.mnu_fichier_importer, Me.mnu_fichier_update, Me.MenuItem2, Me.mnu_fichier_importer_trombino_photo, Me.mnu_fichier_nouvelle_base, Me.mnu_fichier_barre, Me.mnu_fichier_quitter})
         Me.mnu_fichier.Text = ""
         '
         'mnu_fichier_ouvrir
@@ -263,14 +264,19 @@ Partial Class Form_principale
         Me.mnu_fichier_importer_trombino_photo.Index = 4
         Me.mnu_fichier_importer_trombino_photo.Text = ""
         '
+        'mnu_fichier_nouvelle_base
+        '
+        Me.mnu_fichier_nouvelle_base.Index = 5
+        Me.mnu_fichier_nouvelle_base.Text = ""
+        '
         'mnu_fichier_barre
         '
-        Me.mnu_fichier_barre.Index = 5
+        Me.mnu_fichier_barre.Index = 6
         Me.mnu_fichier_barre.Text = "-"
         '
         'mnu_fichier_quitter
         '
-        Me.mnu_fichier_quitter.Index = 6
+        Me.mnu_fichier_quitter.Index = 7
         Me.mnu_fichier_quitter.Text = ""
         '
         'mnu_eleve
