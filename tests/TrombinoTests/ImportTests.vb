@@ -1,5 +1,9 @@
 Imports System.Reflection
 
+' Programme.Repondre answers every modal window of the process and Programme.Preparer copies
+' files: test classes running at the same time would answer each other's windows.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Jobs J3, J4, J5 and J27: the import wizard (Form_importer) driven as the user drives it, and
 ''' the main window's Fichier menu items that start it.
@@ -13,34 +17,45 @@ Public Class ImportTests
     ''' Answers the wizard the way the user does: the establishment name on screen 1, one field
     ''' per column (Nothing = not used) on screen 2, the given boxes on the success screen, then
     ''' Terminer. A second visit of screen 2 means a check refused the mapping: Annuler. Any other
-    ''' window (a message) is closed.
+    ''' window (a message) is closed. Each step runs after the timer's tick, so that the messages
+    ''' it opens are answered too.
     ''' </summary>
     Private Shared Function Reponses(ByVal champs As String(), Optional ByVal ignorer As Boolean = True, Optional ByVal tous_onglets As Boolean = False, Optional ByVal coches As String() = Nothing) As Action(Of Form)
         Dim visites As Integer = 0
+        Dim occupe As Boolean = False
+        Dim etape = Sub(fenetre As Form)
+                        If Controle(fenetre, "pnl_ecran1").Visible Then
+                            Controle(fenetre, "txt_nom_etablissement").Text = "Collège Jules Ferry"
+                            Controle(fenetre, "txt_ville").Text = "Lyon"
+                            Cliquer(fenetre, "btn_suivant1")
+                        ElseIf Controle(fenetre, "pnl_ecran2").Visible Then
+                            visites += 1
+                            If visites > 1 Then Cliquer(fenetre, "btn_annuler2") : Return
+                            CType(Controle(fenetre, "coch_ignore_premiere_ligne"), CheckBox).Checked = ignorer
+                            CType(Controle(fenetre, "coch_import_tous_onglets"), CheckBox).Checked = tous_onglets
+                            Dim listes = fenetre.Controls.Find("liste_deroulante_champ", True)
+                            For i As Integer = 0 To Math.Min(champs.Length, listes.Length) - 1
+                                If champs(i) IsNot Nothing Then CType(listes(i), ComboBox).SelectedValue = champs(i)
+                            Next
+                            Cliquer(fenetre, "btn_suivant2")
+                        ElseIf Controle(fenetre, "pnl_ecran3_ok").Visible Then
+                            For Each coche As String In If(coches, {})
+                                CType(Controle(fenetre, coche), CheckBox).Checked = True
+                            Next
+                            Cliquer(fenetre, "btn_terminer3_ok")
+                        ElseIf Controle(fenetre, "pnl_ecran3_erreur").Visible Then
+                            Cliquer(fenetre, "btn_terminer3_erreur")
+                        End If
+                    End Sub
         Return Sub(fenetre)
                    If Not TypeOf fenetre Is Form_importer Then
                        fenetre.Close()
-                   ElseIf Controle(fenetre, "pnl_ecran1").Visible Then
-                       Controle(fenetre, "txt_nom_etablissement").Text = "Collège Jules Ferry"
-                       Controle(fenetre, "txt_ville").Text = "Lyon"
-                       Cliquer(fenetre, "btn_suivant1")
-                   ElseIf Controle(fenetre, "pnl_ecran2").Visible Then
-                       visites += 1
-                       If visites > 1 Then Cliquer(fenetre, "btn_annuler2") : Return
-                       CType(Controle(fenetre, "coch_ignore_premiere_ligne"), CheckBox).Checked = ignorer
-                       CType(Controle(fenetre, "coch_import_tous_onglets"), CheckBox).Checked = tous_onglets
-                       Dim listes = fenetre.Controls.Find("liste_deroulante_champ", True)
-                       For i As Integer = 0 To Math.Min(champs.Length, listes.Length) - 1
-                           If champs(i) IsNot Nothing Then CType(listes(i), ComboBox).SelectedValue = champs(i)
-                       Next
-                       Cliquer(fenetre, "btn_suivant2")
-                   ElseIf Controle(fenetre, "pnl_ecran3_ok").Visible Then
-                       For Each coche As String In If(coches, {})
-                           CType(Controle(fenetre, coche), CheckBox).Checked = True
-                       Next
-                       Cliquer(fenetre, "btn_terminer3_ok")
-                   ElseIf Controle(fenetre, "pnl_ecran3_erreur").Visible Then
-                       Cliquer(fenetre, "btn_terminer3_erreur")
+                   ElseIf Not occupe Then
+                       occupe = True
+                       fenetre.BeginInvoke(Sub()
+                                               etape(fenetre)
+                                               occupe = False
+                                           End Sub)
                    End If
                End Sub
     End Function
@@ -58,12 +73,18 @@ Public Class ImportTests
     Private Shared Function Importer(ByVal fichier As String, ByVal reponse As Action(Of Form), Optional ByRef vues As List(Of String) = Nothing) As Form_importer
         Programme.Preparer()
         Dim chemin As String = If(fichier = "", "", Path.Combine(donnees, fichier))
-        Dim dossier As String = Path.Combine(Programme.dossier_tests, "Collège Jules Ferry")
-        If Directory.Exists(dossier) Then Directory.Delete(dossier, True)
+        Nettoyer()
         Dim assistant_ferme As Form_importer = Nothing
         vues = Programme.Repondre(Sub() assistant_ferme = New Form_importer(chemin), reponse)
         Return assistant_ferme
     End Function
+
+    ''' <summary>Removes the bases an earlier test made for the establishment.</summary>
+    Private Shared Sub Nettoyer()
+        For Each dossier As String In Directory.GetDirectories(Programme.dossier_tests, "Collège Jules Ferry*")
+            Directory.Delete(dossier, True)
+        Next
+    End Sub
 
     ''' <summary>The rows of a query on a base, each as its values joined by "|".</summary>
     Private Shared Function Lignes(ByVal base As String, ByVal sql As String) As List(Of String)
@@ -124,6 +145,200 @@ Public Class ImportTests
     <Fact>
     Public Sub Un_fichier_ods_donne_une_nouvelle_base()
         Assert.Equal(quatre, Lignes(Importer("eleves.ods", Reponses(colonnes)).get_nom_nouvelle_base(), eleves))
+    End Sub
+
+    <Fact>
+    Public Sub Les_controles_de_l_assistant_gardent_leurs_messages()
+        Dim langue = TrombinoCommun.Cl_Commun.langue
+        Dim vues As List(Of String) = Nothing
+        ' Nom not mapped, then a column mapped twice: each refused with its message.
+        Assert.False(Importer("eleves.csv", Reponses({"numero", Nothing, "prenom", "classe"}), vues).est_importation_ok())
+        Assert.Contains(vues, Function(v) v.Contains(Cl_Commun.langue.get_texte("selectionnerColonneNom")))
+        Assert.False(Importer("eleves.csv", Reponses({"numero", "nom", "nom", "classe"}), vues).est_importation_ok())
+        Assert.Contains(vues, Function(v) v.Contains(Cl_Commun.langue.get_texte("selectionneChamp2FoisDebut")))
+        ' A text file without the separator of the settings: its message, and no wizard.
+        Dim separateur As String = Cl_Commun.separateur_csv
+        Cl_Commun.separateur_csv = vbTab
+        Try
+            Assert.False(Importer("eleves.csv", Reponses(colonnes), vues).est_importation_ok())
+        Finally
+            Cl_Commun.separateur_csv = separateur
+        End Try
+        Assert.Equal(1, vues.Count)
+        Assert.Contains(Cl_Commun.langue.get_texte("aFormatIncorrect"), vues(0))
+        ' Cancel on screen 1: nothing imported, no base made.
+        Assert.False(Importer("eleves.csv", Sub(f) Cliquer(f, "btn_annuler1")).est_importation_ok())
+        Assert.False(Directory.Exists(Path.Combine(Programme.dossier_tests, "Collège Jules Ferry")))
+    End Sub
+
+    <Fact>
+    Public Sub Les_valeurs_sont_transformees_pour_le_sexe_le_redoublement_et_les_dates()
+        Dim assistant = Importer("", Sub(f) f.Close())
+        Dim valeur = Function(champ As String, texte As String) CStr(GetType(Form_importer).GetMethod("valeur_transformee", prive).Invoke(assistant, {champ, texte}))
+        For Each fille As String In {"F", "fille", "Féminin", "0", "non", "N"}
+            Assert.Equal("0", valeur("sexe_garcon", fille))
+        Next
+        For Each garcon As String In {"M", "garçon", ""}
+            Assert.Equal("-1", valeur("sexe_garcon", garcon))
+        Next
+        For Each redoublant As String In {"R", "redoublante", "x", "Oui", "O", "1", "-1"}
+            Assert.Equal("-1", valeur("redouble", redoublant))
+        Next
+        For Each autre As String In {"", "non", "0"}
+            Assert.Equal("0", valeur("redouble", autre))
+        Next
+        For Each jour As String In {"15/03/2013", "15/03/2013 00:00:00", "15032013", "20130315"}
+            Assert.Equal("'15/03/2013'", valeur("date_naissance", jour))
+        Next
+        Assert.Equal("'12'", valeur("numero", " 12 "))
+        Assert.Equal("'l''école Saint Jean'", valeur("etablissement_origine", "l'école" & vbTab & "Saint Jean"))
+    End Sub
+
+    ''' <summary>The main window as the program starts it, working in the tests' folder.</summary>
+    Private Shared Function Fenetre() As TrombinoScolaire.Form_principale
+        Programme.Preparer()
+        Dim principale As TrombinoScolaire.Form_principale = Nothing
+        Programme.Repondre(Sub()
+                               principale = New TrombinoScolaire.Form_principale()
+                               principale.Show()
+                           End Sub)
+        Cl_Commun.repertoire_travail = Programme.dossier_tests & "/"
+        Nettoyer()
+        Return principale
+    End Function
+
+    ''' <summary>Clicks a menu item of the main window, then lets it load the base it opens.</summary>
+    Private Shared Sub Menu(ByVal principale As TrombinoScolaire.Form_principale, ByVal nom As String, Optional ByVal attente As Integer = 10)
+        CType(principale.GetType().GetProperty(nom, prive).GetValue(principale), MenuItem).PerformClick()
+        Dim fin As Date = Now.AddSeconds(attente)
+        While Classes(principale).Count = 0 AndAlso Now < fin
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    Private Shared Function Classes(ByVal principale As TrombinoScolaire.Form_principale) As List(Of String)
+        Dim liste = principale.get_objet_lst_classes()
+        Return liste.Items.Cast(Of Object).Select(Function(i) liste.GetItemText(i)).ToList()
+    End Function
+
+    ''' <summary>Answers a file or folder dialog with chemin and Open (OK); other windows go to suite.</summary>
+    Private Shared Function Choisir(ByVal chemin As String, ByVal suite As Action(Of Form)) As Action(Of Form)
+        Return Sub(fenetre)
+                   If fenetre.GetType().Name <> "DialogForm" Then suite(fenetre) : Return
+                   Dim nom = fenetre.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   If nom IsNot Nothing Then nom.Text = chemin
+                   fenetre.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" Or b.Text = "OK").PerformClick()
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub Menu_Importer_ouvre_la_nouvelle_base_dans_la_fenetre()
+        Dim principale = Fenetre()
+        Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer"), Choisir(Path.Combine(donnees, "eleves.csv"), Reponses(colonnes)))
+        Assert.Equal({"6A", "6B"}, Classes(principale))
+        Assert.EndsWith("Collège Jules Ferry.mdb", Cl_Fonctions.get_chemin_base_eleve_en_cours())
+        principale.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Menu_Nouvelle_base_vide_cree_et_ouvre_une_base()
+        Dim principale = Fenetre()
+        Programme.Repondre(Sub() Menu(principale, "mnu_fichier_nouvelle_base"), Reponses({}, coches:={"coch_creer_classe_enseignants"}))
+        Dim base As String = Cl_Fonctions.get_chemin_base_eleve_en_cours()
+        Assert.EndsWith("Collège Jules Ferry.mdb", base)
+        Assert.Equal({"Enseignants"}, Classes(principale))
+        Assert.Equal({"1|Enseignant|01|Enseignants"}, Lignes(base, eleves))
+        Assert.Single(Lignes(base, "SELECT libelle FROM infos_etablissement"))
+        principale.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Menu_Mettre_a_jour_change_la_base_ouverte_par_numero()
+        Dim principale = Fenetre()
+        Dim base As String = Programme.NouvelleBase("Mise à jour")
+        Cl_Fonctions.ExecuterSQL(Cl_Commun.base_eleve, "INSERT INTO eleves (numero, nom, prenom, classe) VALUES ('1001', 'MARTIN', 'Elodie', '6A'), ('1002', 'Dupont', 'Lucas', '6A')")
+        Programme.Repondre(Sub() Menu(principale, "mnu_fichier_update"), Choisir(Path.Combine(donnees, "eleves.csv"), Reponses(colonnes)))
+        Assert.Equal({"1001|Martin|Élodie|6A|15/03/2013", "1002|Dupont|Lucas|6A|07/02/2013"}, Lignes(base, "SELECT numero, nom, prenom, classe, date_naissance FROM eleves ORDER BY num_auto"))
+        Assert.Equal({"6A"}, Classes(principale))
+        principale.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Une_mise_a_jour_ods_laisse_de_cote_les_colonnes_non_utilisees()
+        Dim base As String = Programme.NouvelleBase("Mise à jour ods")
+        Cl_Fonctions.ExecuterSQL(Cl_Commun.base_eleve, "INSERT INTO eleves (numero, nom, prenom, classe) VALUES ('1001', 'Martin', 'Élodie', '5A')")
+        Programme.Repondre(Sub() Call New Form_importer(Path.Combine(donnees, "eleves.ods"), True, base).est_importation_ok(), Reponses({"numero", "nom", "prenom", "classe"}))
+        Assert.Equal({"1001|Martin|Élodie|6A"}, Lignes(base, eleves))
+    End Sub
+
+    ''' <summary>A Trombino Photo export: one base of the establishment and its photos X.jpg, X_reduit.jpg.</summary>
+    Private Shared Function Export(ByVal principale As TrombinoScolaire.Form_principale, ByVal ParamArray bases As String()) As String
+        Dim dossier As String = Path.Combine(Programme.dossier_tests, "export")
+        If Directory.Exists(dossier) Then Directory.Delete(dossier, True)
+        Directory.CreateDirectory(Path.Combine(dossier, "photos"))
+        For Each nom As String In bases
+            File.Copy(Path.Combine(Application.StartupPath, "modele.mdb"), Path.Combine(dossier, nom))
+            Dim connexion = Cl_Fonctions.ouvrir_connexion_access(Path.Combine(dossier, nom))
+            Cl_Fonctions.ExecuterSQL(connexion, "INSERT INTO infos_etablissement (libelle) VALUES ('Lycée Photo')")
+            Cl_Fonctions.ExecuterSQL(connexion, "INSERT INTO eleves (numero, nom, prenom, classe) VALUES ('2001', 'Petit', 'Léa', '2nde1')")
+            connexion.Close()
+        Next
+        For Each photo As String In {"2001.jpg", "2001_reduit.jpg"}
+            File.Copy(Path.Combine(donnees, "photo.jpg"), Path.Combine(dossier, "photos", photo))
+        Next
+        CType(principale.GetType().GetProperty("dlg_parcourir_importation", prive).GetValue(principale), FolderBrowserDialog).SelectedPath = dossier
+        Return dossier
+    End Function
+
+    Private Shared ReadOnly destination As String = Path.Combine(Programme.dossier_tests, "Lycée Photo")
+
+    <Fact>
+    Public Sub Menu_Importer_depuis_Trombino_Photo_copie_renomme_et_ouvre()
+        Dim principale = Fenetre()
+        If Directory.Exists(destination) Then Directory.Delete(destination, True)
+        Export(principale, "Lycee.mdb")
+        Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer_trombino_photo"), Choisir("", Nothing))
+        Assert.Equal({"Lycee.mdb"}, Directory.GetFiles(destination).Select(Function(f) Path.GetFileName(f)))
+        Assert.Equal({"2001-1_normal.jpg", "2001-1_reduit.jpg"}, Directory.GetFiles(Path.Combine(destination, "photos")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+        Assert.Equal({"2nde1"}, Classes(principale))
+        principale.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Trombino_Photo_vers_un_dossier_existant_rajoute_vide_ou_renomme()
+        Dim principale = Fenetre()
+        Dim ancien As String = destination & " ancien"
+        If Directory.Exists(ancien) Then Directory.Delete(ancien, True)
+        Dim photos As String = Path.Combine(destination, "photos")
+        Dim choix = Function(bouton As String) Choisir("", Sub(f)
+                                                             If TypeOf f Is Form_MsgBox Then CType(Controle(f, bouton), Button).PerformClick()
+                                                             If f.Controls.OfType(Of TextBox).Any() Then f.Controls.OfType(Of TextBox).First().Text = ancien : f.AcceptButton.PerformClick()
+                                                         End Sub)
+        For Each bouton As String In {"btn1", "btn2", "btn3"}
+            Directory.CreateDirectory(photos)
+            File.WriteAllText(Path.Combine(photos, "autre.jpg"), "")
+            Export(principale, "Lycee.mdb")
+            Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer_trombino_photo"), choix(bouton))
+            Assert.True(File.Exists(Path.Combine(photos, "2001-1_normal.jpg")))
+            ' Rajouter keeps what was there; Vider and Renommer start from an empty folder.
+            Assert.Equal(bouton = "btn1", File.Exists(Path.Combine(photos, "autre.jpg")))
+        Next
+        Assert.True(File.Exists(Path.Combine(ancien, "photos", "autre.jpg")))
+        principale.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Trombino_Photo_sans_base_ou_avec_deux_bases_le_dit()
+        Dim principale = Fenetre()
+        Dim langue = TrombinoCommun.Cl_Commun.langue
+        Export(principale)
+        Dim vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer_trombino_photo", 0), Choisir("", Sub(f) f.Close()))
+        Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("aucuneBddEleveTrouve")))
+        Export(principale, "a.mdb", "b.mdb")
+        vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer_trombino_photo", 0), Choisir("", Sub(f) f.Close()))
+        Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("plusieursBDDElevesTrouvees")))
+        principale.Hide()
     End Sub
 
 End Class
