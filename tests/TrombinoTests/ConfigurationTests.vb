@@ -214,7 +214,7 @@ Public Class ConfigurationTests
     <Fact>
     Public Sub Exporter_la_liste_ecrit_les_eleves_de_la_classe_en_cours()
         Dim f = Principale()
-        Dim base As String = Programme.NouvelleBase("Export")
+        Dim base As String = Programme.NouvelleBase("ListeEleves")
         Cl_Fonctions.ExecuterSQL(TrombinoCommun.Cl_Commun.base_eleve, "INSERT INTO infos_etablissement (libelle) VALUES ('College Essai');")
         Cl_Fonctions.ExecuterSQL(TrombinoCommun.Cl_Commun.base_eleve, "INSERT INTO eleves (numero, nom, prenom, classe, sexe_garcon, redouble) VALUES ('1', 'Martin', 'Lea', '6A', False, True), ('2', 'Durand', 'Paul', '6A', True, False), ('3', 'Bernard', 'Ines', '5B', False, False);")
         f.remplir_informations_titre()

@@ -1,9 +1,5 @@
 Imports System.Reflection
 
-' Programme.Repondre answers every modal window of the process and Programme.Preparer copies
-' files: test classes running at the same time would answer each other's windows.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' Jobs J3, J4, J5 and J27: the import wizard (Form_importer) driven as the user drives it, and
 ''' the main window's Fichier menu items that start it.
