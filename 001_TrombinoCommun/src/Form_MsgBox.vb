@@ -22,18 +22,19 @@ Public Class Form_MsgBox
 
     Private Sub btn1_Click(sender As Object, e As EventArgs) Handles btn1.Click
         boutonClick = bouton1
-        ' Hiding the form ends the modal ShowDialog loop.
-        Me.Hide()
+        ' Closing the form ends the modal ShowDialog loop (Mono re-enables the other windows
+        ' only when a dialog is closed, not merely hidden).
+        Me.Close()
     End Sub
 
     Private Sub btn2_Click(sender As Object, e As EventArgs) Handles btn2.Click
         boutonClick = bouton2
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub btn3_Click(sender As Object, e As EventArgs) Handles btn3.Click
         boutonClick = bouton3
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>

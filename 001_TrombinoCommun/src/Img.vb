@@ -28,7 +28,7 @@ Public Class Img
             ' A missing size is taken from the file's pixel size; the bitmap is opened only to
             ' read it and released by Using. A missing or non-existent src leaves the size as is.
             If Me.Width = 0 Or Me.Height = 0 Then
-                Using image As Bitmap = New Bitmap(Me.imageSource)
+                Using image As Bitmap = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(Me.imageSource)))
 
                     If Me.Width = 0 Then
                         Me.Width = image.Width

@@ -153,7 +153,7 @@ Partial Public Class Form_principale
                 End If
                 If IO.File.Exists(chemin_photo_eleve) Then
                     'Traitement des photos
-                    Dim photo As Bitmap = New Bitmap(chemin_photo_eleve)
+                    Dim photo As Bitmap = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(chemin_photo_eleve)))
                     code_photo = ""
                     taille_photo = ""
 

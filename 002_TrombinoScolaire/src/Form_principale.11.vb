@@ -168,7 +168,7 @@ Partial Public Class Form_principale
                     Dim chemin_photo As String
                     If est_qualite_normale Then chemin_photo = l_eleve.get_chemin_photo(Cl_Commun.TypePhoto.Normal, Cl_Commun.index_photo_en_cours) Else chemin_photo = l_eleve.get_chemin_photo(Cl_Commun.TypePhoto.Reduit, Cl_Commun.index_photo_en_cours)
                     If File.Exists(chemin_photo) Then
-                        Dim la_photo As New System.Drawing.Bitmap(chemin_photo)
+                        Dim la_photo As New System.Drawing.Bitmap(New MemoryStream(File.ReadAllBytes(chemin_photo)))
                         Dim hauteur_parametre As String = ""
                         Dim largeur_parametre As String = ""
                         Dim htp As Integer = la_photo.Height

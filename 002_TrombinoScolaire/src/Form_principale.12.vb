@@ -213,7 +213,7 @@ Partial Public Class Form_principale
 
                     If File.Exists(chemin_photo) Then
 
-                        image = New System.Drawing.Bitmap(chemin_photo)
+                        image = New System.Drawing.Bitmap(New MemoryStream(File.ReadAllBytes(chemin_photo)))
 
                         parametres_image = ""
                         parametres_image_width = ""

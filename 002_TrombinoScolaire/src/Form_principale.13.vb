@@ -136,7 +136,7 @@ Partial Public Class Form_principale
                         chemin_photo = un_eleve.get_chemin_photo(TrombinoCommun.Cl_Commun.TypePhoto.Reduit, Cl_Commun.index_photo_en_cours)
                     End If
                     If System.IO.File.Exists(chemin_photo) Then
-                        Dim bmpsource As New Bitmap(chemin_photo)
+                        Dim bmpsource As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(chemin_photo)))
                         Dim pic_attributes As String = ""
                         Dim style As String = ""
                         Dim photo_hauteur As Integer = bmpsource.Height

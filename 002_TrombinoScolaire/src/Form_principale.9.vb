@@ -119,7 +119,7 @@ ByVal est_qualite_normale As Boolean)
 
                 If File.Exists(str_path_pic) Then
 
-                    Dim image As New Bitmap(str_path_pic)
+                    Dim image As New Bitmap(New MemoryStream(File.ReadAllBytes(str_path_pic)))
 
                     Dim strhauteur As String = ""
                     Dim strlargeur As String = ""
