@@ -684,9 +684,10 @@ Imports System.Runtime.InteropServices
     'Renvoie le contenu d'une propriete donnee
     Public Function GetPropriete(ByVal nomPropriete As champ) As String
         ' Looks up a public property whose name is the enum member's text. If no property has
-        ' that name, GetProperty returns Nothing and GetValue throws.
+        ' that name, GetProperty returns Nothing and GetValue throws. aucun shares num_auto's
+        ' value and Mono names that value "aucun", so it is looked up as num_auto.
         Dim type As Type = Me.GetType()
-        Dim propriete As Reflection.PropertyInfo = type.GetProperty(nomPropriete.ToString)
+        Dim propriete As Reflection.PropertyInfo = type.GetProperty(If(nomPropriete = champ.num_auto, "num_auto", nomPropriete.ToString))
         ' CStr turns booleans into "True"/"False" and num_auto into its digits.
         Dim valeur As String = CStr(propriete.GetValue(Me, Nothing))
         Return valeur

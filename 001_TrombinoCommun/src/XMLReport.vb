@@ -66,7 +66,9 @@ Public Class XMLReport
         document.DefaultPageSettings.Margins.Left = Cl_Commun.marge_gauche_droite_impression
         document.DefaultPageSettings.Margins.Right = Cl_Commun.marge_gauche_droite_impression
 
-        document.DefaultPageSettings.Landscape = est_paysage
+        ' Mono's preview draws each page on a bitmap of the paper's own width and height, whatever
+        ' Landscape says, so a landscape page is given as the paper turned on its side.
+        If est_paysage Then document.DefaultPageSettings.PaperSize = New Printing.PaperSize("TT", document.DefaultPageSettings.PaperSize.Height, document.DefaultPageSettings.PaperSize.Width)
         Dim aPaperSize As System.Drawing.Printing.PaperSize
 
         ' si le format de page n'est pas A4 (exemple pour les étiquettes 3 colonnes, on charge ici la largeur et la hauteur)
