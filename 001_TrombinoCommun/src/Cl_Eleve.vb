@@ -683,11 +683,11 @@ Imports System.Runtime.InteropServices
 #Region "Fonctions"
     'Renvoie le contenu d'une propriete donnee
     Public Function GetPropriete(ByVal nomPropriete As champ) As String
-        ' Looks up a public property whose name is the enum member's text. If no property has
-        ' that name, GetProperty returns Nothing and GetValue throws. aucun shares num_auto's
-        ' value and Mono names that value "aucun", so it is looked up as num_auto.
+        ' Looks up a public property whose name is the enum member's text. aucun has no
+        ' property and gives "", so it neither sorts nor differs.
         Dim type As Type = Me.GetType()
-        Dim propriete As Reflection.PropertyInfo = type.GetProperty(If(nomPropriete = champ.num_auto, "num_auto", nomPropriete.ToString))
+        Dim propriete As Reflection.PropertyInfo = type.GetProperty(nomPropriete.ToString)
+        If propriete Is Nothing Then Return ""
         ' CStr turns booleans into "True"/"False" and num_auto into its digits.
         Dim valeur As String = CStr(propriete.GetValue(Me, Nothing))
         Return valeur
