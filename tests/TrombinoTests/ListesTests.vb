@@ -15,33 +15,26 @@ Public Class ListesTests
     ''' <summary>Les pages envoyées à l'imprimante par le bouton Imprimer de l'aperçu (Apercu avec imprimer).</summary>
     Private Shared pages_imprimees As Integer
 
-    ''' <summary>La fenêtre principale par défaut (My.Forms), montrée comme au démarrage.</summary>
-    Private Shared Function Principale() As TrombinoScolaire.Form_principale
-        Programme.Preparer()
-        If fenetre Is Nothing Then
-            Dim projet = GetType(TrombinoScolaire.Form_principale).Assembly.GetType("TrombinoScolaire.My.MyProject")
-            Dim formulaires = projet.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-            fenetre = formulaires.GetType().GetProperty("Form_principale").GetValue(formulaires)
-            fenetre.Show()
-            Application.DoEvents()
-        End If
-        Return fenetre
-    End Function
+    ''' <summary>La fenêtre principale, montrée une fois comme au démarrage (son Load).</summary>
+    Private Shared ReadOnly Property F As TrombinoScolaire.Form_principale
+        Get
+            Programme.Preparer()
+            If fenetre Is Nothing Then
+                fenetre = New TrombinoScolaire.Form_principale
+                Programme.Repondre(Sub() fenetre.Show())
+            End If
+            Return fenetre
+        End Get
+    End Property
 
-    ''' <summary>Un contrôle de la fenêtre principale (ils sont Friend).</summary>
-    Private Shared Function C(ByVal nom As String) As Object
-        Return GetType(TrombinoScolaire.Form_principale).GetProperty(nom, Cache).GetValue(Principale())
-    End Function
-
-    ''' <summary>Coche un bouton d'option de la fenêtre principale.</summary>
-    Private Shared Sub Choisir(ByVal ParamArray noms() As String)
-        For Each nom As String In noms
-            CType(C(nom), RadioButton).Checked = True
+    Private Shared Sub Choisir(ByVal ParamArray boutons() As RadioButton)
+        For Each bouton As RadioButton In boutons
+            bouton.Checked = True
         Next
     End Sub
 
     Private Shared Function Appeler(ByVal methode As String, ByVal ParamArray arguments() As Object) As Object
-        Return GetType(TrombinoScolaire.Form_principale).GetMethod(methode, Cache).Invoke(Principale(), arguments)
+        Return GetType(TrombinoScolaire.Form_principale).GetMethod(methode, Cache).Invoke(F, arguments)
     End Function
 
     Private Shared Sub Attendre(ByVal condition As Func(Of Boolean))
@@ -57,7 +50,6 @@ Public Class ListesTests
     ''' photo normale JPEG par élève (réduite aussi si demandé), ouverte par la fenêtre principale.
     ''' </summary>
     Private Shared Function College(ByVal nom As String, ByVal eleves As IEnumerable(Of String()), Optional ByVal reduites As Boolean = False) As String
-        Dim f = Principale()
         Dim chemin As String = Programme.NouvelleBase(nom)
         Cl_Fonctions.ExecuterSQL(TrombinoCommun.Cl_Commun.base_eleve, "INSERT INTO infos_etablissement (libelle, ville, annee_scolaire) VALUES ('Collège Test', 'Lyon', '2024-2025')")
         For Each e As String() In eleves
@@ -68,11 +60,15 @@ Public Class ListesTests
                 End Using
             Next
         Next
-        f.fermer_connexion_base_eleves()
+        F.fermer_connexion_base_eleves()
+        ' Ouvrir une base enregistre les réglages, dont la police des listes lue dans lst_polices :
+        ' Nothing quand elle n'est pas installée ici. Elle est remise pour les autres tests.
+        Dim police As String = TrombinoScolaire.Cl_Commun.police_listes
         Programme.Repondre(Sub()
-                               f.ouvrir_base_eleve(chemin, True)
-                               Attendre(Function() CType(C("lst_eleves"), ComboBox).SelectedIndex > -1)
+                               F.ouvrir_base_eleve(chemin, True)
+                               Attendre(Function() F.lst_eleves.SelectedIndex > -1)
                            End Sub)
+        TrombinoScolaire.Cl_Commun.police_listes = police
         Return Path.GetDirectoryName(chemin)
     End Function
 
@@ -103,24 +99,24 @@ Public Class ListesTests
         Dim dessinees As Integer = 0
         Dim sortes As New List(Of Type)
         Dim vues = Programme.Repondre(action,
-            Sub(f)
-                sortes.Add(f.GetType())
-                If TypeOf f Is Form_MsgBox Then
-                    CType(f.Controls.Find("btn1", True)(0), Button).PerformClick()
+            Sub(fen)
+                sortes.Add(fen.GetType())
+                If TypeOf fen Is Form_MsgBox Then
+                    CType(fen.Controls.Find("btn1", True)(0), Button).PerformClick()
                     Return
                 End If
-                If TypeOf f Is Cl_PrintPreviewDialog Then
+                If TypeOf fen Is Cl_PrintPreviewDialog Then
                     ' Lu et imprimé sur le fil de l'aperçu, qui dessine aussi ce document.
                     Dim lire As Action =
                         Sub()
-                            Dim document As PrintDocument = CType(f, PrintPreviewDialog).Document
+                            Dim document As PrintDocument = CType(fen, PrintPreviewDialog).Document
                             Dim champ = GetType(PrintDocument).GetFields(Cache).First(Function(x) x.FieldType Is GetType(PrintPageEventHandler))
                             Dim rapport = CType(champ.GetValue(document), PrintPageEventHandler).Target
                             pages = CType(GetType(XMLReport).GetField("elements", Cache).GetValue(rapport), TagElement())
                             If imprimer Then
                                 pages_imprimees = 0
                                 AddHandler document.PrintPage, Sub(s, e) If Not document.PrintController.IsPreview Then pages_imprimees += 1
-                                Dim barre = f.Controls.OfType(Of ToolBar)().Single()
+                                Dim barre = fen.Controls.OfType(Of ToolBar)().Single()
                                 GetType(ToolBar).GetMethod("OnButtonClick", Cache).Invoke(barre, {New ToolBarButtonClickEventArgs(barre.Buttons(0))})
                             End If
                             Dim controleur As New PreviewPrintController
@@ -128,13 +124,13 @@ Public Class ListesTests
                             document.Print()
                             dessinees = controleur.GetPreviewPageInfo().Length
                             If dessinees > 0 Then taille_page = controleur.GetPreviewPageInfo().Last().Image.Size
-                            f.Close()
+                            fen.Close()
                         End Sub
-                    If f.InvokeRequired Then f.Invoke(lire) Else lire()
-                ElseIf f.InvokeRequired Then
-                    f.Invoke(New Action(AddressOf f.Close))
+                    If fen.InvokeRequired Then fen.Invoke(lire) Else lire()
+                ElseIf fen.InvokeRequired Then
+                    fen.Invoke(New Action(AddressOf fen.Close))
                 Else
-                    f.Close()
+                    fen.Close()
                 End If
             End Sub)
         Assert.Equal(pages.Length, dessinees)
@@ -154,7 +150,7 @@ Public Class ListesTests
     <Fact>
     Public Sub Les_fiches_informations_d_une_classe_donnent_une_page_par_eleve_avec_sa_photo()
         Dim dossier = College("fiches", Classe("6A", 3).Concat(Classe("6B", 1, 2001)))
-        Choisir("opt_liste_individuelle_informations", "opt_liste_individuelle_classe", "opt_liste_individuelle_tri_nom")
+        Choisir(F.opt_liste_individuelle_informations, F.opt_liste_individuelle_classe, F.opt_liste_individuelle_tri_nom)
         Dim messages As New List(Of String)
         Dim pages = Apercu(Sub() Appeler("afficher_liste_individuelle_thread", New List(Of String), New List(Of String) From {"6A"}, True), messages)
         Assert.Empty(messages)
@@ -172,9 +168,9 @@ Public Class ListesTests
     <Fact>
     Public Sub Les_fiches_trimestrielle_et_semestrielle_portent_leurs_periodes()
         College("periodes", Classe("6A", 2))
-        For Each periode In {New With {.choix = "opt_liste_individuelle_trimestriel", .images = {"premier_trimestre", "deuxieme_trimestre", "troisieme_trimestre"}},
-                             New With {.choix = "opt_liste_individuelle_semestrielle", .images = {"premier_semestre", "deuxieme_semestre"}}}
-            Choisir(periode.choix, "opt_liste_individuelle_choix_eleves", "opt_liste_individuelle_tri_numero")
+        For Each periode In {New With {.choix = F.opt_liste_individuelle_trimestriel, .images = {"premier_trimestre", "deuxieme_trimestre", "troisieme_trimestre"}},
+                             New With {.choix = F.opt_liste_individuelle_semestrielle, .images = {"premier_semestre", "deuxieme_semestre"}}}
+            Choisir(periode.choix, F.opt_liste_individuelle_choix_eleves, F.opt_liste_individuelle_tri_numero)
             Dim pages = Apercu(Sub() Appeler("afficher_liste_individuelle_thread", New List(Of String) From {"2"}, New List(Of String), False))
             Dim page = Contenu(pages.Single())
             Assert.Contains("Eleve1002 Prénom", page)
@@ -186,7 +182,7 @@ Public Class ListesTests
     <Fact>
     Public Sub La_liste_simplifiee_d_une_classe_montre_photos_et_noms()
         Dim dossier = College("simplifiee", Classe("6A", 3).Concat(Classe("6B", 1, 2001)))
-        Choisir("opt_liste_classe_simplifie", "opt_liste_classe_classe")
+        Choisir(F.opt_liste_classe_simplifie, F.opt_liste_classe_classe)
         Dim page = Contenu(Apercu(Sub() Appeler("afficher_liste_classe_thread", New List(Of String) From {"6A"}, "", False, True)).Single())
         Assert.Equal("6A", Titre(page))
         For n As Integer = 1001 To 1003
@@ -200,7 +196,7 @@ Public Class ListesTests
     <Fact>
     Public Sub La_grille_simplifiee_suit_l_effectif_et_l_orientation()
         College("grille", Classe("6A", 21))
-        Choisir("opt_liste_classe_simplifie", "opt_liste_classe_classe")
+        Choisir(F.opt_liste_classe_simplifie, F.opt_liste_classe_classe)
         Try
             For Each cas In {New With {.paysage = False, .colonnes = 5, .lignes = 5}, New With {.paysage = True, .colonnes = 7, .lignes = 3}}
                 TrombinoScolaire.Cl_Commun.impression_paysage = cas.paysage
@@ -217,7 +213,7 @@ Public Class ListesTests
     <Fact>
     Public Sub La_liste_complete_de_quelques_classes_donne_une_page_par_classe()
         Dim dossier = College("complete", Classe("6A", 2).Concat(Classe("6B", 1, 2001)).Concat(Classe("5A", 1, 3001)))
-        Choisir("opt_liste_classe_complet", "opt_liste_classe_choix", "opt_liste_classe_tri_nom")
+        Choisir(F.opt_liste_classe_complet, F.opt_liste_classe_choix, F.opt_liste_classe_tri_nom)
         Dim pages = Apercu(Sub() Appeler("afficher_liste_classe_thread", New List(Of String) From {"6A", "6B"}, "", False, True)).Select(AddressOf Contenu).ToList()
         Assert.Equal({"6A", "6B"}, pages.Select(AddressOf Titre))
         Assert.Equal({"Eleve1001 Prénom", "Eleve1002 Prénom"}, pages(0).Where(Function(x) x.StartsWith("Eleve")))
@@ -228,7 +224,7 @@ Public Class ListesTests
     <Fact>
     Public Sub Les_pochettes_d_une_option_par_niveau_regroupent_ses_eleves()
         College("pochettes", Classe("6A", 2, 1001, "LATIN").Concat(Classe("6A", 1, 1003)).Concat(Classe("5B", 1, 2001, "LATIN")))
-        Choisir("opt_liste_classe_pochettes", "opt_liste_classe_option_niveau", "opt_liste_classe_tri_numero")
+        Choisir(F.opt_liste_classe_pochettes, F.opt_liste_classe_option_niveau, F.opt_liste_classe_tri_numero)
         Dim pages = Apercu(Sub() Appeler("afficher_liste_classe_thread", New List(Of String), "LATIN", True, True)).Select(AddressOf Contenu).ToList()
         Assert.Equal({"LATIN (5)", "LATIN (6)"}, pages.Select(AddressOf Titre))
         Assert.Equal({"Eleve2001"}, pages(0).Where(Function(x) x.StartsWith("Eleve")))
@@ -238,7 +234,7 @@ Public Class ListesTests
     <Fact>
     Public Sub La_liste_de_tous_les_eleves_tient_63_lignes_par_page()
         College("tous", Classe("6A", 40).Concat(Classe("5A", 24, 2001)))
-        Choisir("opt_liste_complete_tri_numero")
+        Choisir(F.opt_liste_complete_tri_numero)
         Dim pages = Apercu(Sub() Appeler("afficher_liste_complete_thread"), imprimer:=True).Select(AddressOf Contenu).ToList()
         Assert.Equal(2, pages.Count)
         Assert.Equal(2, pages_imprimees)
@@ -252,7 +248,7 @@ Public Class ListesTests
     <Fact>
     Public Sub Sans_Tpictures_les_listes_sont_refusees_avec_leur_message()
         College("sansimage", Classe("6A", 1))
-        Choisir("opt_liste_individuelle_informations", "opt_liste_classe_simplifie")
+        Choisir(F.opt_liste_individuelle_informations, F.opt_liste_classe_simplifie)
         Dim image As String = Path.Combine(Application.StartupPath, "Tpictures.dll")
         File.Move(image, image & ".cache")
         Try
@@ -272,14 +268,14 @@ Public Class ListesTests
     Public Sub Un_choix_manquant_ou_une_liste_en_cours_est_refuse_avec_son_message()
         College("choix", Classe("6A", 1, 1001, "LATIN"))
         Dim messages As New List(Of String)
-        Choisir("opt_liste_classe_option")
-        CType(C("lst_liste_classe_options"), ComboBox).SelectedIndex = -1
+        Choisir(F.opt_liste_classe_option)
+        F.lst_liste_classe_options.SelectedIndex = -1
         messages.AddRange(Programme.Repondre(Sub() Appeler("afficher_liste_classe")))
-        Choisir("opt_liste_classe_choix")
-        CType(C("lst_liste_classe_choix_classes"), CheckedComboBox).SetItemChecked(0, False)
+        Choisir(F.opt_liste_classe_choix)
+        F.lst_liste_classe_choix_classes.SetItemChecked(0, False)
         messages.AddRange(Programme.Repondre(Sub() Appeler("afficher_liste_classe")))
-        Choisir("opt_liste_individuelle_choix_eleves")
-        CType(C("lst_liste_individuelle_choix_eleves"), CheckedComboBox).SetItemChecked(0, False)
+        Choisir(F.opt_liste_individuelle_choix_eleves)
+        F.lst_liste_individuelle_choix_eleves.SetItemChecked(0, False)
         messages.AddRange(Programme.Repondre(Sub() Appeler("afficher_liste_individuelle")))
         TrombinoScolaire.Cl_Commun.liste_ouverte_en_cours = True
         Try
@@ -296,18 +292,18 @@ Public Class ListesTests
     <Fact>
     Public Sub Les_fiches_des_eleves_coches_se_font_hors_du_fil_de_la_fenetre()
         Dim dossier = College("coches", Classe("6A", 3), reduites:=True)
-        Choisir("opt_liste_individuelle_informations", "opt_liste_individuelle_choix_eleves", "opt_liste_individuelle_tri_nom")
-        Dim choix = CType(C("lst_liste_individuelle_choix_eleves"), CheckedComboBox)
+        Choisir(F.opt_liste_individuelle_informations, F.opt_liste_individuelle_choix_eleves, F.opt_liste_individuelle_tri_nom)
+        Dim choix = F.lst_liste_individuelle_choix_eleves
         choix.SetItemChecked(1, False)
         Assert.Equal("Eleve1001 Prénom, Eleve1003 Prénom", choix.Text)
-        Dim panneau = CType(C("pnl_ouverture_liste"), Panel)
+        Dim panneau = F.pnl_ouverture_liste
         Dim pages = Apercu(Sub()
                                Appeler("afficher_liste_individuelle")
                                Attendre(Function() Not panneau.Visible)
                            End Sub).Select(AddressOf Contenu).ToList()
         Assert.Equal({"Eleve1001 Prénom", "Eleve1003 Prénom"}, pages.Select(Function(p) p.First(Function(x) x.StartsWith("Eleve"))))
         Assert.Contains("img " & dossier & "\photos\1003-1_normal.jpg", pages(1))
-        Assert.True(Principale().Enabled)
+        Assert.True(F.Enabled)
         Assert.False(TrombinoScolaire.Cl_Commun.liste_ouverte_en_cours)
     End Sub
 
