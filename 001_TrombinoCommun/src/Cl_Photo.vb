@@ -193,7 +193,7 @@ Imports System.IO
     Public Sub New(ByVal compteur_position As Integer, ByVal le_chemin_fichier As String, ByVal texte_dans_label As String, ByVal texte_dans_tooltip As String, ByVal autoriser_le_drag_and_drop As Boolean, ByVal largeur_panel As Integer, ByVal cote_cadre_image As Integer, ByVal rotation_photo_a_appliquer As Integer)
         texte_label = texte_dans_label
         autoriser_drag_drop = autoriser_le_drag_and_drop
-        COTE_CADRE_IMAGE = cote_cadre_image
+        Me.COTE_CADRE_IMAGE = cote_cadre_image
         rotation_photo = rotation_photo_a_appliquer
 
         initialisation(compteur_position, largeur_panel)

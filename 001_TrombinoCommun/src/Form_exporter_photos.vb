@@ -986,8 +986,8 @@
 
     ''' <summary>
     ''' Writes one 592 x 592 white image per class with the class name in black Arial 24 at (100,
-    ''' 250), named after the class. Bitmap.Save with only a path uses the PNG encoder for a new
-    ''' bitmap whatever extension_photos is, and replaces an existing file.
+    ''' 250), named after the class. It is saved with the PNG encoder whatever extension_photos is,
+    ''' and replaces an existing file.
     ''' </summary>
     Private Function exporter_photos_ardoises(ByVal repertoire_export As String, ByVal creer_sous_repertoire_par_classe As Boolean) As Nb_photos
 
@@ -1054,7 +1054,9 @@
                 dessin.Save()
 
                 ' 8 sauvegarder l'image dans un fichier
-                ardoise.Save(chemin_photo_exp)
+                Dim flux As New IO.FileStream(chemin_photo_exp, IO.FileMode.Create, IO.FileAccess.Write)
+                ardoise.Save(flux, Imaging.ImageFormat.Png)
+                flux.Close()
 
 
                 ' 9 faire le menage pour liberer la memoire utilisée par les outils de dessin d'image 

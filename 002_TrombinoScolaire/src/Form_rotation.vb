@@ -157,7 +157,7 @@ Public Class Form_rotation
             End If
 
             ' on ferme le formulaire
-            Me.Hide()
+            Me.Close()
 
         Catch ex As Exception
 
@@ -177,7 +177,7 @@ Public Class Form_rotation
             img_droite.Image.Dispose()
             operation_annulee = False
             ' on ferme le formulaire
-            Me.Hide()
+            Me.Close()
 
             ' si l'utilisateur demande la mémorisation du choix de rotation, on l'enregistre dans la variable globale
             If chk_memoriser.Checked Then
@@ -391,7 +391,7 @@ Public Class Form_rotation
 
             If IO.File.Exists(chemin_photo) Then
 
-                Dim image_source As New Bitmap(chemin_photo)
+                Dim image_source As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(chemin_photo)))
                 Dim image_finale As Bitmap
 
                 ' qualite scales both the dimensions and the JPEG quality. Example: 640x480 at 50
@@ -408,8 +408,6 @@ Public Class Form_rotation
                 monGraphique.DrawImage(image_source, 0, 0, largeur - 1, hauteur - 1)
                 monGraphique.Dispose()
 
-                ' The source bitmap holds its file open, so it must be disposed before the same
-                ' path is reopened for writing.
                 image_source.Dispose()
 
                 Dim stream As New IO.FileStream(chemin_photo, IO.FileMode.Create, IO.FileAccess.Write)

@@ -1,0 +1,322 @@
+Imports System.Drawing
+Imports System.Reflection
+
+''' <summary>
+''' Les travaux sur les photos (J13, J14, J19, J20, J21) dans la fenêtre principale du programme, son
+''' instance par défaut (My.Forms), sur une base aux photos JPEG réelles.
+''' </summary>
+Public Class PhotosTests
+
+    Private Shared fenetre As TrombinoScolaire.Form_principale
+
+    ''' <summary>La fenêtre principale, montrée comme au démarrage (Load → charger_formulaire).</summary>
+    Private Shared Function Principale() As TrombinoScolaire.Form_principale
+        Programme.Preparer()
+        If fenetre Is Nothing Then
+            Dim projet = GetType(TrombinoScolaire.Form_principale).Assembly.GetType("TrombinoScolaire.My.MyProject")
+            Dim formulaires = projet.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+            fenetre = formulaires.GetType().GetProperty("Form_principale").GetValue(formulaires)
+            fenetre.Show()
+            Application.DoEvents()
+        End If
+        TrombinoCommun.Cl_Commun.repertoire_travail = Programme.dossier_tests & "/"
+        Return fenetre
+    End Function
+
+    ''' <summary>Un contrôle (Friend) d'une fenêtre.</summary>
+    Private Shared Function C(ByVal f As Form, ByVal nom As String) As Object
+        Return f.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(f)
+    End Function
+
+    ''' <summary>Une méthode privée d'une fenêtre, comme ses gestionnaires l'appellent.</summary>
+    Private Shared Function Appeler(ByVal f As Object, ByVal nom As String, ParamArray args() As Object) As Object
+        Return f.GetType().GetMethod(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(f, args)
+    End Function
+
+    Private Shared Sub Attendre(ByVal condition As Func(Of Boolean))
+        Dim fin As Date = Date.Now.AddSeconds(10)
+        While Not condition() AndAlso Date.Now < fin
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    ''' <summary>Un vrai JPEG largeur x hauteur, bleu, avec une bande rouge sur son bord gauche.</summary>
+    Private Shared Sub Jpeg(ByVal chemin As String, ByVal largeur As Integer, ByVal hauteur As Integer)
+        Using bmp As New Bitmap(largeur, hauteur), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.Blue)
+            g.FillRectangle(Brushes.Red, 0, 0, largeur \ 5, hauteur)
+            bmp.Save(chemin, Imaging.ImageFormat.Jpeg)
+        End Using
+    End Sub
+
+    Private Shared Function Taille(ByVal chemin As String) As Size
+        Using bmp As New Bitmap(chemin)
+            Return bmp.Size
+        End Using
+    End Function
+
+    Private Shared Function EstRouge(ByVal chemin As String, ByVal x As Integer, ByVal y As Integer) As Boolean
+        Using bmp As New Bitmap(chemin)
+            Dim p As Color = bmp.GetPixel(x, y)
+            Return p.R > 180 AndAlso p.B < 90
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Une base neuve avec un établissement, 101 Martin Paul en 6A, 201 et 202 Petit Louis en 5B,
+    ''' la photo 1 de 201 et des photos de classe, ouverte par la fenêtre principale (J2). Rend le
+    ''' dossier photos.
+    ''' </summary>
+    Private Shared Function OuvrirCollege(ByVal nom As String) As String
+        Dim f = Principale()
+        Dim chemin As String = Programme.NouvelleBase(nom)
+        For Each sql As String In {
+            "INSERT INTO infos_etablissement (libelle) VALUES ('Collège Test')",
+            "INSERT INTO eleves (numero, nom, prenom, classe) VALUES ('101', 'Martin', 'Paul', '6A')",
+            "INSERT INTO eleves (numero, nom, prenom, classe) VALUES ('201', 'Petit', 'Louis', '5B')",
+            "INSERT INTO eleves (numero, nom, prenom, classe) VALUES ('202', 'Petit', 'Louis', '5B')"}
+            Cl_Fonctions.ExecuterSQL(TrombinoCommun.Cl_Commun.base_eleve, sql)
+        Next
+        Dim photos As String = Path.Combine(Path.GetDirectoryName(chemin), "photos")
+        Jpeg(Path.Combine(photos, "201-1_normal.jpg"), 300, 400)
+        Jpeg(Path.Combine(photos, "201-1_reduit.jpg"), 150, 200)
+        Jpeg(Path.Combine(photos, "201-1_mini.jpg"), 30, 40)
+        Jpeg(Path.Combine(photos, "101-1_normal.jpg"), 300, 400)
+        Directory.CreateDirectory(Path.Combine(photos, "classes"))
+        For Each classe As String In {"5B", "6A"}
+            Jpeg(Path.Combine(photos, "classes", classe & "_normal.jpg"), 600, 400)
+            Jpeg(Path.Combine(photos, "classes", classe & "_reduit.jpg"), 300, 200)
+        Next
+        f.fermer_connexion_base_eleves()
+        Programme.Repondre(Sub()
+                               f.ouvrir_base_eleve(chemin, True)
+                               Attendre(Function() CType(C(f, "lst_eleves"), ComboBox).SelectedIndex > -1)
+                           End Sub)
+        Return photos
+    End Function
+
+    ''' <summary>Choisit l'élève dont le texte est donné dans la liste des élèves de la classe en cours.</summary>
+    Private Shared Sub Choisir(ByVal f As Form, ByVal classe As String, ByVal eleve As String)
+        CType(C(f, "lst_classes"), ComboBox).SelectedValue = classe
+        Dim liste = CType(C(f, "lst_eleves"), ComboBox)
+        liste.SelectedIndex = liste.FindStringExact(eleve)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>J21 : le glisser d'une vignette sur la photo de l'élève, comme le DragDrop la passe.</summary>
+    Private Shared Function Glisser(ByVal f As Form, ByVal fichier As String, ByVal reponse As Action(Of Form)) As List(Of String)
+        Dim donnees As New DragEventArgs(New DataObject(DataFormats.Text, fichier), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        Return Programme.Repondre(Sub() Appeler(f, "drag_photo", donnees), reponse)
+    End Function
+
+    <Fact>
+    Public Sub Parcourir_un_dossier_montre_ses_images_en_vignettes_par_date()
+        Dim f = Principale()
+        Dim dossier As String = Path.Combine(Programme.dossier_tests, "nouvelles")
+        If Directory.Exists(dossier) Then Directory.Delete(dossier, True)
+        Directory.CreateDirectory(dossier)
+        For Each nom As String In {"b.jpg", "a.jpeg", "c.bmp"}
+            Jpeg(Path.Combine(dossier, nom), 400, 300)
+        Next
+        File.WriteAllText(Path.Combine(dossier, "notes.txt"), "")
+        File.SetLastWriteTime(Path.Combine(dossier, "b.jpg"), New Date(2020, 1, 3))
+        File.SetLastWriteTime(Path.Combine(dossier, "a.jpeg"), New Date(2020, 1, 1))
+        File.SetLastWriteTime(Path.Combine(dossier, "c.bmp"), New Date(2020, 1, 2))
+        Dim repertoire = CType(C(f, "txt_repertoire_photo"), TextBox)
+        Dim liste = CType(C(f, "pnl_liste_photos"), Panel)
+
+        repertoire.Text = dossier
+        Dim vues = Programme.Repondre(Sub() Appeler(f, "ouvrir_repertoire_photo"))
+
+        Assert.Empty(vues)
+        Dim vignettes = liste.Controls.Cast(Of TrombinoCommun.Cl_Photo)().ToList()
+        Assert.Equal({"a.jpeg", "c.bmp", "b.jpg"}, vignettes.Select(Function(v) v.Controls.OfType(Of Label)().Single().Text).ToArray())
+        Assert.All(vignettes, Sub(v) Assert.NotNull(v.image.Image))
+        Assert.True(vignettes(0).Left < vignettes(1).Left)
+
+        repertoire.Text = Path.Combine(Programme.dossier_tests, "absent")
+        vues = Programme.Repondre(Sub() Appeler(f, "ouvrir_repertoire_photo"))
+        Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("repertoireNonExistant"), Assert.Single(vues))
+    End Sub
+
+    <Fact>
+    Public Sub Glisser_une_photo_la_tourne_et_l_enregistre_en_normale_et_reduite()
+        Dim f = Principale()
+        Dim photos As String = OuvrirCollege("glisser")
+        Choisir(f, "6A", "Martin Paul")
+        Dim nouvelle As String = Path.Combine(Programme.dossier_tests, "nouvelle.jpg")
+        Jpeg(nouvelle, 400, 300)
+        TrombinoScolaire.Form_rotation.rotation_memorisee = 0
+
+        Dim vues = Glisser(f, nouvelle, Sub(fen)
+                                            Assert.True(File.Exists(Path.Combine(Programme.dossier_tests, "droite.jpg")))
+                                            CType(C(fen, "opt_droite"), RadioButton).Checked = True
+                                            Appeler(fen, "valider_rotation")
+                                        End Sub)
+
+        Assert.Single(vues)
+        Dim normale As String = Path.Combine(photos, "101-1_normal.jpg")
+        Assert.Equal(New Size(300, 400), Taille(normale))
+        Assert.True(EstRouge(normale, 150, 10))
+        Assert.Equal(New Size(150, 200), Taille(Path.Combine(photos, "101-1_reduit.jpg")))
+        Assert.False(File.Exists(Path.Combine(Programme.dossier_tests, "droite.jpg")))
+        Assert.NotNull(CType(C(f, "img_photo_eleve"), PictureBox).Image)
+        Assert.True(f.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Annuler_garde_l_ancienne_photo_et_memoriser_saute_la_fenetre()
+        Dim f = Principale()
+        Dim photos As String = OuvrirCollege("memoriser")
+        Choisir(f, "5B", "Petit Louis")
+        Dim normale As String = Path.Combine(photos, "201-1_normal.jpg")
+        Dim avant As Byte() = File.ReadAllBytes(normale)
+        Dim nouvelle As String = Path.Combine(Programme.dossier_tests, "nouvelle.jpg")
+        Jpeg(nouvelle, 400, 300)
+        TrombinoScolaire.Form_rotation.rotation_memorisee = 0
+
+        Glisser(f, nouvelle, Sub(fen) Appeler(fen, "annuler"))
+        Assert.Equal(avant, File.ReadAllBytes(normale))
+        Assert.True(f.Enabled)
+
+        Glisser(f, nouvelle, Sub(fen)
+                                 CType(C(fen, "opt_gauche"), RadioButton).Checked = True
+                                 CType(C(fen, "chk_memoriser"), CheckBox).Checked = True
+                                 Appeler(fen, "valider_rotation")
+                             End Sub)
+        Jpeg(nouvelle, 200, 100)
+        Dim vues = Glisser(f, nouvelle, Nothing)
+        TrombinoScolaire.Form_rotation.rotation_memorisee = 0
+
+        Assert.Empty(vues)
+        Assert.Equal(New Size(100, 200), Taille(normale))
+        Assert.True(EstRouge(normale, 50, 195))
+    End Sub
+
+    <Fact>
+    Public Sub Supprimer_la_photo_demande_puis_efface_ses_fichiers()
+        Dim f = Principale()
+        Dim photos As String = OuvrirCollege("supprimer")
+        Choisir(f, "5B", "Petit Louis")
+        Assert.NotNull(CType(C(f, "img_photo_eleve"), PictureBox).Image)
+
+        Dim vues = Programme.Repondre(Sub() Appeler(f, "confirmer_supprimer_photo_eleve"),
+                                      Sub(fen) Boutons(fen).First(Function(b) b.Text = "Yes").PerformClick())
+
+        Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("confirmationSuppressionPhotoEleve"), Assert.Single(vues))
+        Assert.Empty(Directory.GetFiles(photos, "201-*"))
+        Assert.True(File.Exists(Path.Combine(photos, "101-1_normal.jpg")))
+        Assert.Null(CType(C(f, "img_photo_eleve"), PictureBox).Image)
+    End Sub
+
+    <Fact>
+    Public Sub La_photo_s_agrandit_et_un_clic_la_ferme()
+        Dim f = Principale()
+        OuvrirCollege("zoom")
+        Choisir(f, "5B", "Petit Louis")
+        Dim photo As PictureBox = Nothing
+
+        Dim vues = Programme.Repondre(Sub() Appeler(f, "zoomer_image"),
+                                      Sub(fen)
+                                          Attendre(Function() Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom_photo)().Any())
+                                          Dim zoom = Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom_photo)().Single()
+                                          photo = CType(C(zoom, "img_photo_zoom"), PictureBox)
+                                          Assert.Equal(New Size(300, 400), photo.Image.Size)
+                                          Appeler(zoom, "img_photo_zoom_Click", photo, EventArgs.Empty)
+                                      End Sub)
+
+        Assert.Single(vues)
+        Assert.Null(photo.Image)
+        Assert.Empty(Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom)())
+        Assert.NotNull(CType(C(f, "img_photo_eleve"), PictureBox).Image)
+    End Sub
+
+    ''' <summary>J14 derrière le contrôle de démo : la fenêtre construite comme FP.4 la construit.</summary>
+    Private Shared Function Exporter(ByVal f As TrombinoScolaire.Form_principale) As TrombinoCommun.Form_exporter_photos
+        Dim export As New TrombinoCommun.Form_exporter_photos(f, TrombinoCommun.Cl_Commun.infos_application)
+        export.Show()
+        Application.DoEvents()
+        Return export
+    End Function
+
+    Private Shared Function Boutons(ByVal controle As Control) As IEnumerable(Of Button)
+        Return controle.Controls.OfType(Of Button)().Concat(controle.Controls.Cast(Of Control)().SelectMany(Function(c) Boutons(c)))
+    End Function
+
+    <Fact>
+    Public Sub Le_menu_Exporter_est_refuse_en_demo_et_la_fenetre_exporte_par_classe()
+        Dim f = Principale()
+        Dim photos As String = OuvrirCollege("exporter")
+        Jpeg(Path.Combine(photos, "202-1_normal.jpg"), 300, 400)
+        Dim vues = Programme.Repondre(Sub() Appeler(f, "exporter_photos"))
+        Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("fonctionnaliteExportDemo"), Assert.Single(vues))
+
+        Dim sortie As String = Path.Combine(Programme.dossier_tests, "export")
+        If Directory.Exists(sortie) Then Directory.Delete(sortie, True)
+        Directory.CreateDirectory(sortie)
+        Dim export = Exporter(f)
+        CType(C(export, "opt_format_perso"), RadioButton).Checked = True
+        CType(C(export, "txt_format_perso"), TextBox).Text = "[classe]-[nom] [prenom]"
+        CType(C(export, "opt_qualite_maximale"), RadioButton).Checked = True
+        CType(C(export, "chk_inlcure_photo_classe"), CheckBox).Checked = True
+        CType(C(export, "dlg_parcourir_export"), FolderBrowserDialog).SelectedPath = sortie
+        vues = Programme.Repondre(Sub()
+                                      CType(C(export, "coch_generer_ardoise"), CheckBox).Checked = True
+                                      Appeler(export, "exporter_photos")
+                                  End Sub,
+                                  Sub(fen)
+                                      ' La boîte de choix du dossier (dossier déjà choisi) et les messages : OK.
+                                      Dim bouton = Boutons(fen).FirstOrDefault(Function(b) b.Text = "OK")
+                                      If bouton IsNot Nothing Then bouton.PerformClick() Else fen.Close()
+                                  End Sub)
+        export.Close()
+
+        Assert.Contains("5 " & TrombinoCommun.Cl_Commun.langue.get_texte("photoExportPlurielOk"), vues.Last())
+        Assert.True(File.Exists(Path.Combine(sortie, "6A", "6A-Martin Paul.jpg")))
+        Assert.True(File.Exists(Path.Combine(sortie, "5B", "5B-Petit Louis.jpg")))
+        Assert.True(File.Exists(Path.Combine(sortie, "5B", "5B-Petit Louis(2).jpg")))
+        Assert.True(File.Exists(Path.Combine(sortie, "5B", "5B - Groupe.jpg")))
+        Assert.True(File.Exists(Path.Combine(sortie, "6A", "6A - Groupe.jpg")))
+        Assert.True(File.Exists(Path.Combine(sortie, "6A", "6A.jpg")))
+        Assert.Equal("[classe]-[nom] [prenom]", TrombinoCommun.Cl_Commun.export_formats_personnalises.Single())
+    End Sub
+
+    <Fact>
+    Public Sub Un_format_n_accepte_que_des_champs_connus_entre_crochets()
+        Dim f = Principale()
+        Dim export = Exporter(f)
+        Dim ok = Function(format As String) CBool(export.est_format_ok(format))
+
+        Assert.True(ok("[nom] [prenom]"))
+        Assert.True(ok("photo"))
+        Assert.False(ok(""))
+        Assert.False(ok("[nom"))
+        Assert.False(ok("[age]"))
+        Assert.False(ok("[nom]_[age]"))
+        export.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Un_nom_de_fichier_se_construit_du_format_et_un_doublon_prend_un_numero()
+        Dim f = Principale()
+        Dim photos As String = OuvrirCollege("noms")
+        Jpeg(Path.Combine(photos, "202-1_reduit.jpg"), 150, 200)
+        Jpeg(Path.Combine(photos, "101-1_reduit.jpg"), 150, 200)
+        Dim sortie As String = Path.Combine(Programme.dossier_tests, "noms-export")
+        If Directory.Exists(sortie) Then Directory.Delete(sortie, True)
+        Dim export = Exporter(f)
+        CType(C(export, "opt_pour_classe"), RadioButton).Checked = True
+        Dim nb As TrombinoCommun.Form_exporter_photos.Nb_photos
+
+        Dim vues = Programme.Repondre(Sub() nb = export.exporter_photos_format("x[numero]_[nom]y", sortie, False, "", "5B", False, True))
+        Programme.Repondre(Sub() export.exporter_photos_format("[nom] [prenom]", sortie, False, "", "5B", False, True))
+        export.Close()
+
+        Assert.Empty(vues)
+        Assert.Equal(2, nb.nb_photos_exportees)
+        Assert.Equal({"Petit Louis(2).jpg", "Petit Louis.jpg", "x201_Petity.jpg", "x202_Petity.jpg"},
+                     Directory.GetFiles(sortie).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+    End Sub
+
+End Class
