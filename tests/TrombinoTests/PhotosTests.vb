@@ -2,22 +2,33 @@ Imports System.Drawing
 Imports System.Reflection
 
 ''' <summary>
-''' Les travaux sur les photos (J13, J14, J19, J20, J21) dans la fenêtre principale du programme, son
-''' instance par défaut (My.Forms), sur une base aux photos JPEG réelles.
+''' Les travaux sur les photos (J13, J14, J19, J20, J21) dans la fenêtre principale du programme,
+''' sur une base aux photos JPEG réelles.
 ''' </summary>
 Public Class PhotosTests
+    Implements IDisposable
 
     Private Shared fenetre As TrombinoScolaire.Form_principale
+
+    ''' <summary>
+    ''' Après chaque test, la base est fermée, la fenêtre défaite et les réglages qu'enregistre
+    ''' l'ouverture d'une base (dernier fichier, police absente ici) remis pour les tests suivants.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If fenetre Is Nothing Then Return
+        fenetre.fermer_connexion_base_eleves()
+        fenetre.Dispose()
+        fenetre = Nothing
+        TrombinoScolaire.Cl_Commun.fichier_a_ouvrir_auto = ""
+        TrombinoScolaire.Cl_Commun.police_listes = "Arial"
+    End Sub
 
     ''' <summary>La fenêtre principale, montrée comme au démarrage (Load → charger_formulaire).</summary>
     Private Shared Function Principale() As TrombinoScolaire.Form_principale
         Programme.Preparer()
         If fenetre Is Nothing Then
-            Dim projet = GetType(TrombinoScolaire.Form_principale).Assembly.GetType("TrombinoScolaire.My.MyProject")
-            Dim formulaires = projet.GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-            fenetre = formulaires.GetType().GetProperty("Form_principale").GetValue(formulaires)
-            fenetre.Show()
-            Application.DoEvents()
+            fenetre = New TrombinoScolaire.Form_principale
+            Programme.Repondre(Sub() fenetre.Show())
         End If
         TrombinoCommun.Cl_Commun.repertoire_travail = Programme.dossier_tests & "/"
         Return fenetre
@@ -104,16 +115,22 @@ Public Class PhotosTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>J21 : le glisser d'une vignette sur la photo de l'élève, comme le DragDrop la passe.</summary>
+    ''' <summary>
+    ''' J21 : le glisser d'une vignette sur la photo de l'élève, comme le DragDrop la passe ; reponse
+    ''' agit dans Form_rotation, tout autre message est fermé.
+    ''' </summary>
     Private Shared Function Glisser(ByVal f As Form, ByVal fichier As String, ByVal reponse As Action(Of Form)) As List(Of String)
         Dim donnees As New DragEventArgs(New DataObject(DataFormats.Text, fichier), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
-        Return Programme.Repondre(Sub() Appeler(f, "drag_photo", donnees), reponse)
+        Return Programme.Repondre(Sub() Appeler(f, "drag_photo", donnees),
+                                  Sub(fen)
+                                      If TypeOf fen Is TrombinoScolaire.Form_rotation Then reponse(fen) Else fen.Close()
+                                  End Sub)
     End Function
 
     <Fact>
     Public Sub Parcourir_un_dossier_montre_ses_images_en_vignettes_par_date()
         Dim f = Principale()
-        Dim dossier As String = Path.Combine(Programme.dossier_tests, "nouvelles")
+        Dim dossier As String = Path.Combine(Programme.dossier_tests, "photos-nouvelles")
         If Directory.Exists(dossier) Then Directory.Delete(dossier, True)
         Directory.CreateDirectory(dossier)
         For Each nom As String In {"b.jpg", "a.jpeg", "c.bmp"}
@@ -135,7 +152,7 @@ Public Class PhotosTests
         Assert.All(vignettes, Sub(v) Assert.NotNull(v.image.Image))
         Assert.True(vignettes(0).Left < vignettes(1).Left)
 
-        repertoire.Text = Path.Combine(Programme.dossier_tests, "absent")
+        repertoire.Text = Path.Combine(Programme.dossier_tests, "photos-absent")
         vues = Programme.Repondre(Sub() Appeler(f, "ouvrir_repertoire_photo"))
         Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("repertoireNonExistant"), Assert.Single(vues))
     End Sub
@@ -143,19 +160,21 @@ Public Class PhotosTests
     <Fact>
     Public Sub Glisser_une_photo_la_tourne_et_l_enregistre_en_normale_et_reduite()
         Dim f = Principale()
-        Dim photos As String = OuvrirCollege("glisser")
+        Dim photos As String = OuvrirCollege("photos-glisser")
         Choisir(f, "6A", "Martin Paul")
-        Dim nouvelle As String = Path.Combine(Programme.dossier_tests, "nouvelle.jpg")
+        Dim nouvelle As String = Path.Combine(Programme.dossier_tests, "photos-nouvelle.jpg")
         Jpeg(nouvelle, 400, 300)
         TrombinoScolaire.Form_rotation.rotation_memorisee = 0
+        Dim temporaire As Boolean = False
 
         Dim vues = Glisser(f, nouvelle, Sub(fen)
-                                            Assert.True(File.Exists(Path.Combine(Programme.dossier_tests, "droite.jpg")))
+                                            temporaire = File.Exists(Path.Combine(Programme.dossier_tests, "droite.jpg"))
                                             CType(C(fen, "opt_droite"), RadioButton).Checked = True
                                             Appeler(fen, "valider_rotation")
                                         End Sub)
 
         Assert.Single(vues)
+        Assert.True(temporaire)
         Dim normale As String = Path.Combine(photos, "101-1_normal.jpg")
         Assert.Equal(New Size(300, 400), Taille(normale))
         Assert.True(EstRouge(normale, 150, 10))
@@ -168,11 +187,11 @@ Public Class PhotosTests
     <Fact>
     Public Sub Annuler_garde_l_ancienne_photo_et_memoriser_saute_la_fenetre()
         Dim f = Principale()
-        Dim photos As String = OuvrirCollege("memoriser")
+        Dim photos As String = OuvrirCollege("photos-memoriser")
         Choisir(f, "5B", "Petit Louis")
         Dim normale As String = Path.Combine(photos, "201-1_normal.jpg")
         Dim avant As Byte() = File.ReadAllBytes(normale)
-        Dim nouvelle As String = Path.Combine(Programme.dossier_tests, "nouvelle.jpg")
+        Dim nouvelle As String = Path.Combine(Programme.dossier_tests, "photos-nouvelle.jpg")
         Jpeg(nouvelle, 400, 300)
         TrombinoScolaire.Form_rotation.rotation_memorisee = 0
 
@@ -186,7 +205,7 @@ Public Class PhotosTests
                                  Appeler(fen, "valider_rotation")
                              End Sub)
         Jpeg(nouvelle, 200, 100)
-        Dim vues = Glisser(f, nouvelle, Nothing)
+        Dim vues = Glisser(f, nouvelle, Sub(fen) fen.Close())
         TrombinoScolaire.Form_rotation.rotation_memorisee = 0
 
         Assert.Empty(vues)
@@ -197,12 +216,15 @@ Public Class PhotosTests
     <Fact>
     Public Sub Supprimer_la_photo_demande_puis_efface_ses_fichiers()
         Dim f = Principale()
-        Dim photos As String = OuvrirCollege("supprimer")
+        Dim photos As String = OuvrirCollege("photos-supprimer")
         Choisir(f, "5B", "Petit Louis")
         Assert.NotNull(CType(C(f, "img_photo_eleve"), PictureBox).Image)
 
         Dim vues = Programme.Repondre(Sub() Appeler(f, "confirmer_supprimer_photo_eleve"),
-                                      Sub(fen) Boutons(fen).First(Function(b) b.Text = "Yes").PerformClick())
+                                      Sub(fen)
+                                          Dim oui = Boutons(fen).FirstOrDefault(Function(b) b.Text = "Yes")
+                                          If oui IsNot Nothing Then oui.PerformClick() Else fen.Close()
+                                      End Sub)
 
         Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("confirmationSuppressionPhotoEleve"), Assert.Single(vues))
         Assert.Empty(Directory.GetFiles(photos, "201-*"))
@@ -213,20 +235,23 @@ Public Class PhotosTests
     <Fact>
     Public Sub La_photo_s_agrandit_et_un_clic_la_ferme()
         Dim f = Principale()
-        OuvrirCollege("zoom")
+        OuvrirCollege("photos-zoom")
         Choisir(f, "5B", "Petit Louis")
         Dim photo As PictureBox = Nothing
+        Dim agrandie As Size
 
         Dim vues = Programme.Repondre(Sub() Appeler(f, "zoomer_image"),
                                       Sub(fen)
                                           Attendre(Function() Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom_photo)().Any())
-                                          Dim zoom = Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom_photo)().Single()
+                                          Dim zoom = Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom_photo)().FirstOrDefault()
+                                          If zoom Is Nothing Then fen.Close() : Return
                                           photo = CType(C(zoom, "img_photo_zoom"), PictureBox)
-                                          Assert.Equal(New Size(300, 400), photo.Image.Size)
+                                          If photo.Image IsNot Nothing Then agrandie = photo.Image.Size
                                           Appeler(zoom, "img_photo_zoom_Click", photo, EventArgs.Empty)
                                       End Sub)
 
         Assert.Single(vues)
+        Assert.Equal(New Size(300, 400), agrandie)
         Assert.Null(photo.Image)
         Assert.Empty(Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom)())
         Assert.NotNull(CType(C(f, "img_photo_eleve"), PictureBox).Image)
@@ -247,12 +272,12 @@ Public Class PhotosTests
     <Fact>
     Public Sub Le_menu_Exporter_est_refuse_en_demo_et_la_fenetre_exporte_par_classe()
         Dim f = Principale()
-        Dim photos As String = OuvrirCollege("exporter")
+        Dim photos As String = OuvrirCollege("photos-exporter")
         Jpeg(Path.Combine(photos, "202-1_normal.jpg"), 300, 400)
         Dim vues = Programme.Repondre(Sub() Appeler(f, "exporter_photos"))
         Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("fonctionnaliteExportDemo"), Assert.Single(vues))
 
-        Dim sortie As String = Path.Combine(Programme.dossier_tests, "export")
+        Dim sortie As String = Path.Combine(Programme.dossier_tests, "photos-sortie")
         If Directory.Exists(sortie) Then Directory.Delete(sortie, True)
         Directory.CreateDirectory(sortie)
         Dim export = Exporter(f)
@@ -300,10 +325,10 @@ Public Class PhotosTests
     <Fact>
     Public Sub Un_nom_de_fichier_se_construit_du_format_et_un_doublon_prend_un_numero()
         Dim f = Principale()
-        Dim photos As String = OuvrirCollege("noms")
+        Dim photos As String = OuvrirCollege("photos-noms")
         Jpeg(Path.Combine(photos, "202-1_reduit.jpg"), 150, 200)
         Jpeg(Path.Combine(photos, "101-1_reduit.jpg"), 150, 200)
-        Dim sortie As String = Path.Combine(Programme.dossier_tests, "noms-export")
+        Dim sortie As String = Path.Combine(Programme.dossier_tests, "photos-noms-sortie")
         If Directory.Exists(sortie) Then Directory.Delete(sortie, True)
         Dim export = Exporter(f)
         CType(C(export, "opt_pour_classe"), RadioButton).Checked = True
