@@ -71,14 +71,6 @@ Public Class ElevesTests
         Return vues
     End Function
 
-    Private Shared Sub Attendre(ByVal condition As Func(Of Boolean))
-        Dim fin As Date = Date.Now.AddSeconds(10)
-        While Not condition() AndAlso Date.Now < fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
     Private Shared Function Valeur(ByVal sql As String) As Object
         Dim lecteur = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
         Valeur = If(lecteur.Read(), lecteur(0), Nothing)

@@ -37,14 +37,6 @@ Public Class ListesTests
         Return GetType(TrombinoScolaire.Form_principale).GetMethod(methode, Cache).Invoke(F, arguments)
     End Function
 
-    Private Shared Sub Attendre(ByVal condition As Func(Of Boolean))
-        Dim fin As Date = Date.Now.AddSeconds(20)
-        While Not condition() AndAlso Date.Now < fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
     ''' <summary>
     ''' Une base neuve avec un établissement, les élèves donnés (numéro, nom, classe, option) et une
     ''' photo normale JPEG par élève (réduite aussi si demandé), ouverte par la fenêtre principale.

@@ -44,14 +44,6 @@ Public Class PhotosTests
         Return f.GetType().GetMethod(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(f, args)
     End Function
 
-    Private Shared Sub Attendre(ByVal condition As Func(Of Boolean))
-        Dim fin As Date = Date.Now.AddSeconds(10)
-        While Not condition() AndAlso Date.Now < fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
     ''' <summary>Un vrai JPEG largeur x hauteur, bleu, avec une bande rouge sur son bord gauche.</summary>
     Private Shared Sub Jpeg(ByVal chemin As String, ByVal largeur As Integer, ByVal hauteur As Integer)
         Using bmp As New Bitmap(largeur, hauteur), g As Graphics = Graphics.FromImage(bmp)

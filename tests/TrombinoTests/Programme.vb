@@ -73,6 +73,17 @@ Public Module Programme
         Return vues
     End Function
 
+    ''' <summary>
+    ''' Laisse la fenêtre traiter ses messages jusqu'à ce que condition soit vraie (20 s au plus).
+    ''' </summary>
+    Public Sub Attendre(ByVal condition As Func(Of Boolean))
+        Dim fin As Date = Date.Now.AddSeconds(20)
+        While Not condition() AndAlso Date.Now < fin
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
     Private Function textes(ByVal controle As Control) As String
         Dim texte As String = controle.Text
         ' Le message d'un MsgBox de Mono est dessiné, non porté par un contrôle.
