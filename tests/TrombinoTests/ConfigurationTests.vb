@@ -27,10 +27,6 @@ Public Class ConfigurationTests
         Return CType(objet.GetType().GetProperty(nom, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objet), T)
     End Function
 
-    Private Shared Function Lancer(ByVal objet As Object, ByVal nom As String, ParamArray arguments As Object()) As Object
-        Return objet.GetType().GetMethod(nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objet, arguments)
-    End Function
-
     ''' <summary>
     ''' Fait lire à Cl_Configuration un fichier de réglages à part, puis remet le fichier et les
     ''' réglages communs des autres tests.
@@ -68,7 +64,7 @@ Public Class ConfigurationTests
                 Membre(Of CheckBox)(f, "coch_imprime_paysage").Checked = True
                 Membre(Of CheckBox)(f, "coch_ouvrir_auto").Checked = True
                 TrombinoScolaire.Cl_Commun.fichier_a_ouvrir_auto = base
-                Assert.Empty(Programme.Repondre(Sub() Lancer(f, "enregistrer_configuration")))
+                Assert.Empty(Programme.Repondre(Sub() Appeler(f, "enregistrer_configuration")))
 
                 ' Le démarrage suivant part des valeurs par défaut et relit le fichier.
                 TrombinoScolaire.Cl_Commun.police_listes = "Arial"
@@ -100,7 +96,7 @@ Public Class ConfigurationTests
                 Membre(Of NumericUpDown)(f, "lst_tailles_polices").Value = 17
                 Membre(Of CheckBox)(f, "coch_imprime_paysage").Checked = False
 
-                Lancer(f, "annuler_configuration")
+                Appeler(f, "annuler_configuration")
 
                 Assert.Equal(TrombinoScolaire.Cl_Commun.police_listes, CStr(polices.SelectedValue))
                 Assert.Equal(9D, Membre(Of NumericUpDown)(f, "lst_tailles_polices").Value)
@@ -159,7 +155,7 @@ Public Class ConfigurationTests
         TrombinoCommun.Cl_Commun.mode_debug = True
         Try
             Directory.CreateDirectory(Path.Combine(Programme.dossier_tests, "Trombino Scolaire"))
-            Dim vues = Programme.Repondre(Sub() Lancer(f, "gerer_envoi_infos_debug"),
+            Dim vues = Programme.Repondre(Sub() Appeler(f, "gerer_envoi_infos_debug"),
                                           Sub(fenetre) Membre(Of Button)(fenetre, "btn2").PerformClick())
             Dim journal As String = File.ReadAllText(Path.Combine(Programme.dossier_tests, "Trombino Scolaire", "debug.log"))
             ' Seule la question Auto / Manuel s'ouvre : notepad.exe absent ne montre rien.
@@ -178,7 +174,7 @@ Public Class ConfigurationTests
         Cl_BaseDeRegistre.WriteValue(Cl_BaseDeRegistre.HKeyLocalMachine, cle, "nom_licence", "Essai ")
         Cl_BaseDeRegistre.WriteValue(Cl_BaseDeRegistre.HKeyLocalMachine, cle, "code_demarrage", "v-essai")
         Try
-            Lancer(f, "appliquer_patches")
+            Appeler(f, "appliquer_patches")
 
             Dim valeur As String = ""
             Assert.True(Cl_BaseDeRegistre.ReadValueStr(Cl_BaseDeRegistre.HKeyCurrentUser, cle, "nom_licence", valeur))
@@ -196,7 +192,7 @@ Public Class ConfigurationTests
     <Fact>
     Public Sub F1_ouvre_le_fichier_d_aide()
         Dim f = Principale()
-        Dim vues = Programme.Repondre(Sub() Lancer(f, "ProcessCmdKey", New Message(), Keys.F1))
+        Dim vues = Programme.Repondre(Sub() Appeler(f, "ProcessCmdKey", New Message(), Keys.F1))
         ' Mono n'a pas de lecteur .chm : il le dit dans sa propre fenêtre, et le programme continue.
         Assert.Contains("Trombino Scolaire fr.chm", vues.Single())
         Assert.DoesNotContain(TrombinoCommun.Cl_Commun.langue.get_texte("erreurOuvertureFenetre"), vues.Single())
@@ -234,7 +230,7 @@ Public Class ConfigurationTests
                     Membre(Of RadioButton)(fenetre, "opt_pour_classe").Checked = True
                     Membre(Of RadioButton)(fenetre, "opt_format_complet").Checked = True
                     ' Après la réponse : le message de fin s'ouvre dans la fenêtre d'export.
-                    fenetre.BeginInvoke(New Action(Sub() Lancer(fenetre, "exporter_liste_eleves")))
+                    fenetre.BeginInvoke(New Action(Sub() Appeler(fenetre, "exporter_liste_eleves")))
                 Else
                     fenetre.Close()
                 End If

@@ -39,11 +39,6 @@ Public Class PhotosTests
         Return f.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(f)
     End Function
 
-    ''' <summary>Une méthode privée d'une fenêtre, comme ses gestionnaires l'appellent.</summary>
-    Private Shared Function Appeler(ByVal f As Object, ByVal nom As String, ParamArray args() As Object) As Object
-        Return f.GetType().GetMethod(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(f, args)
-    End Function
-
     ''' <summary>Un vrai JPEG largeur x hauteur, bleu, avec une bande rouge sur son bord gauche.</summary>
     Private Shared Sub Jpeg(ByVal chemin As String, ByVal largeur As Integer, ByVal hauteur As Integer)
         Using bmp As New Bitmap(largeur, hauteur), g As Graphics = Graphics.FromImage(bmp)

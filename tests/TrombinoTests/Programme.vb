@@ -84,6 +84,11 @@ Public Module Programme
         End While
     End Sub
 
+    ''' <summary>Une méthode, même privée, d'un objet du programme, comme ses gestionnaires l'appellent.</summary>
+    Public Function Appeler(ByVal objet As Object, ByVal nom As String, ParamArray arguments() As Object) As Object
+        Return objet.GetType().GetMethod(nom, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(objet, arguments)
+    End Function
+
     Private Function textes(ByVal controle As Control) As String
         Dim texte As String = controle.Text
         ' Le message d'un MsgBox de Mono est dessiné, non porté par un contrôle.
