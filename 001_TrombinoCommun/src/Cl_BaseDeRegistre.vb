@@ -51,7 +51,7 @@ Public Class Cl_BaseDeRegistre
         racine.DeleteSubKeyTree(cle, False)
     End Sub
 
-    Private Shared Function cle_application() As String
+    Friend Shared Function cle_application() As String
         Return Cl_Commun.repertoire_bdr & Cl_Commun.infos_application.titre_application.Replace(" ", "")
     End Function
 

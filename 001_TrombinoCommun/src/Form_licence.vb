@@ -7,20 +7,16 @@ Public Class Form_licence
 
     Public Sub New(ByVal infos_application As Cl_InfosApplication)
         If infos_application.est_demo Then
-            Cl_BaseDeRegistre.WriteValue(Cl_BaseDeRegistre.HKeyCurrentUser, cle_application(), Cl_Commun.bdr_nb_lancement_demo_restant, CStr(lire_bdr_nb_lancement_demo_restant() - 1))
+            Cl_BaseDeRegistre.WriteValue(Cl_BaseDeRegistre.HKeyCurrentUser, Cl_BaseDeRegistre.cle_application(), Cl_Commun.bdr_nb_lancement_demo_restant, CStr(lire_bdr_nb_lancement_demo_restant() - 1))
         End If
     End Sub
-
-    Private Shared Function cle_application() As String
-        Return Cl_Commun.repertoire_bdr & Cl_Commun.infos_application.titre_application.Replace(" ", "")
-    End Function
 
     ''' <summary>
     ''' Nombre de lancements de démonstration restants ; nb_lancement_demo_max au premier lancement.
     ''' </summary>
     Public Shared Function lire_bdr_nb_lancement_demo_restant() As Integer
         Dim valeur As String = ""
-        If Cl_BaseDeRegistre.ReadValueStr(Cl_BaseDeRegistre.HKeyCurrentUser, cle_application(), Cl_Commun.bdr_nb_lancement_demo_restant, valeur) AndAlso IsNumeric(valeur) Then
+        If Cl_BaseDeRegistre.ReadValueStr(Cl_BaseDeRegistre.HKeyCurrentUser, Cl_BaseDeRegistre.cle_application(), Cl_Commun.bdr_nb_lancement_demo_restant, valeur) AndAlso IsNumeric(valeur) Then
             Return CInt(valeur)
         End If
         Return Cl_Commun.infos_application.nb_lancement_demo_max

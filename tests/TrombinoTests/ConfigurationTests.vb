@@ -8,25 +8,6 @@ Imports TrombinoScolaire
 ''' </summary>
 Public Class ConfigurationTests
 
-    Private Shared fenetre_principale As TrombinoScolaire.Form_principale
-
-    ''' <summary>
-    ''' La fenêtre principale, montrée une fois (son Load fait le démarrage). Elle n'est jamais
-    ''' fermée : sa fermeture passe par quitter, qui termine le processus.
-    ''' </summary>
-    Private Shared Function Principale() As TrombinoScolaire.Form_principale
-        Programme.Preparer()
-        If fenetre_principale Is Nothing Then
-            fenetre_principale = New TrombinoScolaire.Form_principale
-            Programme.Repondre(Sub() fenetre_principale.Show())
-        End If
-        Return fenetre_principale
-    End Function
-
-    Private Shared Function Membre(Of T)(ByVal objet As Object, ByVal nom As String) As T
-        Return CType(objet.GetType().GetProperty(nom, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objet), T)
-    End Function
-
     ''' <summary>
     ''' Fait lire à Cl_Configuration un fichier de réglages à part, puis remet le fichier et les
     ''' réglages communs des autres tests.
@@ -204,7 +185,8 @@ Public Class ConfigurationTests
         Dim vues = Programme.Repondre(Sub() Membre(Of MenuItem)(f, "mnu_aide_a_propos_de").PerformClick())
         Assert.Contains("Version 4.0", vues.Single())
         Assert.Contains("[Version de démonstration]", vues.Single())
-        Assert.Contains("[" & Form_licence.lire_bdr_nb_lancement_demo_restant() & " lancements restants]", vues.Single())
+        Dim restants = Registry.CurrentUser.OpenSubKey(TrombinoCommun.Cl_Commun.repertoire_bdr & "TrombinoScolaire").GetValue(TrombinoCommun.Cl_Commun.bdr_nb_lancement_demo_restant)
+        Assert.Contains("[" & CStr(restants) & " lancements restants]", vues.Single())
     End Sub
 
     <Fact>

@@ -29,10 +29,6 @@ Public Class ElevesTests
         Return fenetre
     End Function
 
-    Private Shared Function Trouver(ByVal fen As Form, ByVal nom As String) As Control
-        Return fen.Controls.Find(nom, True)(0)
-    End Function
-
     ''' <summary>Le clic gauche d'un utilisateur sur un Cl_Bouton, une image ou une liste (double-clic).</summary>
     Private Shared Sub Cliquer(ByVal controle As Control, Optional ByVal evenement As String = "OnClick")
         Dim cible As Control = If(TypeOf controle Is Cl_Bouton, controle.Controls.Find("label", True)(0), controle)
@@ -139,7 +135,7 @@ Public Class ElevesTests
                            End Sub,
                            Sub(fen)
                                If TypeOf fen Is Form_ouvrir Then
-                                   Dim bases = Trouver(fen, "pnl_dossiers").Controls.OfType(Of Cl_BaseEleve)().ToList()
+                                   Dim bases = Controle(fen, "pnl_dossiers").Controls.OfType(Of Cl_BaseEleve)().ToList()
                                    listes.AddRange(bases.Select(Function(b) Path.GetFileName(b.chemin_base_de_donnees)))
                                    Cliquer(bases(0).Controls.OfType(Of PictureBox)().First(), "OnDoubleClick")
                                Else
@@ -231,15 +227,15 @@ Public Class ElevesTests
         Dim numero As String = Nothing
         Dim vues = Dialogue(Of Form_ajouter)(F.mnu_eleve_ajouter,
                                              Sub(fen)
-                                                 Cliquer(Trouver(fen, "btn_generer_numero"))
-                                                 numero = Trouver(fen, "txt_numero").Text
-                                                 Cliquer(Trouver(fen, "btn_ajouter"))
-                                                 Trouver(fen, "txt_nom").Text = "Nouveau"
-                                                 Trouver(fen, "txt_prenom").Text = "Jules"
-                                                 Trouver(fen, "txt_numero").Text = "1001"
-                                                 Cliquer(Trouver(fen, "btn_ajouter"))
-                                                 Trouver(fen, "txt_numero").Text = numero
-                                                 Cliquer(Trouver(fen, "btn_ajouter"))
+                                                 Cliquer(Controle(fen, "btn_generer_numero"))
+                                                 numero = Controle(fen, "txt_numero").Text
+                                                 Cliquer(Controle(fen, "btn_ajouter"))
+                                                 Controle(fen, "txt_nom").Text = "Nouveau"
+                                                 Controle(fen, "txt_prenom").Text = "Jules"
+                                                 Controle(fen, "txt_numero").Text = "1001"
+                                                 Cliquer(Controle(fen, "btn_ajouter"))
+                                                 Controle(fen, "txt_numero").Text = numero
+                                                 Cliquer(Controle(fen, "btn_ajouter"))
                                              End Sub)
         Assert.Equal("1006", numero)
         Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("saisirNomFamille")))
@@ -278,10 +274,10 @@ Public Class ElevesTests
         Ouvrir6A("j9")
         Dim vues = Dialogue(Of TrombinoScolaire.Form_modifier_classe)(F.mnu_eleve_modifier_classe,
                                                                       Sub(fen)
-                                                                          Trouver(fen, "lst_classes").Text = ""
-                                                                          Cliquer(Trouver(fen, "btn_modifier"))
-                                                                          Trouver(fen, "lst_classes").Text = "6B"
-                                                                          Cliquer(Trouver(fen, "btn_modifier"))
+                                                                          Controle(fen, "lst_classes").Text = ""
+                                                                          Cliquer(Controle(fen, "btn_modifier"))
+                                                                          Controle(fen, "lst_classes").Text = "6B"
+                                                                          Cliquer(Controle(fen, "btn_modifier"))
                                                                       End Sub)
         Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("saisirClasse")))
         Assert.Equal("6B", Valeur("SELECT classe FROM eleves WHERE numero = '1002'"))
@@ -309,11 +305,11 @@ Public Class ElevesTests
         Dim trouves As New List(Of String)
         Dim vues = Dialogue(Of Form_rechercher)(F.mnu_eleve_rechercher,
                                                 Sub(fen)
-                                                    Cliquer(Trouver(fen, "btn_rechercher"))
-                                                    Dim liste = CType(Trouver(fen, "lst_recherche"), ListBox)
-                                                    Trouver(fen, "txt_nom").Text = "*r"
-                                                    Trouver(fen, "lst_tri").Text = langue.get_texte("prenomLibelle")
-                                                    Cliquer(Trouver(fen, "btn_rechercher"))
+                                                    Cliquer(Controle(fen, "btn_rechercher"))
+                                                    Dim liste = CType(Controle(fen, "lst_recherche"), ListBox)
+                                                    Controle(fen, "txt_nom").Text = "*r"
+                                                    Controle(fen, "lst_tri").Text = langue.get_texte("prenomLibelle")
+                                                    Cliquer(Controle(fen, "btn_rechercher"))
                                                     trouves.AddRange(liste.Items.Cast(Of DataRowView)().Select(Function(r) r(1).ToString()))
                                                     liste.SelectedIndex = 1
                                                     Cliquer(liste, "OnDoubleClick")
@@ -330,9 +326,9 @@ Public Class ElevesTests
         Dim libelle As String = Nothing
         Dim vues = Dialogue(Of Form_etablissement)(F.mnu_eleve_etablissement,
                                                    Sub(fen)
-                                                       libelle = Trouver(fen, "txt_libelle").Text
-                                                       Trouver(fen, "txt_ville").Text = "Villeurbanne"
-                                                       Cliquer(Trouver(fen, "btn_enregistrer"))
+                                                       libelle = Controle(fen, "txt_libelle").Text
+                                                       Controle(fen, "txt_ville").Text = "Villeurbanne"
+                                                       Cliquer(Controle(fen, "btn_enregistrer"))
                                                    End Sub)
         Assert.Single(vues)
         Assert.Equal("Collège Test", libelle)

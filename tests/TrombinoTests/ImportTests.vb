@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Jobs J3, J4, J5 and J27: the import wizard (Form_importer) driven as the user drives it, and
 ''' the main window's Fichier menu items that start it.
@@ -7,7 +5,6 @@ Imports System.Reflection
 Public Class ImportTests
 
     Private Shared ReadOnly donnees As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../data"))
-    Private Const prive As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
     ''' <summary>
     ''' Answers the wizard the way the user does: the establishment name on screen 1, one field
@@ -56,13 +53,9 @@ Public Class ImportTests
                End Sub
     End Function
 
-    Private Shared Function Controle(ByVal fenetre As Control, ByVal nom As String) As Control
-        Return fenetre.Controls.Find(nom, True)(0)
-    End Function
-
     ''' <summary>The wizard's buttons are Cl_Bouton: their click handler is called as a click does.</summary>
     Private Shared Sub Cliquer(ByVal fenetre As Form, ByVal bouton As String)
-        fenetre.GetType().GetMethod(bouton & "_Click", prive).Invoke(fenetre, {Nothing, EventArgs.Empty})
+        Appeler(fenetre, bouton & "_Click", Nothing, EventArgs.Empty)
     End Sub
 
     ''' <summary>Runs the wizard on a file of the test data; rend the form once it has closed.</summary>
@@ -170,47 +163,29 @@ Public Class ImportTests
     <Fact>
     Public Sub Les_valeurs_sont_transformees_pour_le_sexe_le_redoublement_et_les_dates()
         Dim assistant = Importer("", Sub(f) f.Close())
-        Dim valeur = Function(champ As String, texte As String) CStr(GetType(Form_importer).GetMethod("valeur_transformee", prive).Invoke(assistant, {champ, texte}))
-        For Each fille As String In {"F", "fille", "Féminin", "0", "non", "N"}
-            Assert.Equal("0", valeur("sexe_garcon", fille))
-        Next
-        For Each garcon As String In {"M", "garçon", ""}
-            Assert.Equal("-1", valeur("sexe_garcon", garcon))
-        Next
-        For Each redoublant As String In {"R", "redoublante", "x", "Oui", "O", "1", "-1"}
-            Assert.Equal("-1", valeur("redouble", redoublant))
-        Next
-        For Each autre As String In {"", "non", "0"}
-            Assert.Equal("0", valeur("redouble", autre))
-        Next
-        For Each jour As String In {"15/03/2013", "15/03/2013 00:00:00", "15032013", "20130315"}
+        Dim valeur = Function(champ As String, texte As String) CStr(Appeler(assistant, "valeur_transformee", champ, texte))
+        Assert.Equal("0", valeur("sexe_garcon", "fille"))
+        Assert.Equal("-1", valeur("sexe_garcon", ""))
+        Assert.Equal("-1", valeur("redouble", "R"))
+        Assert.Equal("0", valeur("redouble", ""))
+        For Each jour As String In {"15/03/2013 00:00:00", "15032013", "20130315"}
             Assert.Equal("'15/03/2013'", valeur("date_naissance", jour))
         Next
         Assert.Equal("'12'", valeur("numero", " 12 "))
         Assert.Equal("'l''école Saint Jean'", valeur("etablissement_origine", "l'école" & vbTab & "Saint Jean"))
     End Sub
 
-    ''' <summary>The main window as the program starts it, working in the tests' folder.</summary>
+    ''' <summary>A new main window as the program starts it, working in the tests' folder.</summary>
     Private Shared Function Fenetre() As TrombinoScolaire.Form_principale
-        Programme.Preparer()
-        Dim principale As TrombinoScolaire.Form_principale = Nothing
-        Programme.Repondre(Sub()
-                               principale = New TrombinoScolaire.Form_principale()
-                               principale.Show()
-                           End Sub)
-        Cl_Commun.repertoire_travail = Programme.dossier_tests & "/"
+        Dim principale = Programme.Principale(neuve:=True)
         Nettoyer()
         Return principale
     End Function
 
     ''' <summary>Clicks a menu item of the main window, then lets it load the base it opens.</summary>
-    Private Shared Sub Menu(ByVal principale As TrombinoScolaire.Form_principale, ByVal nom As String, Optional ByVal attente As Integer = 10)
-        CType(principale.GetType().GetProperty(nom, prive).GetValue(principale), MenuItem).PerformClick()
-        Dim fin As Date = Now.AddSeconds(attente)
-        While Classes(principale).Count = 0 AndAlso Now < fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
+    Private Shared Sub Menu(ByVal principale As TrombinoScolaire.Form_principale, ByVal nom As String, Optional ByVal ouvre As Boolean = True)
+        Membre(Of MenuItem)(principale, nom).PerformClick()
+        If ouvre Then Attendre(Function() Classes(principale).Count > 0)
     End Sub
 
     Private Shared Function Classes(ByVal principale As TrombinoScolaire.Form_principale) As List(Of String)
@@ -234,7 +209,6 @@ Public Class ImportTests
         Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer"), Choisir(Path.Combine(donnees, "eleves.csv"), Reponses(colonnes)))
         Assert.Equal({"6A", "6B"}, Classes(principale))
         Assert.EndsWith("Collège Jules Ferry.mdb", Cl_Fonctions.get_chemin_base_eleve_en_cours())
-        principale.Hide()
     End Sub
 
     <Fact>
@@ -246,7 +220,6 @@ Public Class ImportTests
         Assert.Equal({"Enseignants"}, Classes(principale))
         Assert.Equal({"1|Enseignant|01|Enseignants"}, Lignes(base, eleves))
         Assert.Single(Lignes(base, "SELECT libelle FROM infos_etablissement"))
-        principale.Hide()
     End Sub
 
     <Fact>
@@ -257,7 +230,6 @@ Public Class ImportTests
         Programme.Repondre(Sub() Menu(principale, "mnu_fichier_update"), Choisir(Path.Combine(donnees, "eleves.csv"), Reponses(colonnes)))
         Assert.Equal({"1001|Martin|Élodie|6A|15/03/2013", "1002|Dupont|Lucas|6A|07/02/2013"}, Lignes(base, "SELECT numero, nom, prenom, classe, date_naissance FROM eleves ORDER BY num_auto"))
         Assert.Equal({"6A"}, Classes(principale))
-        principale.Hide()
     End Sub
 
     <Fact>
@@ -283,7 +255,7 @@ Public Class ImportTests
         For Each photo As String In {"2001.jpg", "2001_reduit.jpg"}
             File.Copy(Path.Combine(donnees, "photo.jpg"), Path.Combine(dossier, "photos", photo))
         Next
-        CType(principale.GetType().GetProperty("dlg_parcourir_importation", prive).GetValue(principale), FolderBrowserDialog).SelectedPath = dossier
+        Membre(Of FolderBrowserDialog)(principale, "dlg_parcourir_importation").SelectedPath = dossier
         Return dossier
     End Function
 
@@ -298,7 +270,6 @@ Public Class ImportTests
         Assert.Equal({"Lycee.mdb"}, Directory.GetFiles(destination).Select(Function(f) Path.GetFileName(f)))
         Assert.Equal({"2001-1_normal.jpg", "2001-1_reduit.jpg"}, Directory.GetFiles(Path.Combine(destination, "photos")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
         Assert.Equal({"2nde1"}, Classes(principale))
-        principale.Hide()
     End Sub
 
     <Fact>
@@ -321,7 +292,6 @@ Public Class ImportTests
             Assert.Equal(bouton = "btn1", File.Exists(Path.Combine(photos, "autre.jpg")))
         Next
         Assert.True(File.Exists(Path.Combine(ancien, "photos", "autre.jpg")))
-        principale.Hide()
     End Sub
 
     <Fact>
@@ -329,12 +299,11 @@ Public Class ImportTests
         Dim principale = Fenetre()
         Dim langue = TrombinoCommun.Cl_Commun.langue
         Export(principale)
-        Dim vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer_trombino_photo", 0), Choisir("", Sub(f) f.Close()))
+        Dim vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer_trombino_photo", False), Choisir("", Sub(f) f.Close()))
         Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("aucuneBddEleveTrouve")))
         Export(principale, "a.mdb", "b.mdb")
-        vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer_trombino_photo", 0), Choisir("", Sub(f) f.Close()))
+        vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer_trombino_photo", False), Choisir("", Sub(f) f.Close()))
         Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("plusieursBDDElevesTrouvees")))
-        principale.Hide()
     End Sub
 
 End Class

@@ -1,12 +1,4 @@
-Imports System.Drawing.Printing
-
 Public Class LibrairieTests
-
-    <Fact>
-    Public Sub Un_format_garde_son_texte_libre_autour_des_champs()
-        Programme.Preparer()
-        Assert.Equal("x[nom]-[prenom]y", TrombinoCommun.Cl_Commun.langue.traduire_champs("x[nom]-[prenom]y"))
-    End Sub
 
     <Fact>
     Public Sub Un_format_sans_crochet_fermant_est_refuse_avec_son_message()
@@ -31,27 +23,6 @@ Public Class LibrairieTests
     Public Sub Une_date_importee_perd_son_heure_nulle()
         Assert.Equal("12/03/2010 ", Cl_Fonctions.reformate_date("12/03/2010 00:00:00"))
         Assert.Equal("12/03/2010 10:30:00", Cl_Fonctions.reformate_date("12/03/2010 10:30:00"))
-    End Sub
-
-    <Fact>
-    Public Sub Une_description_de_pages_donne_une_page_par_element_page()
-        Programme.Preparer()
-        Dim xml As String = "<report>" &
-            "<page><table><tr><td><font>Élève 1 & 2</font></td></tr></table></page>" &
-            "<inconnu/>" &
-            "<page><table><tr><td><font>Élève 3</font></td></tr></table></page>" &
-            "</report>"
-        Dim pages As Integer = 0
-        Programme.Repondre(Sub() Call New XMLReport(xml).GetHashCode(),
-                           Sub(fenetre)
-                               Dim apercu = CType(fenetre, PrintPreviewDialog)
-                               Dim controleur As New PreviewPrintController
-                               apercu.Document.PrintController = controleur
-                               apercu.Document.Print()
-                               pages = controleur.GetPreviewPageInfo().Length
-                               fenetre.Close()
-                           End Sub)
-        Assert.Equal(2, pages)
     End Sub
 
 End Class

@@ -9,21 +9,14 @@ Imports System.Reflection
 Public Class ListesTests
 
     Private Const Cache As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-    Private Shared fenetre As TrombinoScolaire.Form_principale
     ''' <summary>La taille de la dernière page dessinée par Apercu.</summary>
     Private Shared taille_page As Size
     ''' <summary>Les pages envoyées à l'imprimante par le bouton Imprimer de l'aperçu (Apercu avec imprimer).</summary>
     Private Shared pages_imprimees As Integer
 
-    ''' <summary>La fenêtre principale, montrée une fois comme au démarrage (son Load).</summary>
     Private Shared ReadOnly Property F As TrombinoScolaire.Form_principale
         Get
-            Programme.Preparer()
-            If fenetre Is Nothing Then
-                fenetre = New TrombinoScolaire.Form_principale
-                Programme.Repondre(Sub() fenetre.Show())
-            End If
-            Return fenetre
+            Return Programme.Principale()
         End Get
     End Property
 
@@ -32,10 +25,6 @@ Public Class ListesTests
             bouton.Checked = True
         Next
     End Sub
-
-    Private Shared Function Appeler(ByVal methode As String, ByVal ParamArray arguments() As Object) As Object
-        Return GetType(TrombinoScolaire.Form_principale).GetMethod(methode, Cache).Invoke(F, arguments)
-    End Function
 
     ''' <summary>
     ''' Une base neuve avec un établissement, les élèves donnés (numéro, nom, classe, option) et une
@@ -144,7 +133,7 @@ Public Class ListesTests
         Dim dossier = College("fiches", Classe("6A", 3).Concat(Classe("6B", 1, 2001)))
         Choisir(F.opt_liste_individuelle_informations, F.opt_liste_individuelle_classe, F.opt_liste_individuelle_tri_nom)
         Dim messages As New List(Of String)
-        Dim pages = Apercu(Sub() Appeler("afficher_liste_individuelle_thread", New List(Of String), New List(Of String) From {"6A"}, True), messages)
+        Dim pages = Apercu(Sub() Appeler(F, "afficher_liste_individuelle_thread", New List(Of String), New List(Of String) From {"6A"}, True), messages)
         Assert.Empty(messages)
         Assert.Equal(3, pages.Length)
         For i As Integer = 0 To 2
@@ -163,7 +152,7 @@ Public Class ListesTests
         For Each periode In {New With {.choix = F.opt_liste_individuelle_trimestriel, .images = {"premier_trimestre", "deuxieme_trimestre", "troisieme_trimestre"}},
                              New With {.choix = F.opt_liste_individuelle_semestrielle, .images = {"premier_semestre", "deuxieme_semestre"}}}
             Choisir(periode.choix, F.opt_liste_individuelle_choix_eleves, F.opt_liste_individuelle_tri_numero)
-            Dim pages = Apercu(Sub() Appeler("afficher_liste_individuelle_thread", New List(Of String) From {"2"}, New List(Of String), False))
+            Dim pages = Apercu(Sub() Appeler(F, "afficher_liste_individuelle_thread", New List(Of String) From {"2"}, New List(Of String), False))
             Dim page = Contenu(pages.Single())
             Assert.Contains("Eleve1002 Prénom", page)
             Assert.Equal(periode.images.Select(Function(i) "img " & Application.StartupPath & "\images\" & i & ".gif"), page.Where(Function(x) x.Contains("\images\")))
@@ -175,7 +164,7 @@ Public Class ListesTests
     Public Sub La_liste_simplifiee_d_une_classe_montre_photos_et_noms()
         Dim dossier = College("simplifiee", Classe("6A", 3).Concat(Classe("6B", 1, 2001)))
         Choisir(F.opt_liste_classe_simplifie, F.opt_liste_classe_classe)
-        Dim page = Contenu(Apercu(Sub() Appeler("afficher_liste_classe_thread", New List(Of String) From {"6A"}, "", False, True)).Single())
+        Dim page = Contenu(Apercu(Sub() Appeler(F, "afficher_liste_classe_thread", New List(Of String) From {"6A"}, "", False, True)).Single())
         Assert.Equal("6A", Titre(page))
         For n As Integer = 1001 To 1003
             Assert.Contains("img " & dossier & "\photos\" & n & "-1_normal.jpg", page)
@@ -192,7 +181,7 @@ Public Class ListesTests
         Try
             For Each cas In {New With {.paysage = False, .colonnes = 5, .lignes = 5}, New With {.paysage = True, .colonnes = 7, .lignes = 3}}
                 TrombinoScolaire.Cl_Commun.impression_paysage = cas.paysage
-                Dim lignes = Enfants(Enfants(Apercu(Sub() Appeler("afficher_liste_classe_thread", New List(Of String) From {"6A"}, "", False, False)).Single())(0))
+                Dim lignes = Enfants(Enfants(Apercu(Sub() Appeler(F, "afficher_liste_classe_thread", New List(Of String) From {"6A"}, "", False, False)).Single())(0))
                 Assert.Equal(cas.paysage, taille_page.Width > taille_page.Height)
                 Assert.Equal(1 + cas.lignes, lignes.Length)
                 Assert.All(lignes.Skip(1), Sub(ligne) Assert.Equal(cas.colonnes, Enfants(ligne).Length))
@@ -206,7 +195,7 @@ Public Class ListesTests
     Public Sub La_liste_complete_de_quelques_classes_donne_une_page_par_classe()
         Dim dossier = College("complete", Classe("6A", 2).Concat(Classe("6B", 1, 2001)).Concat(Classe("5A", 1, 3001)))
         Choisir(F.opt_liste_classe_complet, F.opt_liste_classe_choix, F.opt_liste_classe_tri_nom)
-        Dim pages = Apercu(Sub() Appeler("afficher_liste_classe_thread", New List(Of String) From {"6A", "6B"}, "", False, True)).Select(AddressOf Contenu).ToList()
+        Dim pages = Apercu(Sub() Appeler(F, "afficher_liste_classe_thread", New List(Of String) From {"6A", "6B"}, "", False, True)).Select(AddressOf Contenu).ToList()
         Assert.Equal({"6A", "6B"}, pages.Select(AddressOf Titre))
         Assert.Equal({"Eleve1001 Prénom", "Eleve1002 Prénom"}, pages(0).Where(Function(x) x.StartsWith("Eleve")))
         Assert.Contains("img " & dossier & "\photos\2001-1_normal.jpg", pages(1))
@@ -217,7 +206,7 @@ Public Class ListesTests
     Public Sub Les_pochettes_d_une_option_par_niveau_regroupent_ses_eleves()
         College("pochettes", Classe("6A", 2, 1001, "LATIN").Concat(Classe("6A", 1, 1003)).Concat(Classe("5B", 1, 2001, "LATIN")))
         Choisir(F.opt_liste_classe_pochettes, F.opt_liste_classe_option_niveau, F.opt_liste_classe_tri_numero)
-        Dim pages = Apercu(Sub() Appeler("afficher_liste_classe_thread", New List(Of String), "LATIN", True, True)).Select(AddressOf Contenu).ToList()
+        Dim pages = Apercu(Sub() Appeler(F, "afficher_liste_classe_thread", New List(Of String), "LATIN", True, True)).Select(AddressOf Contenu).ToList()
         Assert.Equal({"LATIN (5)", "LATIN (6)"}, pages.Select(AddressOf Titre))
         Assert.Equal({"Eleve2001"}, pages(0).Where(Function(x) x.StartsWith("Eleve")))
         Assert.Equal({"Eleve1001", "1001", "Eleve1002", "1002"}, pages(1).Where(Function(x) x.StartsWith("Eleve") OrElse x.StartsWith("100")))
@@ -227,7 +216,7 @@ Public Class ListesTests
     Public Sub La_liste_de_tous_les_eleves_tient_63_lignes_par_page()
         College("tous", Classe("6A", 40).Concat(Classe("5A", 24, 2001)))
         Choisir(F.opt_liste_complete_tri_numero)
-        Dim pages = Apercu(Sub() Appeler("afficher_liste_complete_thread"), imprimer:=True).Select(AddressOf Contenu).ToList()
+        Dim pages = Apercu(Sub() Appeler(F, "afficher_liste_complete_thread"), imprimer:=True).Select(AddressOf Contenu).ToList()
         Assert.Equal(2, pages.Count)
         Assert.Equal(2, pages_imprimees)
         Assert.Contains("page 1/2", pages(0))
@@ -244,9 +233,9 @@ Public Class ListesTests
         Dim image As String = Path.Combine(Application.StartupPath, "Tpictures.dll")
         File.Move(image, image & ".cache")
         Try
-            For Each liste As Action In {Sub() Appeler("afficher_liste_individuelle_thread", New List(Of String), New List(Of String) From {"6A"}, True),
-                                         Sub() Appeler("afficher_liste_classe_thread", New List(Of String) From {"6A"}, "", False, True),
-                                         Sub() Appeler("afficher_liste_complete_thread")}
+            For Each liste As Action In {Sub() Appeler(F, "afficher_liste_individuelle_thread", New List(Of String), New List(Of String) From {"6A"}, True),
+                                         Sub() Appeler(F, "afficher_liste_classe_thread", New List(Of String) From {"6A"}, "", False, True),
+                                         Sub() Appeler(F, "afficher_liste_complete_thread")}
                 Dim messages As New List(Of String)
                 Assert.Empty(Apercu(liste, messages))
                 Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("impossibleAfficherListe") & " " & TrombinoScolaire.Cl_Commun.nom_image_pour_listes, messages.Single())
@@ -262,16 +251,16 @@ Public Class ListesTests
         Dim messages As New List(Of String)
         Choisir(F.opt_liste_classe_option)
         F.lst_liste_classe_options.SelectedIndex = -1
-        messages.AddRange(Programme.Repondre(Sub() Appeler("afficher_liste_classe")))
+        messages.AddRange(Programme.Repondre(Sub() Appeler(F, "afficher_liste_classe")))
         Choisir(F.opt_liste_classe_choix)
         F.lst_liste_classe_choix_classes.SetItemChecked(0, False)
-        messages.AddRange(Programme.Repondre(Sub() Appeler("afficher_liste_classe")))
+        messages.AddRange(Programme.Repondre(Sub() Appeler(F, "afficher_liste_classe")))
         Choisir(F.opt_liste_individuelle_choix_eleves)
         F.lst_liste_individuelle_choix_eleves.SetItemChecked(0, False)
-        messages.AddRange(Programme.Repondre(Sub() Appeler("afficher_liste_individuelle")))
+        messages.AddRange(Programme.Repondre(Sub() Appeler(F, "afficher_liste_individuelle")))
         TrombinoScolaire.Cl_Commun.liste_ouverte_en_cours = True
         Try
-            messages.AddRange(Programme.Repondre(Sub() Appeler("afficher_liste_complete")))
+            messages.AddRange(Programme.Repondre(Sub() Appeler(F, "afficher_liste_complete")))
         Finally
             TrombinoScolaire.Cl_Commun.liste_ouverte_en_cours = False
         End Try
@@ -290,7 +279,7 @@ Public Class ListesTests
         Assert.Equal("Eleve1001 Prénom, Eleve1003 Prénom", choix.Text)
         Dim panneau = F.pnl_ouverture_liste
         Dim pages = Apercu(Sub()
-                               Appeler("afficher_liste_individuelle")
+                               Appeler(F, "afficher_liste_individuelle")
                                Attendre(Function() Not panneau.Visible)
                            End Sub).Select(AddressOf Contenu).ToList()
         Assert.Equal({"Eleve1001 Prénom", "Eleve1003 Prénom"}, pages.Select(Function(p) p.First(Function(x) x.StartsWith("Eleve"))))

@@ -8,36 +8,15 @@ Imports System.Reflection
 Public Class PhotosTests
     Implements IDisposable
 
-    Private Shared fenetre As TrombinoScolaire.Form_principale
-
     ''' <summary>
-    ''' Après chaque test, la base est fermée, la fenêtre défaite et les réglages qu'enregistre
+    ''' Après chaque test, la fenêtre principale est défaite et les réglages qu'enregistre
     ''' l'ouverture d'une base (dernier fichier, police absente ici) remis pour les tests suivants.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        If fenetre Is Nothing Then Return
-        fenetre.fermer_connexion_base_eleves()
-        fenetre.Dispose()
-        fenetre = Nothing
+        Programme.Defaire()
         TrombinoScolaire.Cl_Commun.fichier_a_ouvrir_auto = ""
         TrombinoScolaire.Cl_Commun.police_listes = "Arial"
     End Sub
-
-    ''' <summary>La fenêtre principale, montrée comme au démarrage (Load → charger_formulaire).</summary>
-    Private Shared Function Principale() As TrombinoScolaire.Form_principale
-        Programme.Preparer()
-        If fenetre Is Nothing Then
-            fenetre = New TrombinoScolaire.Form_principale
-            Programme.Repondre(Sub() fenetre.Show())
-        End If
-        TrombinoCommun.Cl_Commun.repertoire_travail = Programme.dossier_tests & "/"
-        Return fenetre
-    End Function
-
-    ''' <summary>Un contrôle (Friend) d'une fenêtre.</summary>
-    Private Shared Function C(ByVal f As Form, ByVal nom As String) As Object
-        Return f.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(f)
-    End Function
 
     ''' <summary>Un vrai JPEG largeur x hauteur, bleu, avec une bande rouge sur son bord gauche.</summary>
     Private Shared Sub Jpeg(ByVal chemin As String, ByVal largeur As Integer, ByVal hauteur As Integer)
@@ -89,15 +68,15 @@ Public Class PhotosTests
         f.fermer_connexion_base_eleves()
         Programme.Repondre(Sub()
                                f.ouvrir_base_eleve(chemin, True)
-                               Attendre(Function() CType(C(f, "lst_eleves"), ComboBox).SelectedIndex > -1)
+                               Attendre(Function() Membre(Of ComboBox)(f, "lst_eleves").SelectedIndex > -1)
                            End Sub)
         Return photos
     End Function
 
     ''' <summary>Choisit l'élève dont le texte est donné dans la liste des élèves de la classe en cours.</summary>
     Private Shared Sub Choisir(ByVal f As Form, ByVal classe As String, ByVal eleve As String)
-        CType(C(f, "lst_classes"), ComboBox).SelectedValue = classe
-        Dim liste = CType(C(f, "lst_eleves"), ComboBox)
+        Membre(Of ComboBox)(f, "lst_classes").SelectedValue = classe
+        Dim liste = Membre(Of ComboBox)(f, "lst_eleves")
         liste.SelectedIndex = liste.FindStringExact(eleve)
         Application.DoEvents()
     End Sub
@@ -127,8 +106,8 @@ Public Class PhotosTests
         File.SetLastWriteTime(Path.Combine(dossier, "b.jpg"), New Date(2020, 1, 3))
         File.SetLastWriteTime(Path.Combine(dossier, "a.jpeg"), New Date(2020, 1, 1))
         File.SetLastWriteTime(Path.Combine(dossier, "c.bmp"), New Date(2020, 1, 2))
-        Dim repertoire = CType(C(f, "txt_repertoire_photo"), TextBox)
-        Dim liste = CType(C(f, "pnl_liste_photos"), Panel)
+        Dim repertoire = Membre(Of TextBox)(f, "txt_repertoire_photo")
+        Dim liste = Membre(Of Panel)(f, "pnl_liste_photos")
 
         repertoire.Text = dossier
         Dim vues = Programme.Repondre(Sub() Appeler(f, "ouvrir_repertoire_photo"))
@@ -156,7 +135,7 @@ Public Class PhotosTests
 
         Dim vues = Glisser(f, nouvelle, Sub(fen)
                                             temporaire = File.Exists(Path.Combine(Programme.dossier_tests, "droite.jpg"))
-                                            CType(C(fen, "opt_droite"), RadioButton).Checked = True
+                                            Membre(Of RadioButton)(fen, "opt_droite").Checked = True
                                             Appeler(fen, "valider_rotation")
                                         End Sub)
 
@@ -167,7 +146,7 @@ Public Class PhotosTests
         Assert.True(EstRouge(normale, 150, 10))
         Assert.Equal(New Size(150, 200), Taille(Path.Combine(photos, "101-1_reduit.jpg")))
         Assert.False(File.Exists(Path.Combine(Programme.dossier_tests, "droite.jpg")))
-        Assert.NotNull(CType(C(f, "img_photo_eleve"), PictureBox).Image)
+        Assert.NotNull(Membre(Of PictureBox)(f, "img_photo_eleve").Image)
         Assert.True(f.Enabled)
     End Sub
 
@@ -187,8 +166,8 @@ Public Class PhotosTests
         Assert.True(f.Enabled)
 
         Glisser(f, nouvelle, Sub(fen)
-                                 CType(C(fen, "opt_gauche"), RadioButton).Checked = True
-                                 CType(C(fen, "chk_memoriser"), CheckBox).Checked = True
+                                 Membre(Of RadioButton)(fen, "opt_gauche").Checked = True
+                                 Membre(Of CheckBox)(fen, "chk_memoriser").Checked = True
                                  Appeler(fen, "valider_rotation")
                              End Sub)
         Jpeg(nouvelle, 200, 100)
@@ -205,7 +184,7 @@ Public Class PhotosTests
         Dim f = Principale()
         Dim photos As String = OuvrirCollege("photos-supprimer")
         Choisir(f, "5B", "Petit Louis")
-        Assert.NotNull(CType(C(f, "img_photo_eleve"), PictureBox).Image)
+        Assert.NotNull(Membre(Of PictureBox)(f, "img_photo_eleve").Image)
 
         Dim vues = Programme.Repondre(Sub() Appeler(f, "confirmer_supprimer_photo_eleve"),
                                       Sub(fen)
@@ -216,7 +195,7 @@ Public Class PhotosTests
         Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("confirmationSuppressionPhotoEleve"), Assert.Single(vues))
         Assert.Empty(Directory.GetFiles(photos, "201-*"))
         Assert.True(File.Exists(Path.Combine(photos, "101-1_normal.jpg")))
-        Assert.Null(CType(C(f, "img_photo_eleve"), PictureBox).Image)
+        Assert.Null(Membre(Of PictureBox)(f, "img_photo_eleve").Image)
     End Sub
 
     <Fact>
@@ -232,7 +211,7 @@ Public Class PhotosTests
                                           Attendre(Function() Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom_photo)().Any())
                                           Dim zoom = Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom_photo)().FirstOrDefault()
                                           If zoom Is Nothing Then fen.Close() : Return
-                                          photo = CType(C(zoom, "img_photo_zoom"), PictureBox)
+                                          photo = Membre(Of PictureBox)(zoom, "img_photo_zoom")
                                           If photo.Image IsNot Nothing Then agrandie = photo.Image.Size
                                           Appeler(zoom, "img_photo_zoom_Click", photo, EventArgs.Empty)
                                       End Sub)
@@ -241,7 +220,7 @@ Public Class PhotosTests
         Assert.Equal(New Size(300, 400), agrandie)
         Assert.Null(photo.Image)
         Assert.Empty(Application.OpenForms.OfType(Of TrombinoCommun.Form_zoom)())
-        Assert.NotNull(CType(C(f, "img_photo_eleve"), PictureBox).Image)
+        Assert.NotNull(Membre(Of PictureBox)(f, "img_photo_eleve").Image)
     End Sub
 
     ''' <summary>J14 derrière le contrôle de démo : la fenêtre construite comme FP.4 la construit.</summary>
@@ -268,13 +247,13 @@ Public Class PhotosTests
         If Directory.Exists(sortie) Then Directory.Delete(sortie, True)
         Directory.CreateDirectory(sortie)
         Dim export = Exporter(f)
-        CType(C(export, "opt_format_perso"), RadioButton).Checked = True
-        CType(C(export, "txt_format_perso"), TextBox).Text = "[classe]-[nom] [prenom]"
-        CType(C(export, "opt_qualite_maximale"), RadioButton).Checked = True
-        CType(C(export, "chk_inlcure_photo_classe"), CheckBox).Checked = True
-        CType(C(export, "dlg_parcourir_export"), FolderBrowserDialog).SelectedPath = sortie
+        Membre(Of RadioButton)(export, "opt_format_perso").Checked = True
+        Membre(Of TextBox)(export, "txt_format_perso").Text = "[classe]-[nom] [prenom]"
+        Membre(Of RadioButton)(export, "opt_qualite_maximale").Checked = True
+        Membre(Of CheckBox)(export, "chk_inlcure_photo_classe").Checked = True
+        Membre(Of FolderBrowserDialog)(export, "dlg_parcourir_export").SelectedPath = sortie
         vues = Programme.Repondre(Sub()
-                                      CType(C(export, "coch_generer_ardoise"), CheckBox).Checked = True
+                                      Membre(Of CheckBox)(export, "coch_generer_ardoise").Checked = True
                                       Appeler(export, "exporter_photos")
                                   End Sub,
                                   Sub(fen)
@@ -318,7 +297,7 @@ Public Class PhotosTests
         Dim sortie As String = Path.Combine(Programme.dossier_tests, "photos-noms-sortie")
         If Directory.Exists(sortie) Then Directory.Delete(sortie, True)
         Dim export = Exporter(f)
-        CType(C(export, "opt_pour_classe"), RadioButton).Checked = True
+        Membre(Of RadioButton)(export, "opt_pour_classe").Checked = True
         Dim nb As TrombinoCommun.Form_exporter_photos.Nb_photos
 
         Dim vues = Programme.Repondre(Sub() nb = export.exporter_photos_format("x[numero]_[nom]y", sortie, False, "", "5B", False, True))

@@ -84,6 +84,41 @@ Public Module Programme
         End While
     End Sub
 
+    Private fenetre As TrombinoScolaire.Form_principale
+
+    ''' <summary>
+    ''' La fenêtre principale, montrée comme au démarrage (son Load), travaillant dans dossier_tests ;
+    ''' une neuve si neuve ou si la précédente a été défaite.
+    ''' </summary>
+    Public Function Principale(Optional ByVal neuve As Boolean = False) As TrombinoScolaire.Form_principale
+        Preparer()
+        If neuve Then Defaire()
+        If fenetre Is Nothing Then
+            fenetre = New TrombinoScolaire.Form_principale
+            Repondre(Sub() fenetre.Show())
+        End If
+        TrombinoCommun.Cl_Commun.repertoire_travail = dossier_tests & "/"
+        Return fenetre
+    End Function
+
+    ''' <summary>Ferme la base de la fenêtre principale et la défait (sans passer par quitter, qui termine le processus).</summary>
+    Public Sub Defaire()
+        If fenetre Is Nothing Then Return
+        fenetre.fermer_connexion_base_eleves()
+        fenetre.Dispose()
+        fenetre = Nothing
+    End Sub
+
+    ''' <summary>Un contrôle d'une fenêtre, cherché parmi tous ses enfants.</summary>
+    Public Function Controle(ByVal fenetre As Control, ByVal nom As String) As Control
+        Return fenetre.Controls.Find(nom, True)(0)
+    End Function
+
+    ''' <summary>Un membre (Friend) d'un objet du programme : un contrôle, un menu, une boîte de dialogue.</summary>
+    Public Function Membre(Of T)(ByVal objet As Object, ByVal nom As String) As T
+        Return CType(objet.GetType().GetProperty(nom, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(objet), T)
+    End Function
+
     ''' <summary>Une méthode, même privée, d'un objet du programme, comme ses gestionnaires l'appellent.</summary>
     Public Function Appeler(ByVal objet As Object, ByVal nom As String, ParamArray arguments() As Object) As Object
         Return objet.GetType().GetMethod(nom, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(objet, arguments)
