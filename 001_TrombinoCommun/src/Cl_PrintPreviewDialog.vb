@@ -6,7 +6,8 @@ Public Class Cl_PrintPreviewDialog
 
     ''' <summary>
     ''' Le bouton Imprimer (premier bouton de la barre) de l'aperçu de Mono n'imprime rien : son clic
-    ''' imprime ici le document, vers l'imprimante et non vers l'aperçu que Mono laisse en contrôleur.
+    ''' imprime ici les pages telles que l'aperçu les dessine, en images, car libgdiplus place les
+    ''' textes d'une page d'imprimante à environ 100/72 de leurs coordonnées.
     ''' </summary>
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
@@ -17,8 +18,17 @@ Public Class Cl_PrintPreviewDialog
 
     Private Sub imprimer()
         Dim controleur_apercu As Printing.PrintController = Document.PrintController
-        Document.PrintController = New Printing.StandardPrintController
+        Dim apercu As New Printing.PreviewPrintController
+        Document.PrintController = apercu
         Document.Print()
         Document.PrintController = controleur_apercu
+        ' Des copies : dessiner l'image même de l'aperçu arrête Mono.
+        Dim pages As New Queue(Of Image)(apercu.GetPreviewPageInfo().Select(Function(page) New Bitmap(page.Image)))
+        Dim feuilles As New Printing.PrintDocument With {.DocumentName = Document.DocumentName, .PrinterSettings = Document.PrinterSettings, .DefaultPageSettings = Document.DefaultPageSettings}
+        AddHandler feuilles.PrintPage, Sub(sender, e)
+                                           e.Graphics.DrawImage(pages.Dequeue(), e.PageBounds)
+                                           e.HasMorePages = pages.Count > 0
+                                       End Sub
+        feuilles.Print()
     End Sub
 End Class

@@ -300,7 +300,7 @@ Partial Public Class Form_principale
             ' Reloading from the configuration file discards any unsaved edits made in the
             ' settings controls.
             charger_configuration()
-            lst_polices.SelectedValue = Cl_Commun.police_listes
+            lst_polices.SelectedValue = If(Cl_Commun.police_listes, "")
             afficher_menu(img_eleves, etat_click)
             afficher_eleves()
         Catch ex As Exception

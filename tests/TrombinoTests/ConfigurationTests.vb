@@ -82,6 +82,11 @@ Public Class ConfigurationTests
                 Assert.Equal(TrombinoScolaire.Cl_Commun.police_listes, CStr(polices.SelectedValue))
                 Assert.Equal(9D, Membre(Of NumericUpDown)(f, "lst_tailles_polices").Value)
                 Assert.True(Membre(Of CheckBox)(f, "coch_imprime_paysage").Checked)
+
+                ' Sans police enregistrée (Arial n'est pas installée ici), le choix est défait sans erreur.
+                TrombinoScolaire.Cl_Commun.police_listes = Nothing
+                Assert.Empty(Programme.Repondre(Sub() Appeler(f, "annuler_configuration")))
+                Assert.Equal(-1, polices.SelectedIndex)
             End Sub)
     End Sub
 

@@ -9,10 +9,8 @@ Imports System.Reflection
 Public Class ListesTests
 
     Private Const Cache As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-    ''' <summary>La taille de la dernière page dessinée par Apercu.</summary>
-    Private Shared taille_page As Size
-    ''' <summary>Les pages envoyées à l'imprimante par le bouton Imprimer de l'aperçu (Apercu avec imprimer).</summary>
-    Private Shared pages_imprimees As Integer
+    ''' <summary>La dernière page dessinée par Apercu.</summary>
+    Private Shared derniere_page As Bitmap
 
     Private Shared ReadOnly Property F As TrombinoScolaire.Form_principale
         Get
@@ -95,8 +93,6 @@ Public Class ListesTests
                             Dim rapport = CType(champ.GetValue(document), PrintPageEventHandler).Target
                             pages = CType(GetType(XMLReport).GetField("elements", Cache).GetValue(rapport), TagElement())
                             If imprimer Then
-                                pages_imprimees = 0
-                                AddHandler document.PrintPage, Sub(s, e) If Not document.PrintController.IsPreview Then pages_imprimees += 1
                                 Dim barre = fen.Controls.OfType(Of ToolBar)().Single()
                                 GetType(ToolBar).GetMethod("OnButtonClick", Cache).Invoke(barre, {New ToolBarButtonClickEventArgs(barre.Buttons(0))})
                             End If
@@ -104,7 +100,7 @@ Public Class ListesTests
                             document.PrintController = controleur
                             document.Print()
                             dessinees = controleur.GetPreviewPageInfo().Length
-                            If dessinees > 0 Then taille_page = controleur.GetPreviewPageInfo().Last().Image.Size
+                            If dessinees > 0 Then derniere_page = CType(controleur.GetPreviewPageInfo().Last().Image, Bitmap)
                             fen.Close()
                         End Sub
                     If fen.InvokeRequired Then fen.Invoke(lire) Else lire()
@@ -182,7 +178,7 @@ Public Class ListesTests
             For Each cas In {New With {.paysage = False, .colonnes = 5, .lignes = 5}, New With {.paysage = True, .colonnes = 7, .lignes = 3}}
                 TrombinoScolaire.Cl_Commun.impression_paysage = cas.paysage
                 Dim lignes = Enfants(Enfants(Apercu(Sub() Appeler(F, "afficher_liste_classe_thread", New List(Of String) From {"6A"}, "", False, False)).Single())(0))
-                Assert.Equal(cas.paysage, taille_page.Width > taille_page.Height)
+                Assert.Equal(cas.paysage, derniere_page.Width > derniere_page.Height)
                 Assert.Equal(1 + cas.lignes, lignes.Length)
                 Assert.All(lignes.Skip(1), Sub(ligne) Assert.Equal(cas.colonnes, Enfants(ligne).Length))
             Next
@@ -216,9 +212,20 @@ Public Class ListesTests
     Public Sub La_liste_de_tous_les_eleves_tient_63_lignes_par_page()
         College("tous", Classe("6A", 40).Concat(Classe("5A", 24, 2001)))
         Choisir(F.opt_liste_complete_tri_numero)
+        Dim debut As Date = Date.Now
         Dim pages = Apercu(Sub() Appeler(F, "afficher_liste_complete_thread"), imprimer:=True).Select(AddressOf Contenu).ToList()
         Assert.Equal(2, pages.Count)
-        Assert.Equal(2, pages_imprimees)
+        ' L'imprimante PDF de CUPS écrit dans ~/PDF la page 2, celle d'Eleve2024, en image telle que l'aperçu la montre.
+        Dim pdf As FileInfo = Nothing
+        Attendre(Function()
+                     pdf = Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")).GetFiles("*.pdf").Where(Function(x) x.LastWriteTime > debut).OrderBy(Function(x) x.LastWriteTime).LastOrDefault()
+                     Return pdf IsNot Nothing AndAlso File.ReadAllText(pdf.FullName).TrimEnd().EndsWith("%%EOF")
+                 End Function)
+        Process.Start("pdfimages", "-png -f 2 -l 2 """ & pdf.FullName & """ " & Programme.dossier_tests & "/imprimee").WaitForExit()
+        Using imprimee As New Bitmap(Programme.dossier_tests & "/imprimee-000.png")
+            Assert.Equal(derniere_page.Size, imprimee.Size)
+            Assert.Equal(0, Enumerable.Range(0, imprimee.Width * imprimee.Height).Count(Function(i) imprimee.GetPixel(i Mod imprimee.Width, i \ imprimee.Width).R <> derniere_page.GetPixel(i Mod imprimee.Width, i \ imprimee.Width).R))
+        End Using
         Assert.Contains("page 1/2", pages(0))
         Assert.Contains("page 2/2", pages(1))
         Assert.Equal(Enumerable.Range(1001, 40).Concat(Enumerable.Range(2001, 23)).Select(Function(n) " Eleve" & n), pages(0).Where(Function(x) x.StartsWith(" Eleve")))
