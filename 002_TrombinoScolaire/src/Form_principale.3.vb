@@ -839,6 +839,7 @@ Partial Public Class Form_principale
                         lst_classes.SelectedValue = Cl_Commun.eleve_en_cours.classe
                         lst_eleves.SelectedValue = Cl_Commun.eleve_en_cours.num_auto
                     End If
+                    charger_donnees_eleves_memorisees(False)
                     ' met a jour l'eleve en cours dans la liste
                     lst_eleves.Items(lst_eleves.SelectedIndex).row(2) = Cl_Commun.eleve_en_cours
                     ' Saving is disabled until the next edit calls activer_enregistrement_eleve

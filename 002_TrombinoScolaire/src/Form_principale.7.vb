@@ -369,17 +369,18 @@ Partial Public Class Form_principale
             'liberer les photos de l'eleve selectionne si sont presentes dans la liste
             If (pnl_photos.Visible And pnl_liste_photos.Controls.Count > 1) Then
                 ' This appends to the field itself, so repertoire_photo_ouvert keeps the trailing
-                ' backslash afterwards. The comparison that follows is an exact, case-sensitive
-                ' string match.
+                ' backslash afterwards. The comparison that follows makes the separators alike
+                ' ("/" from the folder dialog under Mono, "\" from get_repertoire_photo).
                 If Not (repertoire_photo_ouvert.EndsWith("\")) Then
                     repertoire_photo_ouvert &= "\"
                 End If
 
-                If (repertoire_photo_ouvert = get_repertoire_photo()) Then
+                If (repertoire_photo_ouvert.Replace("\", "/") = get_repertoire_photo().Replace("\", "/")) Then
                     'supprimer les photos de la liste
                     For i_photo As Integer = pnl_liste_photos.Controls.Count - 1 To 0 Step -1
                         Dim photo_eleve As Cl_Photo = pnl_liste_photos.Controls(i_photo)
                         photo_eleve.image.Image.Dispose()
+                        photo_eleve.image.Image = Nothing
                     Next
 
                     pnl_liste_photos.Controls.Clear()

@@ -267,6 +267,9 @@ Public Class ElevesTests
         Assert.Equal("06/07/2013 Paris Lyon Allemand Interne 6A", Valeur("SELECT date_naissance & ' ' & lieu_naissance & ' ' & ville_responsable_legal & ' ' & langue1 & ' ' & regime & ' ' & classe FROM eleves WHERE numero = '1002'"))
         Assert.False(enregistrer.Enabled)
         Assert.Equal("Bernard Emma", F.lst_eleves.Text)
+        F.txt_lieu_naissance.Text = "Lille"
+        Assert.Empty(Programme.Repondre(Sub() enregistrer.PerformClick()))
+        Assert.Equal("Allemand Interne", F.lst_langues_vivantes1.Text & " " & F.lst_regimes.Text)
     End Sub
 
     <Fact>

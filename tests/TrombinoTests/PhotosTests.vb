@@ -99,7 +99,7 @@ Public Class PhotosTests
         Dim dossier As String = Path.Combine(Programme.dossier_tests, "photos-nouvelles")
         If Directory.Exists(dossier) Then Directory.Delete(dossier, True)
         Directory.CreateDirectory(dossier)
-        For Each nom As String In {"b.jpg", "a.jpeg", "c.bmp"}
+        For Each nom As String In {"b.jpg", "a.jpeg", "c.bmp", "d.JPG"}
             Jpeg(Path.Combine(dossier, nom), 400, 300)
         Next
         File.WriteAllText(Path.Combine(dossier, "notes.txt"), "")
@@ -114,7 +114,7 @@ Public Class PhotosTests
 
         Assert.Empty(vues)
         Dim vignettes = liste.Controls.Cast(Of TrombinoCommun.Cl_Photo)().ToList()
-        Assert.Equal({"a.jpeg", "c.bmp", "b.jpg"}, vignettes.Select(Function(v) v.Controls.OfType(Of Label)().Single().Text).ToArray())
+        Assert.Equal({"a.jpeg", "c.bmp", "b.jpg", "d.JPG"}, vignettes.Select(Function(v) v.Controls.OfType(Of Label)().Single().Text).ToArray())
         Assert.All(vignettes, Sub(v) Assert.NotNull(v.image.Image))
         Assert.True(vignettes(0).Left < vignettes(1).Left)
 
@@ -185,6 +185,9 @@ Public Class PhotosTests
         Dim photos As String = OuvrirCollege("photos-supprimer")
         Choisir(f, "5B", "Petit Louis")
         Assert.NotNull(Membre(Of PictureBox)(f, "img_photo_eleve").Image)
+        Appeler(f, "afficher_import_photos")
+        Membre(Of TextBox)(f, "txt_repertoire_photo").Text = photos
+        Appeler(f, "ouvrir_repertoire_photo")
 
         Dim vues = Programme.Repondre(Sub() Appeler(f, "confirmer_supprimer_photo_eleve"),
                                       Sub(fen)
@@ -196,6 +199,7 @@ Public Class PhotosTests
         Assert.Empty(Directory.GetFiles(photos, "201-*"))
         Assert.True(File.Exists(Path.Combine(photos, "101-1_normal.jpg")))
         Assert.Null(Membre(Of PictureBox)(f, "img_photo_eleve").Image)
+        Assert.Single(Membre(Of Panel)(f, "pnl_liste_photos").Controls)
     End Sub
 
     <Fact>
