@@ -106,19 +106,24 @@ Public Class Form_importer
         annuler()
     End Sub
     Private Sub dtg_import_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtg_import.Scroll
-        scroller_datagrid()
+        Me.BeginInvoke(New delegate_type(AddressOf scroller_datagrid))
     End Sub
     Private Sub dtg_import_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles dtg_import.Paint
         dessiner_datagrid()
     End Sub
     ''' <summary>
     ''' Mono's DataGrid raises no Paint: the combos are placed when the grid shows, above the
-    ''' grid's own edit box.
+    ''' grid's own edit box. Nor Scroll: the combos follow the value of its horizontal bar, once
+    ''' the grid has moved (a dragged thumb changes the value before the grid scrolls).
     ''' </summary>
     Private Sub dtg_import_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtg_import.VisibleChanged
         If dtg_import.Visible And listes_deroulantes_champs IsNot Nothing Then
             dessiner_datagrid()
             listes_deroulantes_champs(0).BringToFront()
+            For Each barre As HScrollBar In dtg_import.Controls.OfType(Of HScrollBar)()
+                RemoveHandler barre.ValueChanged, AddressOf dtg_import_Scroll
+                AddHandler barre.ValueChanged, AddressOf dtg_import_Scroll
+            Next
         End If
     End Sub
     Private Sub coch_ignore_premiere_ligne_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles coch_ignore_premiere_ligne.CheckedChanged
@@ -476,6 +481,9 @@ Public Class Form_importer
     Private Sub scroller_datagrid()
         Try
             Dim i As Integer
+            ' Mono's DataGrid goes back to its first column on every layout, which moving or
+            ' hiding a combo starts: no layout until the combos are placed, then a repaint.
+            dtg_import.SuspendLayout()
             For i = 0 To dtg_import.FirstVisibleColumn - 1
                 listes_deroulantes_champs(i).Visible = False
             Next
@@ -491,6 +499,8 @@ Public Class Form_importer
             For i = dtg_import.FirstVisibleColumn + dtg_import.VisibleColumnCount To listes_deroulantes_champs.Length - 1
                 listes_deroulantes_champs(i).Visible = False
             Next
+            dtg_import.ResumeLayout(False)
+            dtg_import.Invalidate()
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurAffichageListeDeplacement"), ex.Message, "scroller_datagrid", Me.Name, True)
         End Try
@@ -634,9 +644,9 @@ Public Class Form_importer
                 est_fichier_contient_des_donnees = False
             Else
                 Logger.info(Me.Name, "preparer_importation_csv", "ouvre StreamReader", Logger.TypeLog.Info)
-                ' Encoding.Default is the machine's ANSI code page. This StreamReader overload
-                ' still honours a byte order mark when the file has one.
-                stream_reader = New StreamReader(nom_fichier_a_importer, System.Text.Encoding.Default)
+                ' Windows' ANSI code page 1252, whatever the machine's own. This StreamReader
+                ' overload still honours a byte order mark when the file has one.
+                stream_reader = New StreamReader(nom_fichier_a_importer, System.Text.Encoding.GetEncoding(1252))
                 ligne_courante = stream_reader.ReadLine
                 If ligne_courante Is Nothing Then
                     Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("leFichierTexte") & " " & nom_fichier_a_importer & " " & Cl_Commun.langue.get_texte("neContientAucuneDonnees"), "preparer_importation_csv", Me.Name)
@@ -1021,8 +1031,7 @@ Public Class Form_importer
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationDBase") & " " & nom_fichier_a_importer & " (" & numero_ligne & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_dbf_thread", Me.Name, True)
             importation_ok = False
-            base_eleve.Close()
-            base_eleve = Nothing
+            Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try
     End Sub
     Private Sub importer_fichier_csv()
@@ -1061,7 +1070,7 @@ Public Class Form_importer
                 importation_ok = False
             Else
 
-                stream_reader = New StreamReader(nom_fichier_a_importer, System.Text.Encoding.Default)
+                stream_reader = New StreamReader(nom_fichier_a_importer, System.Text.Encoding.GetEncoding(1252))
                 ligne_courante = stream_reader.ReadLine
                 If ligne_courante Is Nothing Then
                     Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("leFichierTexte") & " " & nom_fichier_a_importer & " " & Cl_Commun.langue.get_texte("neContientAucuneDonnees"), "importer_fichier_csv_thread", Me.Name)
@@ -1150,8 +1159,7 @@ Public Class Form_importer
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationTexte") & " " & nom_fichier_a_importer & " (" & CStr(numero_ligne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_csv_thread", Me.Name, True)
             importation_ok = False
-            base_eleve.Close()
-            base_eleve = Nothing
+            Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try
     End Sub
     Private Sub importer_fichier_xls()
@@ -1304,8 +1312,7 @@ Public Class Form_importer
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationExcel") & " " & nom_fichier_a_importer & " (" & CStr(numero_ligne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_xls_thread", Me.Name, True)
             importation_ok = False
-            base_eleve.Close()
-            base_eleve = Nothing
+            Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try
     End Sub
     Private Sub importer_fichier_xlsx()
@@ -1417,8 +1424,7 @@ Public Class Form_importer
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationExcel") & " " & nom_fichier_a_importer & " (" & CStr(i_ligne_courante) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_xlsx_thread", Me.Name, True)
             importation_ok = False
-            base_eleve.Close()
-            base_eleve = Nothing
+            Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try
     End Sub
 
@@ -1540,8 +1546,7 @@ Public Class Form_importer
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationTexte") & " " & nom_fichier_a_importer & " (" & CStr(numero_colonne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_ods_thread", Me.Name, True)
             importation_ok = False
-            base_eleve.Close()
-            base_eleve = Nothing
+            Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try
     End Sub
 

@@ -111,6 +111,35 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub Un_fichier_csv_de_Windows_garde_ses_accents()
+        ' Windows-1252, as a spreadsheet saves it there.
+        Assert.Equal({"1|Cœur|Anaïs|6A", "2|Lefèvre|Théo|5B"}, Lignes(Importer("accents.csv", Reponses(colonnes)).get_nom_nouvelle_base(), eleves))
+    End Sub
+
+    <Fact>
+    Public Sub La_huitieme_colonne_se_choisit_apres_avoir_fait_defiler_la_grille()
+        Dim suite = Reponses({"numero", "nom", "prenom", Nothing, Nothing, Nothing, Nothing, "classe"})
+        Dim placee As Boolean = False
+        Dim defiler = Sub(f As Form)
+                          If TypeOf f Is Form_importer AndAlso Controle(f, "pnl_ecran2").Visible AndAlso Not placee Then
+                              ' A click in the bar's track, right of its thumb, as the user scrolls.
+                              Dim grille = CType(Controle(f, "dtg_import"), DataGrid)
+                              Dim barre = grille.Controls.OfType(Of HScrollBar)().First()
+                              Dim clic As New MouseEventArgs(MouseButtons.Left, 1, barre.Width - 20, barre.Height \ 2, 0)
+                              Appeler(barre, "OnMouseDown", clic)
+                              Appeler(barre, "OnMouseUp", clic)
+                              Dim huitieme = f.Controls.Find("liste_deroulante_champ", True)(7)
+                              Attendre(Function() huitieme.Visible)
+                              placee = huitieme.Visible AndAlso huitieme.Left = grille.GetCellBounds(0, 7).Left
+                          End If
+                          suite(f)
+                      End Sub
+        Dim base As String = Importer("huit_colonnes.csv", defiler).get_nom_nouvelle_base()
+        Assert.True(placee)
+        Assert.Equal({"1|A|a|6A"}, Lignes(base, eleves))
+    End Sub
+
+    <Fact>
     Public Sub Un_fichier_xls_donne_sa_premiere_feuille_et_les_classes_choisies()
         Dim assistant = Importer("eleves.xls", Reponses(colonnes, coches:={"coch_creer_classe_personnnel", "coch_creer_classe_enseignants", "coch_creer_classe_fratries"}))
         Assert.True(assistant.est_importation_ok())
@@ -209,6 +238,17 @@ Public Class ImportTests
         Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer"), Choisir(Path.Combine(donnees, "eleves.csv"), Reponses(colonnes)))
         Assert.Equal({"6A", "6B"}, Classes(principale))
         Assert.EndsWith("Collège Jules Ferry.mdb", Cl_Fonctions.get_chemin_base_eleve_en_cours())
+    End Sub
+
+    <Fact>
+    Public Sub Un_import_qui_echoue_le_dit_et_la_fenetre_reste_en_service()
+        Dim principale = Fenetre()
+        ' Line 8 has two fields more than the lines shown. The import thread's message is closed on that thread.
+        Dim assistant = Reponses(colonnes)
+        Dim vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer", False), Choisir(Path.Combine(donnees, "huitieme_ligne.csv"), Sub(f) If TypeOf f Is Form_importer Then assistant(f) Else f.BeginInvoke(New MethodInvoker(AddressOf f.Close))))
+        Assert.Contains(vues, Function(v) v.Contains(Cl_Commun.langue.get_texte("erreurImportationTexte")) And v.Contains("(8)"))
+        Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer"), Choisir(Path.Combine(donnees, "eleves.csv"), Reponses(colonnes)))
+        Assert.Equal({"6A", "6B"}, Classes(principale))
     End Sub
 
     <Fact>
