@@ -576,9 +576,10 @@ Public Class Cl_Fonctions
                 Dim dri As New System.IO.DirectoryInfo(chemin)
 
                 'Ajouter les fichiers image 
-                liste_fichiers = concatener_tableaux_FileInfo(liste_fichiers, dri.GetFiles(filtre & ".*").Where(Function(f) f.Extension.ToLower = ".jpg").ToArray)
-                liste_fichiers = concatener_tableaux_FileInfo(liste_fichiers, dri.GetFiles(filtre & ".*").Where(Function(f) f.Extension.ToLower = ".jpeg").ToArray)
-                liste_fichiers = concatener_tableaux_FileInfo(liste_fichiers, dri.GetFiles(filtre & ".*").Where(Function(f) f.Extension.ToLower = ".bmp").ToArray)
+                Dim fichiers As FileInfo() = dri.GetFiles(filtre & ".*")
+                liste_fichiers = concatener_tableaux_FileInfo(liste_fichiers, fichiers.Where(Function(f) f.Extension.ToLower = ".jpg").ToArray)
+                liste_fichiers = concatener_tableaux_FileInfo(liste_fichiers, fichiers.Where(Function(f) f.Extension.ToLower = ".jpeg").ToArray)
+                liste_fichiers = concatener_tableaux_FileInfo(liste_fichiers, fichiers.Where(Function(f) f.Extension.ToLower = ".bmp").ToArray)
 
                 'Ajouter les fichiers des sous répertoires
                 If inclure_sous_repertoire Then
