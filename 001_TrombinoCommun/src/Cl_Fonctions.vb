@@ -18,13 +18,25 @@ Public Class Cl_Fonctions
     Public Shared Sub affiche_erreur(ByVal message_utilisateur As String, ByVal message_détail As String, ByVal nom_methode As String, ByVal nom_classe As String, ByVal log_erreur As Boolean)
         ' Shows a single box: the user message, then the detail followed by the method name in
         ' parentheses.
-        MsgBox(message_utilisateur & vbNewLine & message_détail & " (" & nom_methode & ")")
+        montrer_message(message_utilisateur & vbNewLine & message_détail & " (" & nom_methode & ")")
         If log_erreur = True Then
         End If
     End Sub
 
     Public Shared Sub affiche_information(ByVal message As String, ByVal nom_methode As String, ByVal nom_classe As String)
-        MsgBox(message)
+        montrer_message(message)
+    End Sub
+
+    ' The import threads report through here. Under Mono a box shown by a thread that has no
+    ' window draws at the same time as the windows (libgdiplus, Xlib) and corrupts memory, so the
+    ' box is shown by the thread of the last opened window; the caller waits for it as before.
+    Private Shared Sub montrer_message(ByVal message As String)
+        Dim fenetres As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+        If fenetres.Count > 0 AndAlso fenetres.All(Function(f) f.InvokeRequired) Then
+            fenetres.Last().Invoke(New Action(Of String)(AddressOf montrer_message), message)
+        Else
+            MsgBox(message)
+        End If
     End Sub
 
     'Initialise les images d'un bouton, si elles existent

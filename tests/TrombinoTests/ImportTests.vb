@@ -46,8 +46,11 @@ Public Class ImportTests
                    ElseIf Not occupe Then
                        occupe = True
                        fenetre.BeginInvoke(Sub()
-                                               etape(fenetre)
-                                               occupe = False
+                                               Try
+                                                   etape(fenetre)
+                                               Finally
+                                                   occupe = False
+                                               End Try
                                            End Sub)
                    End If
                End Sub
