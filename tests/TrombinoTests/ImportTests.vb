@@ -246,9 +246,8 @@ Public Class ImportTests
     <Fact>
     Public Sub Un_import_qui_echoue_le_dit_et_la_fenetre_reste_en_service()
         Dim principale = Fenetre()
-        ' Line 8 has two fields more than the lines shown. The import thread's message is closed on that thread.
-        Dim assistant = Reponses(colonnes)
-        Dim vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer", False), Choisir(Path.Combine(donnees, "huitieme_ligne.csv"), Sub(f) If TypeOf f Is Form_importer Then assistant(f) Else f.BeginInvoke(New MethodInvoker(AddressOf f.Close))))
+        ' Line 8 has two fields more than the lines shown.
+        Dim vues = Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer", False), Choisir(Path.Combine(donnees, "huitieme_ligne.csv"), Reponses(colonnes)))
         Assert.Contains(vues, Function(v) v.Contains(Cl_Commun.langue.get_texte("erreurImportationTexte")) And v.Contains("(8)"))
         Programme.Repondre(Sub() Menu(principale, "mnu_fichier_importer"), Choisir(Path.Combine(donnees, "eleves.csv"), Reponses(colonnes)))
         Assert.Equal({"6A", "6B"}, Classes(principale))
