@@ -1,5 +1,6 @@
-' Les tests partagent l'état du programme (base en cours, langue) et ses fenêtres : un à la fois.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+' Les tests partagent l'état du programme (base en cours, langue) et ses fenêtres : un à la fois, et
+' tous sur un même fil (xunit.runner.json), comme le programme n'a qu'un fil de fenêtres.
+<Assembly: CollectionBehavior(CollectionBehavior.CollectionPerAssembly)>
 
 ''' <summary>
 ''' Met en place ce que le programme trouve au démarrage : les fichiers posés à côté de l'exe, les
@@ -22,6 +23,8 @@ Public Module Programme
             If Not File.Exists(copie) OrElse File.GetLastWriteTimeUtc(copie) < File.GetLastWriteTimeUtc(fichier) Then File.Copy(fichier, copie, True)
         Next
         Directory.CreateDirectory(dossier_tests)
+        ' Les boîtes de fichiers de Mono s'ouvrent sur le Bureau et refusent tout fichier s'il n'existe pas.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         TrombinoCommun.Cl_Commun.infos_application = New TrombinoScolaire.Cl_Commun
         TrombinoScolaire.Cl_Commun.chemin_fichier_configuration = Path.Combine(dossier_tests, "trombinoscolaire.ini")
         TrombinoCommun.Cl_Commun.langue = New Cl_Langue("francais", TrombinoCommun.Cl_Commun.infos_application.titre_application)
