@@ -165,7 +165,7 @@ Imports System.IO
         Dim crochet_2 As String = "]"
 
         Dim index_crochet_1 As Integer = 0
-        Dim index_crochet_2 As Integer = 0
+        Dim index_crochet_2 As Integer = -1
 
         'contient ce qui peut content avant le premier "[" (que nous supprimerons)
         Dim ce_qui_pourrait_etre_avant As String = ""
@@ -187,9 +187,9 @@ Imports System.IO
             '(rappel : le trombino ne sait pas gèrer des chaines entre les champs à affciher)
             'nous les placerons en fin de chaine (et non pas au début)
             index_crochet_1 = chaine.IndexOf(crochet_1)
-            ' A string with no '[' (including "") gives -1 here, Substring throws, and the catch
-            ' reports the error and returns "".
-            If index_crochet_1 <> 0 Then
+            ' A string with no '[' (including "") gives -1 here: no field, and the whole string is
+            ' kept as the text after the last ']' below.
+            If index_crochet_1 > 0 Then
                 ce_qui_pourrait_etre_avant = chaine.Substring(0, index_crochet_1)
             End If
 
@@ -220,7 +220,7 @@ Imports System.IO
                 End If
 
                 ' Case-sensitive match against the localised codes; names that match nothing are
-                ' kept as typed. particuleCode and estFrereSoeurCode map to themselves.
+                ' kept as typed.
                 Select Case champs_brut
                     Case langue.get_texte("numeroCode")
                         champs_brut = langue.get_texte("numeroCodeFr")
@@ -235,9 +235,11 @@ Imports System.IO
                     Case langue.get_texte("dateNaissanceCode")
                         champs_brut = langue.get_texte("dateNaissanceCodeFr")
                     Case langue.get_texte("particuleCode")
-                        champs_brut = langue.get_texte("particuleCode")
+                        champs_brut = langue.get_texte("particuleCodeFr")
                     Case langue.get_texte("estFrereSoeurCode")
-                        champs_brut = langue.get_texte("estFrereSoeurCode")
+                        champs_brut = langue.get_texte("estFrereSoeurCodeFr")
+                    Case langue.get_texte("numeroINECode")
+                        champs_brut = langue.get_texte("numeroINECodeFr")
 
                 End Select
 

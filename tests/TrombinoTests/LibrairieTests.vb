@@ -10,6 +10,23 @@ Public Class LibrairieTests
     End Sub
 
     <Fact>
+    Public Sub Un_format_d_une_autre_langue_prend_les_noms_francais_des_champs()
+        Programme.Preparer()
+        Dim titre As String = TrombinoCommun.Cl_Commun.infos_application.titre_application
+        Dim fichier As String = Path.Combine(Application.StartupPath, "essai.lng")
+        File.WriteAllLines(fichier, {"nomCode=name", "nomCodeFr=nom", "particuleCode=particle", "particuleCodeFr=particule",
+                                     "estFrereSoeurCode=sibling", "estFrereSoeurCodeFr=est_frere_soeur", "numeroINECode=ine", "numeroINECodeFr=numero_ine"})
+        Try
+            Assert.Equal("[nom]-[particule][est_frere_soeur][numero_ine]", New Cl_Langue("essai", titre).traduire_champs("[name]-[particle][sibling][ine]"))
+        Finally
+            File.Delete(fichier)
+            TrombinoCommun.Cl_Commun.langue = New Cl_Langue("francais", titre)
+        End Try
+        ' En français, les champs gardent leur nom.
+        Assert.Equal("[particule][est_frere_soeur][numero_ine]", TrombinoCommun.Cl_Commun.langue.traduire_champs("[particule][est_frere_soeur][numero_ine]"))
+    End Sub
+
+    <Fact>
     Public Sub L_index_d_une_photo_se_lit_dans_son_nom()
         Programme.Preparer()
         Assert.Equal(3, Cl_Fonctions.get_index_photo("0012-3_normal.jpg"))
