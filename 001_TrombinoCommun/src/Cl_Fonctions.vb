@@ -745,7 +745,8 @@ Public Class Cl_Fonctions
             SmtpMail.Port = port_smtp
             SmtpMail.Host = adresse_smtp
             SmtpMail.EnableSsl = utiliser_ssl
-            SmtpMail.Timeout = 1
+            ' 100 s, as SmtpClient's own default.
+            SmtpMail.Timeout = 100000
 
             'Expéditeur
             Courriel.From = New MailAddress(login_email, infos_application.titre_application & " debug")
@@ -777,7 +778,6 @@ Public Class Cl_Fonctions
 
             'Envoi
             SmtpMail.Send(Courriel)
-            Courriel.Dispose()
             Return True
         Catch ex As Exception
             ' Any failure, from address parsing to sending, shows a message box (including the
@@ -788,6 +788,9 @@ Public Class Cl_Fonctions
                 MsgBox(ex.Message & ". ")
             End If
             Return False
+        Finally
+            ' Disposing the message also closes the attached files, sent or not.
+            Courriel.Dispose()
         End Try
 
     End Function

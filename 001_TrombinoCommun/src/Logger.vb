@@ -98,19 +98,20 @@ Public Class Logger
 
             Dim requete As System.Net.WebRequest
             ' type_logiciel is "1" for trombino scolaire and "2" otherwise. Everything travels in
-            ' the query string of one GET request.
-            Dim requete_message As String = "?cle=" & Cl_BaseDeRegistre.GetCleActivation() & "&type_logiciel=" & IIf(Cl_Commun.infos_application.est_trombino_scolaire = True, "1", "2") & "&infos_systeme=" & getInformationsSysteme().Replace(vbCrLf, "<br />")
+            ' the query string of one GET request, texts URL-encoded so that "&", "#", "+" and
+            ' accents reach the server unchanged.
+            Dim requete_message As String = "?cle=" & Cl_BaseDeRegistre.GetCleActivation() & "&type_logiciel=" & IIf(Cl_Commun.infos_application.est_trombino_scolaire = True, "1", "2") & "&infos_systeme=" & Cl_Fonctions.remplacer_vers_url(getInformationsSysteme().Replace(vbCrLf, "<br />"))
 
             ' Log and configuration contents are added only when their files exist.
             If (System.IO.File.Exists(getCheminLog)) Then
                 streamReader = IO.File.OpenText(getCheminLog)
-                requete_message &= "&contenu_debug=" & streamReader.ReadToEnd().Replace(vbCrLf, "<br />")
+                requete_message &= "&contenu_debug=" & Cl_Fonctions.remplacer_vers_url(streamReader.ReadToEnd().Replace(vbCrLf, "<br />"))
                 streamReader.Close()
             End If
 
             If (System.IO.File.Exists(chemin_fichier_configuration)) Then
                 streamReader = IO.File.OpenText(chemin_fichier_configuration)
-                requete_message &= "&configuration=" & streamReader.ReadToEnd().Replace(vbCrLf, "<br />")
+                requete_message &= "&configuration=" & Cl_Fonctions.remplacer_vers_url(streamReader.ReadToEnd().Replace(vbCrLf, "<br />"))
                 streamReader.Close()
             End If
 
@@ -134,6 +135,7 @@ Public Class Logger
     ''' file and returns the zip path. Returns an empty string on any failure.
     ''' </summary>
     Public Shared Function genererFichierArborescence() As String
+        Dim fichier_sauvegardes As IO.StreamWriter = Nothing
         Try
             Dim nom_fichier_temporaire As String = "arborescense.log"
             Dim fichier_temporaire As String
@@ -141,7 +143,6 @@ Public Class Logger
             Dim repertoire_courant As String
             Dim explorateur_repertoire As System.IO.DirectoryInfo
             Dim fichiers_existants As System.IO.FileInfo()
-            Dim fichier_sauvegardes As IO.StreamWriter
             Dim fichier_courant As System.IO.FileInfo
 
             fichier_temporaire = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\" & Cl_Commun.infos_application.titre_application & "\" & nom_fichier_temporaire
@@ -157,7 +158,8 @@ Public Class Logger
 
             Dim tabReplacement As String
             Dim nbTabs As Integer
-            Dim nbOccurenceRepertoireRacine As Integer = Cl_Fonctions.nb_occurence(Cl_Commun.repertoire_travail, "\")
+            ' Counted on the root with its trailing backslash, as the loop below writes it.
+            Dim nbOccurenceRepertoireRacine As Integer = Cl_Fonctions.nb_occurence(Cl_Commun.repertoire_travail.TrimEnd("\"c) & "\", "\")
 
             For Each repertoire_courant In repertoires
 
@@ -204,6 +206,8 @@ Public Class Logger
             End If
             Return fichier_temporaire & ".zip"
         Catch ex As Exception
+            ' The listing file is released, so the next call can delete it.
+            If fichier_sauvegardes IsNot Nothing Then fichier_sauvegardes.Close()
             Return String.Empty
         End Try
     End Function
