@@ -62,8 +62,9 @@ Public Class Cl_Configuration
     Private Sub charger_configuration()
         'charge le fichier de configuration
 
+        Dim reader As StreamReader = Nothing
         Try
-            Dim reader As StreamReader = File.OpenText(Cl_Commun.chemin_fichier_configuration)
+            reader = File.OpenText(Cl_Commun.chemin_fichier_configuration)
             Dim ligne As String = reader.ReadLine
             While ligne Is Nothing = False
                 Dim pos_egal As Integer = ligne.IndexOf("=")
@@ -143,6 +144,8 @@ Public Class Cl_Configuration
             reader.Close()
 
         Catch ex As Exception
+            ' The file is released, so that the next save can write it.
+            If reader IsNot Nothing Then reader.Close()
             ' Falls back to the French message when no language or no translation is available.
             If TrombinoCommun.Cl_Commun.langue Is Nothing OrElse TrombinoCommun.Cl_Commun.langue.get_texte("erreurChargementParametrage") = "" Then
                 Cl_Fonctions.affiche_erreur("Erreur du chargement du parametrage. Veuillez fermer et ré-ouvrir le logiciel. Si le problème persiste, supprimez le fichier " & Cl_Commun.chemin_fichier_configuration, ex.Message, "charger_configuration", name, True)

@@ -672,7 +672,7 @@ Partial Public Class Form_principale
             ' one selected by default.
             dlg_importer.Filter = "Microsoft Excel (*.xls,*.xlsx)|*.xls;*.xlsx|Fichier Texte (*.csv,*.txt)|*.csv;*.txt|Fichier DBase (*.dbf)|*.dbf|OpenOffice (*.ods)|*.ods"
             dlg_importer.Title = TrombinoCommun.Cl_Commun.langue.get_texte("ImporterBDDEleves")
-            dlg_importer.InitialDirectory = CStr(0)
+            dlg_importer.InitialDirectory = TrombinoCommun.Cl_Commun.repertoire_travail
 
             If dlg_importer.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 TrombinoCommun.Logger.info(Me.Name, "importer_fichier", "fichier selectionné=" + dlg_importer.FileName, TrombinoCommun.Logger.TypeLog.info)
