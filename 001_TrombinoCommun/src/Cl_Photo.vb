@@ -135,6 +135,7 @@ Imports System.IO
                             ' Copied again so the displayed image does not depend on bm, which is
                             ' disposed when the Using ends.
                             Me.image.Image = New Bitmap(bm_retaillee)
+                            bm_retaillee.Dispose()
 
                         End If
                     End Using
@@ -230,8 +231,8 @@ Imports System.IO
         pos_x = decal_x + (compteur_position - 1) * cote_total_x_aire
         pos_y = decal_y
 
-        'qté d'image par ligne
-        Dim qte_image_par_ligne As Integer = largeur_panel \ cote_total_x_aire
+        'qté d'image par ligne, après le décalage de départ
+        Dim qte_image_par_ligne As Integer = (largeur_panel - decal_x) \ cote_total_x_aire
 
         'le while set placer à la ligne suivante. Principe des cycles.
         'la valeur de top_conteneur change, celle de left_conteneur est toujours différente de 0

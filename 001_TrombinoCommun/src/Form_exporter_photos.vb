@@ -643,6 +643,7 @@
 
 
                 Dim requete_test As String = "SELECT "
+                Dim groupe_test As String = ""
 
 
                 ' * NE PAS OUBLIER DE MODIFIER AUSSI DANS LA FONCTION DE SUPPRESSION *
@@ -671,11 +672,11 @@
                     requete_test &= " WHERE classe = '" & Replace(nom_classe, "'", "''") & "'"
                     '    si on a choisi d'integrer toutes les photos classes dans des sous repertoire
                 ElseIf creer_sous_repertoire_par_classe Then
-                    requete_test &= " WHERE classe = '" & Replace(nom_classe, "'", "''") & "'"
+                    ' Each class has its own folder, so homonyms are looked for class by class.
+                    groupe_test = "classe, "
                 End If
 
-                ' AND is used only where a WHERE was already appended above; requete_test also has
-                ' one in the subfolder case, hence its separate test.
+                ' AND is used only where a WHERE was already appended above.
                 If Not inclure_frere_soeur Then
                     If opt_pour_eleve.Checked Or opt_pour_classe.Checked Then
                         sql_eleves &= " AND est_frere_soeur = 0"
@@ -683,7 +684,7 @@
                         sql_eleves &= " WHERE est_frere_soeur = 0"
                     End If
 
-                    If opt_pour_eleve.Checked Or opt_pour_classe.Checked Or creer_sous_repertoire_par_classe Then
+                    If opt_pour_eleve.Checked Or opt_pour_classe.Checked Then
                         requete_test &= " AND est_frere_soeur = 0"
                     Else
                         requete_test &= " WHERE est_frere_soeur = 0"
@@ -693,7 +694,7 @@
 
                 sql_eleves &= ";"
 
-                requete_test &= " GROUP BY "
+                requete_test &= " GROUP BY " & groupe_test
 
                 For i = 0 To tab_champs.Length - 1
                     requete_test &= tab_champs(i) & ", "
@@ -710,6 +711,7 @@
                 If reader_test.Read Then
                     Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("attentionHomonymes"), "exporter_photos_format", Me.Name)
                 End If
+                reader_test.Close()
 
                 ' Récupérer la liste des élèves 
                 Dim reader As OleDb.OleDbDataReader = Cl_Fonctions.ExecuterSQLRetour(Cl_Commun.base_eleve, sql_eleves, False)
@@ -780,7 +782,6 @@
                             Dim chemin_repertoire_exp As String
 
                             nouveau_format_export = ""
-                            count_total.nb_photos_exportees += 1
                             nouveau_format_0 = ""
                             nouveau_format_1 = ""
 
@@ -889,6 +890,7 @@
 
                                 ' Copier le fichier
                                 IO.File.Copy(chemin_photo, chemin_photo_exp)
+                                count_total.nb_photos_exportees += 1
                                 Try
                                     ' File.Copy gives the copy a new creation time; this sets the
                                     ' source's, and a failure here does not stop the export.
@@ -968,10 +970,11 @@
                     IO.File.Delete(chemin_photo_exp)
                 End If
 
-                ' A missing source makes Copy throw, and the catch ends the export for the
-                ' remaining classes.
-                IO.File.Copy(chemin_photo, chemin_photo_exp)
-                count_total.nb_photos_exportees += 1
+                ' A class without a group photo file is skipped, as pupils without photos are.
+                If IO.File.Exists(chemin_photo) Then
+                    IO.File.Copy(chemin_photo, chemin_photo_exp)
+                    count_total.nb_photos_exportees += 1
+                End If
 
             End While
 
@@ -1061,8 +1064,10 @@
 
                 ' 9 faire le menage pour liberer la memoire utilisée par les outils de dessin d'image 
                 pinceau.Dispose()
+                police.Dispose()
 
                 dessin.Dispose()
+                ardoise.Dispose()
                 count_total.nb_photos_exportees += 1
             End While
 
@@ -1119,7 +1124,7 @@
                 requete_test &= "count(*) FROM eleves"
 
                 ' Construire la requete
-                requete_sql = "SELECT num_auto, numero, nom, prenom, classe, date_naissance, numero_photo, numero_ine FROM eleves"
+                requete_sql = "SELECT num_auto, numero, nom, particule, prenom, classe, date_naissance, numero_photo, numero_ine FROM eleves"
                 ' numero_eleve wins when not empty, then nom_classe; both empty means every pupil.
                 If numero_eleve <> "" Then
                     requete_sql &= " WHERE num_auto = " & CLng(Val(numero_eleve))
@@ -1145,6 +1150,7 @@
                 If reader_test.Read Then
                     Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("attentionHomonymes"), "exporter_photos_format", Me.Name)
                 End If
+                reader_test.Close()
 
                 ' Récupérer la liste des élèves 
                 reader = Cl_Fonctions.ExecuterSQLRetour(Cl_Commun.base_eleve, requete_sql, False)
@@ -1188,8 +1194,8 @@
                             porte_champs = format_export.Substring(chaine_drt + 1, chaine_gch - chaine_drt - 1)
 
                             Try
-                                ' particule and est_frere_soeur are not selected here, so those
-                                ' fields throw, add nothing and make the function return False.
+                                ' est_frere_soeur is not selected here, so that field throws,
+                                ' adds nothing and makes the function return False.
                                 sous_chaine &= reader(porte_champs).ToString
                             Catch ex As Exception
                                 un_erreur = False
@@ -1219,10 +1225,10 @@
                             chemin_photo_exp = chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(sous_chaine) & Cl_Commun.extension_photos
 
                             ' Prendre en compte les doublons
-                            i = 1
-                            ' Walks "(1)", "(2)", … while each exists and keeps the last one
-                            ' found; when "(1)" does not exist, the unnumbered name is the one
-                            ' deleted.
+                            i = 2
+                            ' Walks "(2)", "(3)", … as the export numbers copies, while each exists
+                            ' and keeps the last one found; when "(2)" does not exist, the
+                            ' unnumbered name is the one deleted.
                             While IO.File.Exists(chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(sous_chaine) & "(" & i & ")" & Cl_Commun.extension_photos)
                                 chemin_photo_exp = chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(sous_chaine) & "(" & i & ")" & Cl_Commun.extension_photos
                                 i += 1

@@ -118,6 +118,11 @@ Public Class PhotosTests
         Assert.All(vignettes, Sub(v) Assert.NotNull(v.image.Image))
         Assert.True(vignettes(0).Left < vignettes(1).Left)
 
+        ' Deux cases de large et 4 pixels, moins que la marge de gauche : une seule vignette tient par ligne.
+        liste.Width = 2 * (Membre(Of PictureBox)(f, "img_photo_eleve").Width + 8) + 4
+        Appeler(f, "ouvrir_repertoire_photo")
+        Assert.All(liste.Controls.Cast(Of Control)(), Sub(v) Assert.InRange(v.Left, 0, liste.Width - v.Width))
+
         repertoire.Text = Path.Combine(Programme.dossier_tests, "photos-absent")
         vues = Programme.Repondre(Sub() Appeler(f, "ouvrir_repertoire_photo"))
         Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("repertoireNonExistant"), Assert.Single(vues))
@@ -244,6 +249,8 @@ Public Class PhotosTests
         Dim f = Principale()
         Dim photos As String = OuvrirCollege("photos-exporter")
         Jpeg(Path.Combine(photos, "202-1_normal.jpg"), 300, 400)
+        ' Une classe sans photo de groupe, lue la première.
+        Cl_Fonctions.ExecuterSQL(TrombinoCommun.Cl_Commun.base_eleve, "INSERT INTO eleves (num_auto, numero, nom, prenom, classe) VALUES (0, '301', 'Durand', 'Marie', '4C')")
         Dim vues = Programme.Repondre(Sub() Appeler(f, "exporter_photos"))
         Assert.Contains(TrombinoCommun.Cl_Commun.langue.get_texte("fonctionnaliteExportDemo"), Assert.Single(vues))
 
@@ -306,12 +313,18 @@ Public Class PhotosTests
 
         Dim vues = Programme.Repondre(Sub() nb = export.exporter_photos_format("x[numero]_[nom]y", sortie, False, "", "5B", False, True))
         Programme.Repondre(Sub() export.exporter_photos_format("[nom] [prenom]", sortie, False, "", "5B", False, True))
+        Dim exportes As String() = Directory.GetFiles(sortie)
+        Dim supprime As Boolean
+        Programme.Repondre(Sub() supprime = export.supprimer_photos_format("[nom] [prenom]", sortie, False, "", "5B", False))
         export.Close()
 
         Assert.Empty(vues)
         Assert.Equal(2, nb.nb_photos_exportees)
         Assert.Equal({"Petit Louis(2).jpg", "Petit Louis.jpg", "x201_Petity.jpg", "x202_Petity.jpg"},
-                     Directory.GetFiles(sortie).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+                     exportes.Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+        ' La suppression par le même format retrouve les deux homonymes.
+        Assert.True(supprime)
+        Assert.Equal({"x201_Petity.jpg", "x202_Petity.jpg"}, Directory.GetFiles(sortie).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
     End Sub
 
 End Class
