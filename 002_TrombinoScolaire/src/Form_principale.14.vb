@@ -17,6 +17,7 @@ Partial Public Class Form_principale
     ''' copies the database and the photos there, then opens the copied database.
     ''' </summary>
     Private Sub importer_depuis_trombino_photo_ok(ByVal nom_repertoire_source As String)
+        Dim connexion As New OleDbConnection
         Try
             Dim di As DirectoryInfo
             Dim di_photos As DirectoryInfo
@@ -29,7 +30,6 @@ Partial Public Class Form_principale
             Dim nom_court_base As String
             Dim nom_complet_destination As String
             Dim nom_photo_destination As String
-            Dim connexion As New OleDbConnection
             Dim reader As OleDbDataReader
             Dim requete As String
             Dim nom_etablissement As String = ""
@@ -223,6 +223,7 @@ Partial Public Class Form_principale
             connexion.Close()
         Catch ex As Exception
             ' Files copied before the failure stay in the destination folder.
+            connexion.Close()
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportFichierTP"), ex.Message, "importer_depuis_trombino_photo_ok", Me.Name, True)
         End Try
     End Sub

@@ -568,6 +568,7 @@ Partial Public Class Form_principale
 
                     Dim zoom_image As New Form_zoom(chemin_image, Me.Left, Me.Top, Me.Width, Me.Height)
                     zoom_image.ShowDialog()
+                    zoom_image.Dispose()
 
 
                     afficher_photo(chemin_image)

@@ -367,7 +367,7 @@ Partial Public Class Form_principale
             End If
 
             'liberer les photos de l'eleve selectionne si sont presentes dans la liste
-            If (pnl_photos.Visible And pnl_liste_photos.Controls.Count > 1) Then
+            If (pnl_photos.Visible And pnl_liste_photos.Controls.Count > 0) Then
                 ' This appends to the field itself, so repertoire_photo_ouvert keeps the trailing
                 ' backslash afterwards. The comparison that follows makes the separators alike
                 ' ("/" from the folder dialog under Mono, "\" from get_repertoire_photo).
