@@ -81,15 +81,16 @@ Public Class Img
                                        0, 0, image.Width, image.Height, GraphicsUnit.Pixel, attribut)
                 End Using
             End Using
+            attribut.Dispose()
 
         End If
     End Sub
 
     Protected Overrides Function updateContext(availableDrawingContext As TagContext) As TagContext
-        Me.GraphicalContext.XMin = alignElementAndComputeX(Me.Width, availableDrawingContext)
-        Me.GraphicalContext.XMax = Me.GraphicalContext.XMin + Me.Width
-        Me.GraphicalContext.YMin = alignElementAndComputeY(Me.Height, availableDrawingContext)
-        Me.GraphicalContext.YMax = Me.GraphicalContext.YMin + Me.Height
+        availableDrawingContext.XMin = alignElementAndComputeX(Me.Width, availableDrawingContext)
+        availableDrawingContext.XMax = availableDrawingContext.XMin + Me.Width
+        availableDrawingContext.YMin = alignElementAndComputeY(Me.Height, availableDrawingContext)
+        availableDrawingContext.YMax = availableDrawingContext.YMin + Me.Height
         Return availableDrawingContext
     End Function
 

@@ -9,17 +9,19 @@ Public Class Table
 #Region "Constructeur"
     Public Sub New(ByVal node As XmlNode)
         MyBase.New(node)
+        Dim hauteur_lignes As Integer = 0
         For Each thetr As Tr In elements
             Dim largeur_theTR As Integer = thetr.Width
             Dim hauteur_theTR As Integer = thetr.Height
 
             ' A percentage width keeps the raw percentage in Width. Only absolute sizes are
-            ' replaced by the row sizes.
+            ' replaced by the row sizes, when these are larger.
             If largeur_theTR > Width And Not Me.IsWidthInPercentage Then
                 Width = largeur_theTR
             End If
-            If Not Me.IsHeightInPercentage Then
-                Height += hauteur_theTR
+            hauteur_lignes += hauteur_theTR
+            If hauteur_lignes > Height And Not Me.IsHeightInPercentage Then
+                Height = hauteur_lignes
             End If
 
         Next

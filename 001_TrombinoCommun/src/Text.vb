@@ -106,7 +106,7 @@ Public Class Text
         newctx.YMin = MyCommonLib.alignElementAndComputeY(Height, newctx)
         newctx.YMax = newctx.YMin + Height
 
-        Return availableDrawingContext
+        Return newctx
     End Function
 #End Region
 
