@@ -73,12 +73,12 @@ Partial Public Class Form_principale
 
                 delegate_instance_langue = New delegate_type_liste_individuelle(AddressOf afficher_liste_individuelle_thread)
 
-                ' The quality is chosen automatically unless both sets exist. Normal photos only:
-                ' maximum quality (True). No normal photos: reduced quality (False). Both: the
-                ' user is asked.
-                If existe_photos_normales("", lst_liste_individuelle_eleves.SelectedValue.ToString, Nothing, "") = True Then
+                ' The quality is chosen automatically unless both sets exist among the pupils or
+                ' classes of the list. Normal photos only: maximum quality (True). No normal
+                ' photos: reduced quality (False). Both: the user is asked.
+                If liste_eleves_individuelle.Exists(Function(eleve) existe_photos_normales("", eleve, Nothing, "")) Or classes_eleves_individuelle.Exists(Function(classe) existe_photos_normales(classe, "", Nothing, "")) Then
                     'test de pertinence de la qualité de l'image
-                    If existe_photos_reduites("", lst_liste_individuelle_eleves.SelectedValue.ToString, Nothing, "") = True Then
+                    If liste_eleves_individuelle.Exists(Function(eleve) existe_photos_reduites("", eleve, Nothing, "")) Or classes_eleves_individuelle.Exists(Function(classe) existe_photos_reduites(classe, "", Nothing, "")) Then
                         Dim message_box As New Form_MsgBox(langue.get_texte("imprimerQualiteMaxReduite"),
                                                        langue.get_texte("qualite"),
                                                        langue.get_texte("maximale"),
@@ -145,10 +145,11 @@ Partial Public Class Form_principale
                 delegate_instance_langue = New delegate_type_liste_classe(AddressOf afficher_liste_classe_thread)
 
                 ' As for individual lists, normal photos alone give maximum quality, no normal
-                ' photos give reduced quality, and both present lets the user choose.
-                If existe_photos_normales(lst_liste_classe_classes.SelectedValue.ToString, "", Nothing, "") = True Then
+                ' photos give reduced quality, and both present lets the user choose. An option
+                ' leaves liste_classe empty, and "" then looks through every class.
+                If liste_classe.DefaultIfEmpty("").Any(Function(classe) existe_photos_normales(classe, "", Nothing, "")) Then
                     'test de pertinence de la qualité de l'image
-                    If existe_photos_reduites(lst_liste_classe_classes.SelectedValue.ToString, "", Nothing, "") = True Then
+                    If liste_classe.DefaultIfEmpty("").Any(Function(classe) existe_photos_reduites(classe, "", Nothing, "")) Then
                         Dim message_box As New Form_MsgBox(langue.get_texte("imprimerQualiteMaxReduite"),
                                                            langue.get_texte("qualite"),
                                                            langue.get_texte("maximale"),

@@ -278,6 +278,53 @@ Public Class ListesTests
     End Sub
 
     <Fact>
+    Public Sub Sans_eleve_ni_classe_choisis_seuls_les_listes_d_une_classe_s_ouvrent_avec_ses_photos()
+        Dim dossier = College("sansunique", Classe("6A", 2))
+        Dim panneau = F.pnl_ouverture_liste
+        ' La liste d'un seul élève, ou d'une seule classe, est vide : la qualité vient des élèves listés.
+        Choisir(F.opt_liste_individuelle_informations, F.opt_liste_individuelle_classe)
+        F.lst_liste_individuelle_eleves.SelectedIndex = -1
+        Dim fiches = Apercu(Sub()
+                                Appeler(F, "afficher_liste_individuelle")
+                                Attendre(Function() Not panneau.Visible)
+                            End Sub).Select(AddressOf Contenu).ToList()
+        Assert.Equal(2, fiches.Count)
+        Assert.Contains("img " & dossier & "\photos\1002-1_normal.jpg", fiches(1))
+        Choisir(F.opt_liste_classe_simplifie, F.opt_liste_classe_choix)
+        F.lst_liste_classe_choix_classes.SetItemChecked(0, True)
+        F.lst_liste_classe_classes.SelectedIndex = -1
+        Dim page = Contenu(Apercu(Sub()
+                                      Appeler(F, "afficher_liste_classe")
+                                      Attendre(Function() Not panneau.Visible)
+                                  End Sub).Single())
+        Assert.Contains("img " & dossier & "\photos\1001-1_normal.jpg", page)
+        Assert.False(TrombinoScolaire.Cl_Commun.liste_ouverte_en_cours)
+    End Sub
+
+    <Fact>
+    Public Sub La_mise_en_page_place_images_textes_et_tableaux_selon_leur_alignement()
+        Programme.Preparer()
+        Dim rouge As String = Path.Combine(Programme.dossier_tests, "rouge.png")
+        Using image As New Bitmap(100, 100)
+            Using g As Graphics = Graphics.FromImage(image)
+                g.Clear(Color.Red)
+            End Using
+            image.Save(rouge, Imaging.ImageFormat.Png)
+        End Using
+        ' La page centre l'image et le texte ; le tableau, en bas à gauche, déclare 400 de haut pour une ligne de 100.
+        Apercu(Sub()
+                   Dim rapport As New XMLReport("<document><page><img width=""100"" height=""100"" src=""" & rouge & """/><font width=""400"" height=""40"" size=""20"">Texte</font>" &
+                                                "<table width=""300"" height=""400"" halign=""left"" valign=""bottom"" border-width=""1""><tr height=""100""><td></td></tr></table></page></document>")
+               End Sub)
+        Dim l As Integer = derniere_page.Width, h As Integer = derniere_page.Height
+        Dim noirs = Function(x0 As Integer, y0 As Integer, x1 As Integer, y1 As Integer) Enumerable.Range(x0, x1 - x0).Sum(Function(x) Enumerable.Range(y0, y1 - y0).Count(Function(y) derniere_page.GetPixel(x, y).A > 128 AndAlso derniere_page.GetPixel(x, y).R < 100))
+        Dim milieu As Color = derniere_page.GetPixel(l \ 2, h \ 2)
+        Assert.True(milieu.R > 200 AndAlso milieu.G < 80, milieu.ToString())
+        Assert.NotEqual(0, noirs(l \ 2 - 200, h \ 2 - 20, l \ 2 - 100, h \ 2 + 20))
+        Assert.NotEqual(0, noirs(100, h - TrombinoCommun.Cl_Commun.marge_haut_bas_impression - 401, 200, h - TrombinoCommun.Cl_Commun.marge_haut_bas_impression - 398))
+    End Sub
+
+    <Fact>
     Public Sub Les_fiches_des_eleves_coches_se_font_hors_du_fil_de_la_fenetre()
         Dim dossier = College("coches", Classe("6A", 3), reduites:=True)
         Choisir(F.opt_liste_individuelle_informations, F.opt_liste_individuelle_choix_eleves, F.opt_liste_individuelle_tri_nom)
