@@ -584,8 +584,7 @@ Partial Public Class Form_principale
     Private Sub afficher_liste_classe_thread(ByVal noms_classes As List(Of String), ByVal nom_option As String, ByVal est_option_niveau As Boolean,
                                             ByVal est_qualite_normale As Boolean)
         Try
-            ' The flag is cleared only after a layout finishes; an exception leaves it set and the
-            ' label shown.
+            ' The flag is cleared and the label hidden after the layout, even when it fails.
             liste_ouverte_en_cours = True
             If opt_liste_classe_simplifie.Checked Then
                 afficher_liste_classe_simplifiee(noms_classes, nom_option, est_option_niveau, est_qualite_normale)
@@ -594,12 +593,12 @@ Partial Public Class Form_principale
             Else
                 afficher_liste_classe_pochettes(noms_classes, nom_option, est_option_niveau, est_qualite_normale)
             End If
-            ' Hiding the label goes through Invoke so the control is touched on the form's thread.
-            Invoke(New delegate_type(AddressOf cacher_lbl_ouverture_liste))
-            liste_ouverte_en_cours = False
         Catch ex As Exception
             affiche_erreur(langue.get_texte("erreurChoixAffichageListeElevesParClasse"), ex.Message, "afficher_liste_classe_thread", Me.Name, True)
         End Try
+        ' Hiding the label goes through Invoke so the control is touched on the form's thread.
+        Invoke(New delegate_type(AddressOf cacher_lbl_ouverture_liste))
+        liste_ouverte_en_cours = False
     End Sub
 
 End Class
