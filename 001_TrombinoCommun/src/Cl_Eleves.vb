@@ -128,7 +128,7 @@ Public Class Cl_Eleves
             If String.IsNullOrEmpty(nomClasse) Then
                 ' NULL classes come back as one empty-string row. The loop maps NULL and empty to
                 ' pas_de_classe and adds it only once.
-                sql = "SELECT DISTINCT classe FROM eleves WHERE classe IS NOT NULL ORDER BY classe UNION SELECT DISTINCT """" FROM eleves WHERE classe IS NULL;"
+                sql = "SELECT DISTINCT classe FROM eleves WHERE classe IS NOT NULL UNION SELECT DISTINCT """" FROM eleves WHERE classe IS NULL ORDER BY classe;"
             Else
                 ' With a name given, the result is that single class if it exists, otherwise an
                 ' empty list.
@@ -148,6 +148,7 @@ Public Class Cl_Eleves
                     End If
                 End If
             End While
+            leReader.Close()
 
         Catch ex As System.Exception
 
@@ -302,11 +303,10 @@ Public Class Cl_Eleves
             Dim nombre As Integer = 0
             ' This finds the highest purely numeric prenom among students with this class and nom.
             ' Example: prenoms "01", "02" and "07" give 7, so the result is "08". When no row
-            ' matches, MAX yields NULL, parsing the empty text throws, and the catch returns "01",
-            ' the same as starting from zero.
+            ' matches, MAX yields NULL and nombre stays 0, so the result is "01".
             Dim sql As String = "SELECT MAX(CInt(prenom)) as max_prenom FROM eleves WHERE classe = '" & nom_classe.Replace("'", "''") & "' and nom = '" & nom_eleve.Replace("'", "''") & "' and IsNumeric(prenom) = True;"
             Dim leReader As OleDb.OleDbDataReader = Cl_Fonctions.ExecuterSQLRetour(Cl_Commun.base_eleve, sql, False)
-            If leReader.Read Then
+            If leReader.Read AndAlso Not leReader.Item("max_prenom").Equals(DBNull.Value) Then
                 nombre = Integer.Parse(leReader.Item("max_prenom").ToString)
             End If
             leReader.Close()

@@ -137,8 +137,8 @@ Public Class Form_modifier_classe
                 dt_classes.Columns.Add(New DataColumn("Nom", GetType(String)))
 
                 ' Construction de la requête SQL
-                sql_sg_classes = "SELECT DISTINCT classe FROM eleves WHERE classe IS NOT NULL ORDER BY classe " + _
-                                "UNION SELECT DISTINCT """" FROM eleves WHERE classe IS NULL;"
+                sql_sg_classes = "SELECT DISTINCT classe FROM eleves WHERE classe IS NOT NULL " + _
+                                "UNION SELECT DISTINCT """" FROM eleves WHERE classe IS NULL ORDER BY classe;"
 
                 ' Lecture des données transférées de la base de données
                 lecteur_sg_classes = Cl_Fonctions.ExecuterSQLRetour(Cl_Commun.base_eleve, sql_sg_classes, False)

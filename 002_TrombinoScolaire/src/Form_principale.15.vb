@@ -37,15 +37,21 @@ Partial Public Class Form_principale
             lecteur = Cl_Fonctions.ExecuterSQLRetour(base_utilisee, req, False)
 
             'Lecture des infos de l'élève en cours
-            Cl_Commun.eleve_en_cours = New Cl_Eleve(CLng(Form_principale.lst_eleves.SelectedValue), Form_principale.txt_numero.Text(), Form_principale.txt_numero_ine.Text(), Form_principale.txt_numero_photo.Text(), Form_principale.txt_nom.Text(), String.Empty, Form_principale.txt_prenom.Text(), Form_principale.lst_classes.Text(), False, Form_principale.opt_garcon.Checked, Form_principale.txt_date_naissance.Text(), Form_principale.txt_lieu_naissance.Text(), Form_principale.lst_langues_vivantes1.Text(), Form_principale.lst_langues_vivantes2.Text(), Form_principale.lst_options1.Text(), Form_principale.lst_options2.Text, Form_principale.txt_etablissement_origine.Text(), Form_principale.txt_ville_origine.Text(), Form_principale.txt_formation_origine.Text(), Form_principale.txt_nom_representant_legal.Text(), Form_principale.txt_prenom_representant_legal.Text(), Form_principale.lst_csp.Text(), Form_principale.txt_adresse1.Text(), Form_principale.txt_adresse2.Text(), Form_principale.txt_code_postal.Text(), Form_principale.txt_ville.Text(), Form_principale.txt_tel_domicile.Text(), Form_principale.txt_tel_travail.Text(), Form_principale.txt_tel_mobile.Text(), Form_principale.lst_regimes.Text(), Form_principale.coch_redouble.Checked)
+            ' particule and est_frere_soeur are not on the form, so they keep the base's values.
+            Cl_Commun.eleve_en_cours = New Cl_Eleve(CLng(Form_principale.lst_eleves.SelectedValue), Form_principale.txt_numero.Text(), Form_principale.txt_numero_ine.Text(), Form_principale.txt_numero_photo.Text(), Form_principale.txt_nom.Text(), eleve_base_donnees.particule, Form_principale.txt_prenom.Text(), Form_principale.lst_classes.Text(), eleve_base_donnees.est_frere_soeur, Form_principale.opt_garcon.Checked, Form_principale.txt_date_naissance.Text(), Form_principale.txt_lieu_naissance.Text(), Form_principale.lst_langues_vivantes1.Text(), Form_principale.lst_langues_vivantes2.Text(), Form_principale.lst_options1.Text(), Form_principale.lst_options2.Text, Form_principale.txt_etablissement_origine.Text(), Form_principale.txt_ville_origine.Text(), Form_principale.txt_formation_origine.Text(), Form_principale.txt_nom_representant_legal.Text(), Form_principale.txt_prenom_representant_legal.Text(), Form_principale.lst_csp.Text(), Form_principale.txt_adresse1.Text(), Form_principale.txt_adresse2.Text(), Form_principale.txt_code_postal.Text(), Form_principale.txt_ville.Text(), Form_principale.txt_tel_domicile.Text(), Form_principale.txt_tel_travail.Text(), Form_principale.txt_tel_mobile.Text(), Form_principale.lst_regimes.Text(), Form_principale.coch_redouble.Checked)
 
             For Each champ_eleve As Cl_Eleve.champ In [Enum].GetValues(GetType(Cl_Eleve.champ))
                 If eleve_base_donnees.GetPropriete(champ_eleve) <> Cl_Commun.eleve_en_cours.GetPropriete(champ_eleve) Then
+                    ' The first difference asks the user. Continue returns True so the caller may
+                    ' go on and drop the changes; Stop, or closing the box, returns False.
+                    lecteur.Close()
+                    Dim repdial As Form_MsgBox = New Form_MsgBox(Cl_Commun.langue.get_texte("attentionModificationsNonEnregistrer"), Cl_Commun.langue.get_texte("attention"), Cl_Commun.langue.get_texte("continuer"), Cl_Commun.langue.get_texte("arreter"), "")
+                    Return repdial.boutonClick = Form_MsgBox.bouton1
                 End If
             Next
 
-            ' Base and form values are compared column by column by index, and the first
-            ' difference asks the user.
+            ' The values listed in valeurs_base are compared with the row column by column by
+            ' index, and the first difference asks the user.
             Do While lecteur.Read()
                 For i_valeur = 0 To valeurs_base.Count - 1 Step +1
                     If CStr(lecteur(i_valeur).ToString()) <> CStr(valeurs_base(i_valeur).ToString()) Then
@@ -60,6 +66,7 @@ Partial Public Class Form_principale
                     End If
                 Next
             Loop
+            lecteur.Close()
             ' True when no difference prompted the user.
             Return sans_modif
         Catch ex As Exception

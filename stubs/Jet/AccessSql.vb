@@ -77,7 +77,6 @@ Namespace Global.OleDb
                 End If
             Next
             Concatenations(j)
-            OrderByAvantUnion(j)
             Return String.Concat(j)
         End Function
 
@@ -250,30 +249,6 @@ Namespace Global.OleDb
             If EstNom(j(fin)) AndAlso Suivant(j, fin) = "(" Then Return Fermante(j, IndexSuivant(j, fin))
             Return fin
         End Function
-
-        ''' <summary>Access takes SELECT ... ORDER BY x UNION SELECT ...; SQLite wants the ORDER BY last.</summary>
-        Private Sub OrderByAvantUnion(j As List(Of String))
-            Dim profondeur = 0, orderBy = -1, union = -1, dernierOrderBy = -1
-            For i = 0 To j.Count - 1
-                If j(i) = "(" Then profondeur += 1
-                If j(i) = ")" Then profondeur -= 1
-                If profondeur <> 0 Then Continue For
-                Dim mot = j(i).ToLowerInvariant()
-                If mot = "order" AndAlso Suivant(j, i) = "by" Then
-                    If orderBy < 0 Then orderBy = i
-                    dernierOrderBy = i
-                ElseIf mot = "union" AndAlso orderBy >= 0 AndAlso union < 0 Then
-                    union = i
-                End If
-            Next
-            If union < 0 Then Return
-            Dim clause = j.GetRange(orderBy, union - orderBy)
-            j.RemoveRange(orderBy, union - orderBy)
-            If dernierOrderBy > union Then Return
-            clause.Insert(0, " ")
-            Dim fin = IndexPrecedent(j, j.Count)
-            j.InsertRange(If(fin >= 0 AndAlso j(fin) = ";", fin, j.Count), clause)
-        End Sub
 
 #End Region
 

@@ -197,6 +197,8 @@ Public Class ElevesTests
     <Fact>
     Public Sub J18_Parcourir_une_classe_montre_l_eleve_ses_photos_et_regle_les_boutons()
         Ouvrir6A("j18")
+        ' La particule et frère/sœur, absents de la fenêtre, ne comptent pas comme des modifications.
+        Cl_Fonctions.ExecuterSQL(base_eleve, "UPDATE eleves SET particule = 'de', est_frere_soeur = True WHERE numero = '1003'")
         Dim nom = Function() F.txt_nom.Text
         Dim actif = Function(bouton As Control) bouton.Enabled
         Dim photo = Function() F.img_photo_eleve.Image IsNot Nothing
@@ -219,6 +221,13 @@ Public Class ElevesTests
                                           Assert.Equal("Bernard", nom())
                                       End Sub)
         Assert.Empty(vues)
+        ' Une modification non enregistrée fait demander avant de changer d'élève : Arrêter reste, Continuer passe.
+        F.txt_lieu_naissance.Text = "Lyon"
+        Dim suivant = Function(bouton As String) Programme.Repondre(Sub() Cliquer(F.btn_eleve_suivant), Sub(fen) CType(Controle(fen, bouton), Button).PerformClick())
+        Assert.Contains(langue.get_texte("attentionModificationsNonEnregistrer"), Assert.Single(suivant("btn2")))
+        Assert.Equal("Bernard Lyon", nom() & " " & F.txt_lieu_naissance.Text)
+        Assert.Single(suivant("btn1"))
+        Assert.Equal("Dubois", nom())
     End Sub
 
     <Fact>
@@ -275,13 +284,16 @@ Public Class ElevesTests
     <Fact>
     Public Sub J9_Modifier_la_classe_deplace_l_eleve_et_refuse_une_classe_vide()
         Ouvrir6A("j9")
+        Dim classes As String = Nothing
         Dim vues = Dialogue(Of TrombinoScolaire.Form_modifier_classe)(F.mnu_eleve_modifier_classe,
                                                                       Sub(fen)
+                                                                          classes = String.Join(" ", CType(Controle(fen, "lst_classes"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0)))
                                                                           Controle(fen, "lst_classes").Text = ""
                                                                           Cliquer(Controle(fen, "btn_modifier"))
                                                                           Controle(fen, "lst_classes").Text = "6B"
                                                                           Cliquer(Controle(fen, "btn_modifier"))
                                                                       End Sub)
+        Assert.Equal("[Sans classe] 6A 6B", classes)
         Assert.Contains(vues, Function(v) v.Contains(langue.get_texte("saisirClasse")))
         Assert.Equal("6B", Valeur("SELECT classe FROM eleves WHERE numero = '1002'"))
         Assert.Equal("6B", F.lst_classes.Text)
@@ -358,7 +370,9 @@ Public Class ElevesTests
             Cl_Fonctions.ExecuterSQL(base_eleve, sql)
         Next
         Dim eleves As New Cl_Eleves
-        Assert.Equal({Cl_Eleve.pas_de_classe, "5A"}, eleves.GetClasses(base_eleve).ToArray())
+        Dim classes As List(Of String) = Nothing
+        Assert.Empty(Programme.Repondre(Sub() classes = eleves.GetClasses(base_eleve)))
+        Assert.Equal({Cl_Eleve.pas_de_classe, "5A"}, classes.ToArray())
         eleves.ChargerElevesClasse(Cl_Eleve.pas_de_classe, base_eleve, Cl_Eleve.champ.nom, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun)
         Assert.Equal({"A", "B"}, eleves.Select(Function(e) e.nom).ToArray())
     End Sub
