@@ -35,7 +35,7 @@ Public Class CCBoxItem
         Valeur = val
     End Sub
 
-    Public Function ToString() As String
+    Public Overrides Function ToString() As String
         ' Example: name "Blue", value 3 gives "name: 'Blue', value: 3".
         Return String.Format("name: '{0}', value: {1}", Nom, Valeur)
     End Function

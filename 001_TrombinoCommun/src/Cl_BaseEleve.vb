@@ -201,6 +201,7 @@ Public Class Cl_BaseEleve : Inherits System.Windows.Forms.Panel
     ''' </summary>
     Private Function recuperer_nom_annee_scolaire(ByVal chemin_mdb As String, ByVal nom_fichier As String) As String
         recuperer_nom_annee_scolaire = nom_fichier
+        Dim cn As OleDbConnection = Nothing
         Try
 
             If (System.IO.File.GetAttributes(chemin_mdb) And System.IO.FileAttributes.ReadOnly) = System.IO.FileAttributes.ReadOnly Then
@@ -209,7 +210,7 @@ Public Class Cl_BaseEleve : Inherits System.Windows.Forms.Panel
             End If
 
 
-            Dim cn As OleDbConnection = Cl_Fonctions.ouvrir_connexion_access(chemin_mdb)
+            cn = Cl_Fonctions.ouvrir_connexion_access(chemin_mdb)
 
             Dim data_reader As OleDbDataReader
             Dim requete As String
@@ -233,6 +234,8 @@ Public Class Cl_BaseEleve : Inherits System.Windows.Forms.Panel
             data_reader.Close()
             cn.Close()
         Catch ex As Exception
+            ' Closing the connection also closes its reader and frees the file.
+            If cn IsNot Nothing Then cn.Close()
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurRecuperationNomEtablissement") & chemin_mdb, ex.Message, "recuperer_nom_etablissement", Me.Name, True)
         End Try
 

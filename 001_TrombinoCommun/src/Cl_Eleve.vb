@@ -655,6 +655,7 @@ Imports System.Runtime.InteropServices
         Catch ex As Exception
             ' Read errors are shown to the user and not rethrown, so a caller cannot tell a
             ' failed load from a row that was not found.
+            If RS IsNot Nothing Then RS.Close()
             affiche_erreur(langue.get_texte("erreurLectureBDDEleve"), ex.Message, "ChargerBDD", name, True)
         End Try
     End Sub

@@ -11,10 +11,12 @@ Public Class Cl_combobox
     End Sub
 
     Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
+        MyBase.OnGotFocus(e)
         Me.SelectionLength = 0
     End Sub
 
     Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+        MyBase.OnVisibleChanged(e)
         Me.SelectionLength = 0
 
     End Sub

@@ -108,6 +108,7 @@ Public Class Form_etablissement
                             requete &= ", code = '" & txt_code.Text.Replace("'", "''") & "'"
                         End If
                     End If
+                    resultats.Close()
 
                     ' The terminator is added last because the code clause may still be appended.
                     requete &= ";"
@@ -167,6 +168,7 @@ Public Class Form_etablissement
                     txt_code.Text = IIf(resultats("code").Equals(DBNull.Value), "", resultats("code").ToString())
                 End If
             End If
+            resultats.Close()
         Catch ex As Exception
             affiche_erreur(langue.get_texte("erreurChargementEtablissement"), ex.Message, "remplir_champs", Me.Name, True)
         End Try

@@ -107,6 +107,7 @@
             Me.Close()
         Catch ex As Exception
             affiche_erreur(langue.get_texte("erreurOuvertureDossier"), ex.Message, "ouvrir_dossier", Me.Name, True)
+            frm_principale.afficher_lbl_ouverture(False)
         End Try
     End Sub
 

@@ -220,8 +220,8 @@ Partial Public Class Form_principale
                 Catch ex As Exception
                     Logger.info(Me.Name, "appliquer_patch", "ALTER TABLE numero_photo", Logger.TypeLog.Info)
 
-                    ' MEMO is the Jet long-text type. If the ALTER fails, the outer empty Catch is
-                    ' reached and the remaining checks are skipped.
+                    ' MEMO is the Jet long-text type. If the ALTER fails, ExecuterSQL shows the
+                    ' error and the remaining checks still run.
                     sql = "ALTER TABLE eleves ADD numero_photo MEMO;"
                     ExecuterSQL(base_eleve, sql)
                 End Try
