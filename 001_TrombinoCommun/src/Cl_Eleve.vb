@@ -605,9 +605,9 @@ Imports System.Runtime.InteropServices
                         'Champ non existant dans la base
                     End Try
                     If Not RS("prenom").Equals(DBNull.Value) Then p_prenom = RS("prenom").ToString.Trim
-                    ' A DBNull class becomes the pas_de_classe marker, matching the
-                    ' constructor rule.
-                    If Not RS("classe").Equals(DBNull.Value) Then
+                    ' A DBNull or empty class becomes the pas_de_classe marker, as in the
+                    ' class list.
+                    If Not RS("classe").Equals(DBNull.Value) AndAlso RS("classe").ToString.Trim <> "" Then
                         p_classe = RS("classe").ToString.Trim
                     Else
                         p_classe = pas_de_classe

@@ -795,7 +795,7 @@ Partial Public Class Form_principale
                     "numero_ine = '" & txt_numero_ine.Text.Replace("'", "''") & "', " &
                     "nom = '" & txt_nom.Text.Replace("'", "''") & "', " &
                     "prenom = '" & txt_prenom.Text.Replace("'", "''") & "', " &
-                    "classe = '" & lst_classes.Text.Replace("'", "''") & "', " &
+                    "classe = " & If(lst_classes.Text = Cl_Eleve.pas_de_classe, "NULL", "'" & lst_classes.Text.Replace("'", "''") & "'") & ", " &
                     "sexe_garcon = " & opt_garcon.Checked & ", " &
                     "date_naissance = '" & txt_date_naissance.Text & "', " &
                     "lieu_naissance = '" & txt_lieu_naissance.Text.Replace("'", "''") & "', " &

@@ -279,6 +279,12 @@ Public Class ElevesTests
         F.txt_lieu_naissance.Text = "Lille"
         Assert.Empty(Programme.Repondre(Sub() enregistrer.PerformClick()))
         Assert.Equal("Allemand Interne", F.lst_langues_vivantes1.Text & " " & F.lst_regimes.Text)
+        ' Une élève sans classe le reste : le libellé [Sans classe] n'est pas écrit comme classe.
+        F.lst_classes.SelectedValue = Cl_Eleve.pas_de_classe
+        F.txt_lieu_naissance.Text = "Nice"
+        Assert.Empty(Programme.Repondre(Sub() enregistrer.PerformClick()))
+        Assert.Equal("Nice", Valeur("SELECT lieu_naissance FROM eleves WHERE numero = '1005' AND classe IS NULL"))
+        Assert.Equal(Cl_Eleve.pas_de_classe & " Durand Manon", F.lst_classes.Text & " " & F.lst_eleves.Text)
     End Sub
 
     <Fact>
@@ -374,7 +380,7 @@ Public Class ElevesTests
         Assert.Empty(Programme.Repondre(Sub() classes = eleves.GetClasses(base_eleve)))
         Assert.Equal({Cl_Eleve.pas_de_classe, "5A"}, classes.ToArray())
         eleves.ChargerElevesClasse(Cl_Eleve.pas_de_classe, base_eleve, Cl_Eleve.champ.nom, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun, Cl_Eleve.champ.aucun)
-        Assert.Equal({"A", "B"}, eleves.Select(Function(e) e.nom).ToArray())
+        Assert.Equal({"A " & Cl_Eleve.pas_de_classe, "B " & Cl_Eleve.pas_de_classe}, eleves.Select(Function(e) e.nom & " " & e.classe).ToArray())
     End Sub
 
 End Class
