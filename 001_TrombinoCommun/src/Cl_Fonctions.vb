@@ -888,6 +888,7 @@ Public Class Cl_Fonctions
             ' and falls back to the OLE DB schema below.
             database = engine.OpenDatabase(nom_fichier, False, True, "Excel 8.0;")
             nomFeuille = database.TableDefs(0).Name
+            database.Close()
         Catch ex As Exception
             nomFeuille = ""
         End Try
@@ -904,6 +905,7 @@ Public Class Cl_Fonctions
                 nomFeuille = dtSchema.Rows(0)("table_name").ToString
                 connexionXls.Close()
             Catch ex As Exception
+                connexionXls.Close()
                 affiche_erreur(langue.get_texte("impossibleExtraireNomFeuilleExcel") & " " & nom_fichier, ex.Message, "extraire_nom_feuille_excel", "Cl_Fonctions", True)
                 Return ""
             End Try
@@ -935,6 +937,7 @@ Public Class Cl_Fonctions
             For Each tableDef As DAO.TableDef In database.TableDefs
                 nomFeuilles.Add(tableDef.Name)
             Next
+            database.Close()
         Catch ex As Exception
             nomFeuilles = New List(Of String)
         End Try
@@ -951,6 +954,7 @@ Public Class Cl_Fonctions
                 Next
                 connexionXls.Close()
             Catch ex As Exception
+                connexionXls.Close()
                 affiche_erreur(langue.get_texte("impossibleExtraireNomFeuilleExcel") & " " & nom_fichier, ex.Message, "extraire_nom_feuille_excel", "Cl_Fonctions", True)
                 nomFeuilles = New List(Of String)
             End Try
@@ -1224,9 +1228,12 @@ Public Class Cl_Fonctions
 
                     Dim repeatNum = nodeChild.Attributes("table:number-columns-repeated")
 
-                    ' A non-empty cell is added once, even if it carries a repeat count.
+                    ' A non-empty cell is added as many times as its repeat count: adjacent
+                    ' identical cells are stored as one with a count.
                     If nodeChild.InnerText <> "" Then
-                        myString.Add(nodeChild.InnerText)
+                        For lin = 0 To If(repeatNum Is Nothing, 1, CInt(repeatNum.Value)) - 1
+                            myString.Add(nodeChild.InnerText)
+                        Next
                         areaFound = True
                     Else
                         If repeatNum IsNot Nothing Then

@@ -36,6 +36,11 @@ Public Class Form_importer
     ''' </summary>
     Private typeGuessRows As String = "0"
     ''' <summary>
+    ''' True once charger_formulaire has set TypeGuessRows to 0: the value is then put back when
+    ''' the wizard ends, whichever way it ends.
+    ''' </summary>
+    Private est_typeGuessRows_modifie As Boolean = False
+    ''' <summary>
     ''' Key for each source column, filled when leaving the mapping screen. "" means the column is
     ''' not imported.
     ''' </summary>
@@ -157,11 +162,13 @@ Public Class Form_importer
             Else
                 afficher_panel(True, False, False, False)
             End If
-            ' Saves the current Jet 4.0 Excel TypeGuessRows value so that annuler and
-            ' fermer_importation_ok can put it back. It then sets the value to 0, which widens the
-            ' rows Jet scans to guess each column's type.
+            ' Saves the current Jet 4.0 Excel TypeGuessRows value so that annuler,
+            ' fermer_importation_ok and the end of choisir_type_importation_preparation can put it
+            ' back. It then sets the value to 0, which widens the rows Jet scans to guess each
+            ' column's type.
             Cl_BaseDeRegistre.ReadValueStr(Cl_BaseDeRegistre.HKeyLocalMachine, "SOFTWARE\Microsoft\Jet\4.0\Engines\Excel", "TypeGuessRows", typeGuessRows)
             Cl_BaseDeRegistre.WriteDoubleValue(Cl_BaseDeRegistre.HKeyLocalMachine, "SOFTWARE\Microsoft\Jet\4.0\Engines\Excel", "TypeGuessRows", 0)
+            est_typeGuessRows_modifie = True
             ' For the obnonex licence group the code box is prefilled with the required prefix,
             ' which verifier_saisies checks.
             If Cl_Specifique.licence_appartient_groupe(Cl_Specifique.groupes.obnonex) Then
@@ -284,6 +291,10 @@ Public Class Form_importer
             End If
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationFichier") & " " & nom_fichier_a_importer & ". " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "choisir_type_importation_preparation", Me.Name, True)
+        Finally
+            ' A failed preparation shows no dialog, and closing the window directly passes neither
+            ' annuler nor fermer_importation_ok: the saved TypeGuessRows is put back here too.
+            If est_typeGuessRows_modifie Then Cl_BaseDeRegistre.WriteDoubleValue(Cl_BaseDeRegistre.HKeyLocalMachine, "SOFTWARE\Microsoft\Jet\4.0\Engines\Excel", "TypeGuessRows", Integer.Parse(typeGuessRows))
         End Try
 
     End Sub
@@ -563,8 +574,8 @@ Public Class Form_importer
     End Sub
 
     ''' <summary>
-    ''' Creates the database on the UI thread and goes straight to the success screen.
-    ''' traitements_post_importation is not run on this path.
+    ''' Creates the database on the UI thread and goes straight to the success screen, or back to
+    ''' screen 1 when the creation failed. traitements_post_importation is not run on this path.
     ''' </summary>
     Private Sub creer_base_vide()
         Try
@@ -572,7 +583,11 @@ Public Class Form_importer
             If importation_ok Then
                 Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, False)
                 initialiser_nouvelle_base_eleve()
-                afficher_panel(False, False, True, False)
+                If importation_ok Then
+                    afficher_panel(False, False, True, False)
+                Else
+                    afficher_panel(True, False, False, False)
+                End If
             End If
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurGenerationBaseVide"), ex.Message, "creer_base_vide", Me.Name, True)
@@ -1047,10 +1062,10 @@ Public Class Form_importer
     Private Sub importer_fichier_csv_thread()
 
         Dim numero_ligne As Integer = 0
+        Dim stream_reader As StreamReader = Nothing
+        Dim access_connexion As OleDbConnection = Nothing
         Try
-            Dim stream_reader As StreamReader
             Dim ligne_courante As String
-            Dim access_connexion As OleDbConnection
             Dim sql As String
             Dim sql_beg As String
             Dim sql_end As String
@@ -1158,6 +1173,8 @@ Public Class Form_importer
             traitements_post_importation()
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationTexte") & " " & nom_fichier_a_importer & " (" & CStr(numero_ligne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_csv_thread", Me.Name, True)
+            If stream_reader IsNot Nothing Then stream_reader.Close()
+            If access_connexion IsNot Nothing Then access_connexion.Close()
             importation_ok = False
             Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try
@@ -1229,6 +1246,8 @@ Public Class Form_importer
                         access_connexion_ecriture = Cl_Fonctions.ouvrir_connexion_access(nom_nouvelle_base)
                         For Each nom_feuille_calcul_source In onglets
                             sql = "SELECT * FROM [" & nom_feuille_calcul_source & "]"
+                            ' The probe reader, then each sheet's, is closed before the next.
+                            If reader IsNot Nothing Then reader.Close()
                             reader = Cl_Fonctions.ExecuterSQLRetour(access_connexion_lecture, sql, False)
                             If Not reader Is Nothing Then
                                 ' The header skip applies to each sheet. numero_ligne keeps
@@ -1717,13 +1736,14 @@ Public Class Form_importer
     End Sub
     ''' <summary>
     ''' Writes the chosen key into the mapping row so that dessiner_datagrid can restore the combo
-    ''' when it reappears. It uses the grid's current column rather than sender, so the combo being
-    ''' changed must sit over the current cell's column.
+    ''' when it reappears. The column is the one of the combo changed (sender), whatever the grid's
+    ''' current cell.
     ''' </summary>
     Private Sub changer_texte_liste_deroulante(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim choix_courant As String = listes_deroulantes_champs(dtg_import.CurrentCell.ColumnNumber).Items(listes_deroulantes_champs(dtg_import.CurrentCell.ColumnNumber).SelectedIndex)(0)
-            liste_donnees.Rows(LIGNE_NOMS_CHAMPS).Item(dtg_import.CurrentCell.ColumnNumber) = choix_courant
+            Dim i_colonne As Integer = Array.IndexOf(listes_deroulantes_champs, sender)
+            Dim choix_courant As String = listes_deroulantes_champs(i_colonne).Items(listes_deroulantes_champs(i_colonne).SelectedIndex)(0)
+            liste_donnees.Rows(LIGNE_NOMS_CHAMPS).Item(i_colonne) = choix_courant
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurSelectionNouveauChamp"), ex.Message, "changer_texte_combo_dg", Me.Name, True)
         End Try
@@ -1749,10 +1769,17 @@ Public Class Form_importer
                     annee_scolaire = (Today.Year - 1).ToString & "-" & Today.Year.ToString
                 End If
                 ' If a folder already bears the school's name, the school year is appended to keep
-                ' the new one apart. Nothing further is appended if that folder exists too.
+                ' the new one apart. If that folder exists too, a number follows the year: (2),
+                ' (3)... so that no earlier database is replaced.
                 If Directory.Exists(repertoire_travail & chemin_bdd_sans_caracteres_speciaux) Then
                     chemin_bdd_sans_caracteres_speciaux = chemin_bdd_sans_caracteres_speciaux & " (" & annee_scolaire & ")"
                 End If
+                Dim chemin_bdd_annee As String = chemin_bdd_sans_caracteres_speciaux
+                Dim numero_base As Integer = 1
+                While Directory.Exists(repertoire_travail & chemin_bdd_sans_caracteres_speciaux)
+                    numero_base += 1
+                    chemin_bdd_sans_caracteres_speciaux = chemin_bdd_annee & " (" & numero_base & ")"
+                End While
 
                 Cl_Fonctions.creer_repertoire(repertoire_travail & chemin_bdd_sans_caracteres_speciaux)
                 Cl_Fonctions.creer_repertoire(repertoire_travail & chemin_bdd_sans_caracteres_speciaux & repertoire_photos)
@@ -1765,8 +1792,8 @@ Public Class Form_importer
 
                 'création de la base de données
                 If System.IO.File.Exists(nom_nouvelle_base) Then
-                    ' Deleting first means an earlier database at the same path is replaced by a
-                    ' fresh copy of the template, losing its contents.
+                    ' The folder chosen above is a new one: no earlier database is there to be
+                    ' replaced by this fresh copy of the template.
                     System.IO.File.Delete(nom_nouvelle_base)
                 End If
                 FileCopy(nom_base_access_modele, nom_nouvelle_base)
@@ -1874,18 +1901,21 @@ Public Class Form_importer
                 ' An 8-character value without a slash is reordered to dd/MM/yyyy. If characters
                 ' 3-4 exceed 12 they cannot be a month, so the value is read as yyyyMMdd: for a
                 ' year ending in 15, Substring(2, 2) is 15 > 12, which triggers the reordering.
-                ' Otherwise the value is read as ddMMyyyy. Non-digits make Int32.Parse throw,
-                ' which ends in the outer handler.
+                ' If characters 5-6 exceed 12 they are the start of a year, so the value is read
+                ' as ddMMyyyy. Otherwise neither can be a year's start, as in 20120315, and the
+                ' value is read as yyyyMMdd. Non-digits make Int32.Parse throw, which ends in the
+                ' outer handler.
                 If date_string.Length = 8 And Not date_string.Contains("/") Then
                     If Int32.Parse(date_string.Substring(2, 2)) > 12 Then
                         date_string = date_string.Substring(6, 2) & "/" & date_string.Substring(4, 2) & "/" & date_string.Substring(0, 4)
                     ElseIf Int32.Parse(date_string.Substring(4, 2)) > 12 Then
                         date_string = date_string.Substring(0, 2) & "/" & date_string.Substring(2, 2) & "/" & date_string.Substring(4, 4)
                     Else
-                        date_string = date_string.Substring(0, 2) & "/" & date_string.Substring(2, 2) & "/" & date_string.Substring(4, 4)
+                        date_string = date_string.Substring(6, 2) & "/" & date_string.Substring(4, 2) & "/" & date_string.Substring(0, 4)
                     End If
                 End If
-                If date_string.Length = 8 And date_string.Contains("/") Then
+                ' dd/MM/yy gets its century: 20 below 30, 19 from 30 on.
+                If date_string.Length = 8 And date_string.Contains("/") And date_string.LastIndexOf("/") = 5 Then
                     Dim annee_jour_mois As String = date_string.Replace("/", "")
                     Dim annee As String = annee_jour_mois.Substring(0, 4)
                     Dim jour_mois As String = annee_jour_mois.Substring(4, 2)
@@ -1894,6 +1924,7 @@ Public Class Form_importer
                     Else
                         annee_jour_mois = annee & "19" & jour_mois
                     End If
+                    date_string = annee_jour_mois.Substring(0, 2) & "/" & annee_jour_mois.Substring(2, 2) & "/" & annee_jour_mois.Substring(4, 4)
                 End If
                 ' The date is stored as quoted text in whatever layout it has reached. It is never
                 ' parsed into a date type here.

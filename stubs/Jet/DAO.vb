@@ -1,6 +1,6 @@
-' Stands in for DAO (DBEngine.OpenDatabase, Database.TableDefs, TableDef.Name) as the program
-' uses it: opening an .xls workbook with the "Excel 8.0;" connect string to list its sheets,
-' named like Jet does (Feuil1$, 'Ma feuille$'), in workbook order.
+' Stands in for DAO (DBEngine.OpenDatabase, Database.TableDefs and Close, TableDef.Name) as the
+' program uses it: opening an .xls workbook with the "Excel 8.0;" connect string to list its
+' sheets, named like Jet does (Feuil1$, 'Ma feuille$'), in workbook order.
 Imports System.Collections.ObjectModel
 
 Namespace Global.DAO
@@ -19,6 +19,9 @@ Namespace Global.DAO
         Public ReadOnly Property TableDefs As TableDefs
         Friend Sub New(tables As IList(Of TableDef))
             TableDefs = New TableDefs(tables)
+        End Sub
+        ' The workbook is read whole when opened: nothing stays open to release.
+        Public Sub Close()
         End Sub
     End Class
 

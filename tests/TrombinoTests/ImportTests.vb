@@ -121,25 +121,40 @@ Public Class ImportTests
 
     <Fact>
     Public Sub La_huitieme_colonne_se_choisit_apres_avoir_fait_defiler_la_grille()
-        Dim suite = Reponses({"numero", "nom", "prenom", Nothing, Nothing, Nothing, Nothing, "classe"})
+        ' The fields are chosen after scrolling right; scrolled back left, the combos shown anew
+        ' take back each its own field on the grid's repaint.
+        Dim suite = Reponses({})
         Dim placee As Boolean = False
+        Dim choisis As Boolean = False
         Dim defiler = Sub(f As Form)
-                          If TypeOf f Is Form_importer AndAlso Controle(f, "pnl_ecran2").Visible AndAlso Not placee Then
-                              ' A click in the bar's track, right of its thumb, as the user scrolls.
+                          If TypeOf f Is Form_importer AndAlso Controle(f, "pnl_ecran2").Visible AndAlso Not choisis Then
+                              ' A click in the bar's track, right then left of its thumb, as the user scrolls.
                               Dim grille = CType(Controle(f, "dtg_import"), DataGrid)
                               Dim barre = grille.Controls.OfType(Of HScrollBar)().First()
-                              Dim clic As New MouseEventArgs(MouseButtons.Left, 1, barre.Width - 20, barre.Height \ 2, 0)
-                              Appeler(barre, "OnMouseDown", clic)
-                              Appeler(barre, "OnMouseUp", clic)
-                              Dim huitieme = f.Controls.Find("liste_deroulante_champ", True)(7)
-                              Attendre(Function() huitieme.Visible)
-                              placee = huitieme.Visible AndAlso huitieme.Left = grille.GetCellBounds(0, 7).Left
+                              Dim cliquer_barre = Sub(x As Integer)
+                                                      Dim clic As New MouseEventArgs(MouseButtons.Left, 1, x, barre.Height \ 2, 0)
+                                                      Appeler(barre, "OnMouseDown", clic)
+                                                      Appeler(barre, "OnMouseUp", clic)
+                                                  End Sub
+                              cliquer_barre(barre.Width - 20)
+                              Dim listes = f.Controls.Find("liste_deroulante_champ", True)
+                              Attendre(Function() listes(7).Visible)
+                              placee = listes(7).Visible AndAlso listes(7).Left = grille.GetCellBounds(0, 7).Left
+                              Dim champs As String() = {"numero", "nom", "prenom", Nothing, Nothing, Nothing, Nothing, "classe"}
+                              For i As Integer = 0 To champs.Length - 1
+                                  If champs(i) IsNot Nothing Then CType(listes(i), ComboBox).SelectedValue = champs(i)
+                              Next
+                              cliquer_barre(20)
+                              ' A repaint, as Windows raises it (Mono's DataGrid raises none).
+                              Appeler(f, "dtg_import_Paint", grille, New PaintEventArgs(grille.CreateGraphics(), grille.ClientRectangle))
+                              choisis = True
                           End If
                           suite(f)
                       End Sub
-        Dim base As String = Importer("huit_colonnes.csv", defiler).get_nom_nouvelle_base()
+        Dim assistant = Importer("huit_colonnes.csv", defiler)
         Assert.True(placee)
-        Assert.Equal({"1|A|a|6A"}, Lignes(base, eleves))
+        Assert.True(assistant.est_importation_ok())
+        Assert.Equal({"1|A|a|6A"}, Lignes(assistant.get_nom_nouvelle_base(), eleves))
     End Sub
 
     <Fact>
@@ -166,6 +181,8 @@ Public Class ImportTests
     <Fact>
     Public Sub Un_fichier_ods_donne_une_nouvelle_base()
         Assert.Equal(quatre, Lignes(Importer("eleves.ods", Reponses(colonnes)).get_nom_nouvelle_base(), eleves))
+        ' Two adjacent identical cells are stored as one cell repeated twice.
+        Assert.Equal({"1001|Thomas|Thomas|6A"}, Lignes(Importer("cellules_repetees.ods", Reponses(colonnes)).get_nom_nouvelle_base(), eleves))
     End Sub
 
     <Fact>
@@ -203,6 +220,7 @@ Public Class ImportTests
         For Each jour As String In {"15/03/2013 00:00:00", "15032013", "20130315"}
             Assert.Equal("'15/03/2013'", valeur("date_naissance", jour))
         Next
+        Assert.Equal("'15/03/2012'", valeur("date_naissance", "20120315"))
         Assert.Equal("'12'", valeur("numero", " 12 "))
         Assert.Equal("'l''école Saint Jean'", valeur("etablissement_origine", "l'école" & vbTab & "Saint Jean"))
     End Sub
@@ -262,6 +280,14 @@ Public Class ImportTests
         Assert.Equal({"Enseignants"}, Classes(principale))
         Assert.Equal({"1|Enseignant|01|Enseignants"}, Lignes(base, eleves))
         Assert.Single(Lignes(base, "SELECT libelle FROM infos_etablissement"))
+        ' A second and a third base of the same school in the same year: each in its own folder.
+        Dim bases As New List(Of String) From {base}
+        For i As Integer = 1 To 2
+            Programme.Repondre(Sub() Menu(principale, "mnu_fichier_nouvelle_base"), Reponses({}, coches:={"coch_creer_classe_enseignants"}))
+            bases.Add(Cl_Fonctions.get_chemin_base_eleve_en_cours())
+        Next
+        Assert.Equal(3, bases.Distinct().Count())
+        Assert.All(bases, Sub(b) Assert.Equal({"1|Enseignant|01|Enseignants"}, Lignes(b, eleves)))
     End Sub
 
     <Fact>
