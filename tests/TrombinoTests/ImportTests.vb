@@ -180,7 +180,12 @@ Public Class ImportTests
 
     <Fact>
     Public Sub Un_fichier_ods_donne_une_nouvelle_base()
-        Assert.Equal(quatre, Lignes(Importer("eleves.ods", Reponses(colonnes)).get_nom_nouvelle_base(), eleves))
+        ' A file whose preview fails (a title alone on its first line) leaves nothing behind that
+        ' stops the next one.
+        Assert.False(Importer("ligne_de_titre.ods", Reponses(colonnes)).est_importation_ok())
+        Dim assistant = Importer("eleves.ods", Reponses(colonnes))
+        Assert.True(assistant.est_importation_ok())
+        Assert.Equal(quatre, Lignes(assistant.get_nom_nouvelle_base(), eleves))
         ' Two adjacent identical cells are stored as one cell repeated twice.
         Assert.Equal({"1001|Thomas|Thomas|6A"}, Lignes(Importer("cellules_repetees.ods", Reponses(colonnes)).get_nom_nouvelle_base(), eleves))
     End Sub
