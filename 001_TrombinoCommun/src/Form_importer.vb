@@ -1554,6 +1554,11 @@ Public Class Form_importer
                         donnee_transformee = Nothing
                         sql_beg = Nothing
                         sql_end = Nothing
+                        ' A row whose last cells are empty is shorter: no key of this row may come
+                        ' from the row before.
+                        numero = Nothing
+                        nom = Nothing
+                        prenom = Nothing
                     Next
                 End If
                 If Cl_Specifique.licence_appartient_groupe(Cl_Specifique.groupes.obnonex) Then generer_noms_ardoise(access_connexion)

@@ -311,6 +311,9 @@ Public Class ImportTests
         Cl_Fonctions.ExecuterSQL(Cl_Commun.base_eleve, "INSERT INTO eleves (numero, nom, prenom, classe) VALUES ('1001', 'Martin', 'Élodie', '5A')")
         Programme.Repondre(Sub() Call New Form_importer(Path.Combine(donnees, "eleves.ods"), True, base).est_importation_ok(), Reponses({"numero", "nom", "prenom", "classe"}))
         Assert.Equal({"1001|Martin|Élodie|6A"}, Lignes(base, eleves))
+        ' A new pupil, whose number (the last column) is still empty, matches no one.
+        Programme.Repondre(Sub() Call New Form_importer(Path.Combine(donnees, "numero_en_dernier.ods"), True, base).est_importation_ok(), Reponses({"nom", "prenom", "classe", "numero"}))
+        Assert.Equal({"1001|Martin|Élodie|6A"}, Lignes(base, eleves))
     End Sub
 
     ''' <summary>A Trombino Photo export: one base of the establishment and its photos X.jpg, X_reduit.jpg.</summary>
