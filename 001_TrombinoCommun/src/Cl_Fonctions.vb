@@ -1037,10 +1037,11 @@ Public Class Cl_Fonctions
 
         Try
 
+            ' A folder left by an earlier file that failed is emptied first: its zip would make the
+            ' copy below throw, and its content.xml would be read in place of this file's.
+            If Directory.Exists(infos_application.ods_repertoire_extraction) Then Directory.Delete(infos_application.ods_repertoire_extraction, True)
             Directory.CreateDirectory(infos_application.ods_repertoire_extraction)
 
-            ' File.Copy is called without overwrite, so a file already present at ods_chemin_zip
-            ' makes it throw. The error is then shown and nothing is extracted.
             File.Copy(cheminFichierOds, infos_application.ods_chemin_zip)
 
             Dim repertoire_base As String = Path.GetFullPath(infos_application.ods_repertoire_extraction)

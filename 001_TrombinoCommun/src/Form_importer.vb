@@ -925,8 +925,6 @@ Public Class Form_importer
             preparer_importation_ods = est_fichier_contient_des_donnees
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurPreparationImportationCalc") & " " & nom_fichier_a_importer & ". " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "preparer_importation_ods", Me.Name, True)
-            ' Left behind, the extracted folder would stop PrepareOds for every later file.
-            If Directory.Exists(infos_application.ods_repertoire_extraction) Then Directory.Delete(infos_application.ods_repertoire_extraction, True)
             preparer_importation_ods = False
         End Try
     End Function
@@ -1571,7 +1569,6 @@ Public Class Form_importer
             traitements_post_importation()
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationTexte") & " " & nom_fichier_a_importer & " (" & CStr(numero_colonne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_ods_thread", Me.Name, True)
-            If Directory.Exists(infos_application.ods_repertoire_extraction) Then Directory.Delete(infos_application.ods_repertoire_extraction, True)
             importation_ok = False
             Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try

@@ -313,7 +313,8 @@ Public Class PhotosTests
 
         Dim vues = Programme.Repondre(Sub() nb = export.exporter_photos_format("x[numero]_[nom]y", sortie, False, "", "5B", False, True))
         Programme.Repondre(Sub() export.exporter_photos_format("[nom] [prenom]", sortie, False, "", "5B", False, True))
-        Dim exportes As String() = Directory.GetFiles(sortie)
+        Dim noms = Function() Directory.GetFiles(sortie).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray()
+        Dim exportes As String() = noms()
         Dim supprime As Boolean
         Programme.Repondre(Sub() supprime = export.supprimer_photos_format("[nom] [prenom]", sortie, False, "", "5B", False))
         export.Close()
@@ -321,10 +322,10 @@ Public Class PhotosTests
         Assert.Empty(vues)
         Assert.Equal(2, nb.nb_photos_exportees)
         Assert.Equal({"Petit Louis(2).jpg", "Petit Louis.jpg", "x201_Petity.jpg", "x202_Petity.jpg"},
-                     exportes.Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+                     exportes)
         ' La suppression par le même format retrouve les deux homonymes.
         Assert.True(supprime)
-        Assert.Equal({"x201_Petity.jpg", "x202_Petity.jpg"}, Directory.GetFiles(sortie).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+        Assert.Equal({"x201_Petity.jpg", "x202_Petity.jpg"}, noms())
     End Sub
 
 End Class
