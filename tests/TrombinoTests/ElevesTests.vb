@@ -4,7 +4,7 @@ Imports TrombinoCommun.Cl_Commun
 
 ''' <summary>
 ''' Les travaux sur les élèves (J1, J2, J7 à J12, J17, J18) dans la fenêtre principale du programme :
-''' son instance par défaut (My.Forms), celle que le programme démarre et que lit Form_principale.15.
+''' son instance par défaut (My.Forms), celle que le programme démarre et que lit Form_principale.Modifications_eleve.
 ''' </summary>
 Public Class ElevesTests
     Implements IDisposable

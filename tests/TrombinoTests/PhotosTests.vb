@@ -232,7 +232,7 @@ Public Class PhotosTests
         Assert.NotNull(Membre(Of PictureBox)(f, "img_photo_eleve").Image)
     End Sub
 
-    ''' <summary>J14 derrière le contrôle de démo : la fenêtre construite comme FP.4 la construit.</summary>
+    ''' <summary>J14 derrière le contrôle de démo : la fenêtre construite comme Form_principale.Affichage la construit.</summary>
     Private Shared Function Exporter(ByVal f As TrombinoScolaire.Form_principale) As TrombinoCommun.Form_exporter_photos
         Dim export As New TrombinoCommun.Form_exporter_photos(f, TrombinoCommun.Cl_Commun.infos_application)
         export.Show()
