@@ -110,7 +110,7 @@ Public Class Form_ajouter
                     Exit Sub
                 Else
                     'ajoute nouvel eleve dans la liste
-                    osql = "INSERT INTO eleves (nom, prenom, numero, classe, date_naissance) VALUES (" & "'" & txt_nom.Text.Replace("'", "''") & "'," & "'" & txt_prenom.Text.Replace("'", "''") & "'," & "'" & txt_numero.Text.Replace("'", "''") & "'," & "'" & lst_classes.Text.ToString.Replace("'", "''") & "', " & "'" & txt_date_naissance.Text.Replace("'", "''") & "');"
+                    osql = "INSERT INTO eleves (nom, prenom, numero, classe, date_naissance) VALUES (" & "'" & txt_nom.Text.Replace("'", "''") & "'," & "'" & txt_prenom.Text.Replace("'", "''") & "'," & "'" & txt_numero.Text.Replace("'", "''") & "'," & "'" & lst_classes.Text.Replace("'", "''") & "', " & "'" & txt_date_naissance.Text.Replace("'", "''") & "');"
                     ' Single quotes in every value are doubled so a name like O'Neil stays inside
                     ' its SQL string literal. The birth date is not checked, so an empty field is
                     ' stored as an empty string.
