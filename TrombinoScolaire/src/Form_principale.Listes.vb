@@ -18,7 +18,7 @@ Partial Public Class Form_principale
 
     Private Sub afficher_liste_individuelle()
         Try
-            Dim delegate_instance_langue As Form_principale.delegate_type_liste_individuelle
+            Dim delegate_instance_liste As Form_principale.delegate_type_liste_individuelle
 
             ' Checks run in this order. The first failing condition shows its message and nothing
             ' is opened. liste_ouverte_en_cours prevents a second list from being built while one
@@ -71,7 +71,7 @@ Partial Public Class Form_principale
                     classes_eleves_individuelle = lst_liste_individuelle_choix_classes.GetItemsChecked
                 End If
 
-                delegate_instance_langue = New delegate_type_liste_individuelle(AddressOf afficher_liste_individuelle_thread)
+                delegate_instance_liste = New delegate_type_liste_individuelle(AddressOf afficher_liste_individuelle_thread)
 
                 ' The quality is chosen automatically unless both sets exist among the pupils or
                 ' classes of the list. Normal photos only: maximum quality (True). No normal
@@ -89,19 +89,19 @@ Partial Public Class Form_principale
                             ' BeginInvoke runs the list building on a thread-pool thread so the
                             ' form stays responsive. The third argument True selects maximum
                             ' quality photos.
-                            delegate_instance_langue.BeginInvoke(liste_eleves_individuelle, classes_eleves_individuelle, True, Nothing, Nothing)
+                            delegate_instance_liste.BeginInvoke(liste_eleves_individuelle, classes_eleves_individuelle, True, Nothing, Nothing)
                         ElseIf message_box.boutonClick = Form_MsgBox.bouton2 Then
-                            delegate_instance_langue.BeginInvoke(liste_eleves_individuelle, classes_eleves_individuelle, False, Nothing, Nothing)
+                            delegate_instance_liste.BeginInvoke(liste_eleves_individuelle, classes_eleves_individuelle, False, Nothing, Nothing)
                         Else
                             ' Cancelling the quality choice starts no thread, so the opening panel
                             ' shown above has to be hidden here. Nothing else would hide it.
                             Me.Invoke(New delegate_type(AddressOf cacher_lbl_ouverture_liste))
                         End If
                     Else
-                        delegate_instance_langue.BeginInvoke(liste_eleves_individuelle, classes_eleves_individuelle, True, Nothing, Nothing)
+                        delegate_instance_liste.BeginInvoke(liste_eleves_individuelle, classes_eleves_individuelle, True, Nothing, Nothing)
                     End If
                 Else
-                    delegate_instance_langue.BeginInvoke(liste_eleves_individuelle, classes_eleves_individuelle, False, Nothing, Nothing)
+                    delegate_instance_liste.BeginInvoke(liste_eleves_individuelle, classes_eleves_individuelle, False, Nothing, Nothing)
                 End If
 
             End If
@@ -117,7 +117,7 @@ Partial Public Class Form_principale
 
     Private Sub afficher_liste_classe()
         Try
-            Dim delegate_instance_langue As Form_principale.delegate_type_liste_classe
+            Dim delegate_instance_liste As Form_principale.delegate_type_liste_classe
             If base_eleve Is Nothing Then
                 affiche_information(langue.get_texte("aucuneBDDEleveSelectionnee"), "afficher_liste_classe", MyBase.Name)
             ElseIf liste_ouverte_en_cours = True Then
@@ -142,7 +142,7 @@ Partial Public Class Form_principale
                     liste_classe = lst_liste_classe_choix_classes.GetItemsChecked
                 End If
 
-                delegate_instance_langue = New delegate_type_liste_classe(AddressOf afficher_liste_classe_thread)
+                delegate_instance_liste = New delegate_type_liste_classe(AddressOf afficher_liste_classe_thread)
 
                 ' As for individual lists, normal photos alone give maximum quality, no normal
                 ' photos give reduced quality, and both present lets the user choose. An option
@@ -159,19 +159,19 @@ Partial Public Class Form_principale
                             ' opt_liste_classe_option_niveau.Checked tells the thread whether the
                             ' option is taken at level scope. option_choisie stays empty unless an
                             ' option mode is selected.
-                            delegate_instance_langue.BeginInvoke(liste_classe, option_choisie, opt_liste_classe_option_niveau.Checked, True, Nothing, Nothing)
+                            delegate_instance_liste.BeginInvoke(liste_classe, option_choisie, opt_liste_classe_option_niveau.Checked, True, Nothing, Nothing)
                         ElseIf message_box.boutonClick = Form_MsgBox.bouton2 Then
-                            delegate_instance_langue.BeginInvoke(liste_classe, option_choisie, opt_liste_classe_option_niveau.Checked, False, Nothing, Nothing)
+                            delegate_instance_liste.BeginInvoke(liste_classe, option_choisie, opt_liste_classe_option_niveau.Checked, False, Nothing, Nothing)
                         Else
                             ' No thread is started after a cancel, so the opening panel is hidden
                             ' here instead.
                             Me.Invoke(New delegate_type(AddressOf cacher_lbl_ouverture_liste))
                         End If
                     Else
-                        delegate_instance_langue.BeginInvoke(liste_classe, option_choisie, opt_liste_classe_option_niveau.Checked, True, Nothing, Nothing)
+                        delegate_instance_liste.BeginInvoke(liste_classe, option_choisie, opt_liste_classe_option_niveau.Checked, True, Nothing, Nothing)
                     End If
                 Else
-                    delegate_instance_langue.BeginInvoke(liste_classe, option_choisie, opt_liste_classe_option_niveau.Checked, False, Nothing, Nothing)
+                    delegate_instance_liste.BeginInvoke(liste_classe, option_choisie, opt_liste_classe_option_niveau.Checked, False, Nothing, Nothing)
                 End If
 
             End If
