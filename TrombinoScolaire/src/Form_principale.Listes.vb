@@ -381,12 +381,12 @@ Partial Public Class Form_principale
     Private Sub touches_raccourci_repertoire_photo(ByVal touche As System.Windows.Forms.KeyPressEventArgs)
         Try
             ' touche escape : aucune action
-            If Asc(touche.KeyChar) = 27 Then
+            If Asc(touche.KeyChar) = Keys.Escape Then
                 Exit Sub
             End If
 
             'touche entree
-            If Asc(touche.KeyChar) = 13 Then
+            If Asc(touche.KeyChar) = Keys.Enter Then
                 ' Marking Enter as handled stops the key press from being processed further before
                 ' the photo directory is opened.
                 touche.Handled = True
