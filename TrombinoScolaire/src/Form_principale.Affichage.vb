@@ -17,8 +17,8 @@ Partial Public Class Form_principale
                 Call Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneBDDEleveSelectionnee"), "rechercher_eleve", Me.Name)
             Else
 
-                Dim f As New Form_rechercher(Me)
-                f.ShowDialog()
+                Dim fenetre_rechercher As New Form_rechercher(Me)
+                fenetre_rechercher.ShowDialog()
 
             End If
 
@@ -43,8 +43,8 @@ Partial Public Class Form_principale
                 Call Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneBDDEleveSelectionnee"), "ouvrir_informations_etablissement", Me.Name)
             Else
 
-                Dim f As New Form_etablissement
-                f.ShowDialog()
+                Dim fenetre_etablissement As New Form_etablissement
+                fenetre_etablissement.ShowDialog()
 
             End If
 
@@ -72,8 +72,8 @@ Partial Public Class Form_principale
                     Call Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("fonctionnaliteExportDemo"), "exporter_photos", Me.Name)
                 Else
 
-                    Dim f As New Form_exporter_photos(Me, Cl_Commun.infos_application)
-                    f.ShowDialog()
+                    Dim fenetre_exporter_photos As New Form_exporter_photos(Me, Cl_Commun.infos_application)
+                    fenetre_exporter_photos.ShowDialog()
 
                 End If
 
@@ -113,8 +113,8 @@ Partial Public Class Form_principale
 
         Try
 
-            Dim f As New Form_a_propos_de
-            f.ShowDialog()
+            Dim fenetre_a_propos_de As New Form_a_propos_de
+            fenetre_a_propos_de.ShowDialog()
 
         Catch ex As Exception
 
