@@ -407,7 +407,7 @@ Partial Public Class Form_principale
 
                 Dim table As New DataTable
                 Dim eleves As New Cl_Eleves
-                Dim x As Integer
+                Dim index_ligne As Integer
 
                 ' Both student lists are detached and emptied first. If no class is selected, they
                 ' stay empty instead of showing the previous class.
@@ -430,12 +430,12 @@ Partial Public Class Form_principale
                     For Each eleve As Cl_Eleve In eleves
 
                         table.Rows.Add(table.NewRow)
-                        x = table.Rows.Count - 1
-                        table.Rows(x).Item(0) = eleve.num_auto
-                        table.Rows(x).Item(1) = eleve.nom & " " & eleve.prenom
+                        index_ligne = table.Rows.Count - 1
+                        table.Rows(index_ligne).Item(0) = eleve.num_auto
+                        table.Rows(index_ligne).Item(1) = eleve.nom & " " & eleve.prenom
                         ' Column order Id, Nom_Prenom, Eleve is relied on here, by the
                         ' CheckedComboBox loop below and by charger_eleve.
-                        table.Rows(x).Item(2) = eleve
+                        table.Rows(index_ligne).Item(2) = eleve
 
                     Next
 
