@@ -481,8 +481,6 @@ Partial Public Class Form_principale
     ''' </summary>
     Private Sub remplir_liste_eleves_listes()
 
-        Dim nb_eleves As Integer = 0
-
         Try
 
             If Cl_Commun.base_eleve Is Nothing Then
@@ -499,7 +497,6 @@ Partial Public Class Form_principale
                 table.Columns.Add(New DataColumn("Nom_Prenom", GetType(String)))
 
                 eleves.ChargerElevesClasses(New List(Of String), Cl_Commun.base_eleve, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.num_auto, Cl_Eleve.champ.num_auto)
-                nb_eleves = eleves.Count
 
                 For Each eleve As Cl_Eleve In eleves
 
