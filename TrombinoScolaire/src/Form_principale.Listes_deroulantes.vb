@@ -410,7 +410,7 @@ Partial Public Class Form_principale
             txt_repertoire_travail.Text = repertoire_travail
             coch_mise_a_jour_auto.Checked = mise_a_jour_auto
             coch_ouvrir_auto.Checked = Cl_Commun.ouvrir_fichier_auto
-            lst_tailles_polices.Value = Cl_Commun.taille_polices_listes.ToString
+            lst_tailles_polices.Value = Cl_Commun.taille_polices_listes
             ' The stored brightness is scaled by ten for the slider, e.g. 0.8 gives 8. A value
             ' outside the slider's range throws, and the landscape setting below is then not
             ' loaded.
