@@ -501,7 +501,7 @@ Partial Public Class Form_principale
                 For Each eleve As Cl_Eleve In eleves
 
                     table.Rows.Add(table.NewRow)
-                    table.Rows(table.Rows.Count - 1).Item(0) = eleve.num_auto.ToString
+                    table.Rows(table.Rows.Count - 1).Item(0) = eleve.num_auto
 
                     ' A student with an empty nom keeps a row with its Id but an empty label. For
                     ' nom "A", prenom "B", numero 12, classe "3A", the label is "A B  (12)  -
