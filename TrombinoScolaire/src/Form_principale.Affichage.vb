@@ -17,8 +17,8 @@ Partial Public Class Form_principale
                 Call Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneBDDEleveSelectionnee"), "rechercher_eleve", Me.Name)
             Else
 
-                Dim f As New Form_rechercher(Me)
-                f.ShowDialog()
+                Dim fenetre_rechercher As New Form_rechercher(Me)
+                fenetre_rechercher.ShowDialog()
 
             End If
 
@@ -43,8 +43,8 @@ Partial Public Class Form_principale
                 Call Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneBDDEleveSelectionnee"), "ouvrir_informations_etablissement", Me.Name)
             Else
 
-                Dim f As New Form_etablissement
-                f.ShowDialog()
+                Dim fenetre_etablissement As New Form_etablissement
+                fenetre_etablissement.ShowDialog()
 
             End If
 
@@ -72,8 +72,8 @@ Partial Public Class Form_principale
                     Call Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("fonctionnaliteExportDemo"), "exporter_photos", Me.Name)
                 Else
 
-                    Dim f As New Form_exporter_photos(Me, Cl_Commun.infos_application)
-                    f.ShowDialog()
+                    Dim fenetre_exporter_photos As New Form_exporter_photos(Me, Cl_Commun.infos_application)
+                    fenetre_exporter_photos.ShowDialog()
 
                 End If
 
@@ -113,8 +113,8 @@ Partial Public Class Form_principale
 
         Try
 
-            Dim f As New Form_a_propos_de
-            f.ShowDialog()
+            Dim fenetre_a_propos_de As New Form_a_propos_de
+            fenetre_a_propos_de.ShowDialog()
 
         Catch ex As Exception
 
@@ -407,7 +407,7 @@ Partial Public Class Form_principale
 
                 Dim table As New DataTable
                 Dim eleves As New Cl_Eleves
-                Dim x As Integer
+                Dim index_ligne As Integer
 
                 ' Both student lists are detached and emptied first. If no class is selected, they
                 ' stay empty instead of showing the previous class.
@@ -430,12 +430,12 @@ Partial Public Class Form_principale
                     For Each eleve As Cl_Eleve In eleves
 
                         table.Rows.Add(table.NewRow)
-                        x = table.Rows.Count - 1
-                        table.Rows(x).Item(0) = eleve.num_auto
-                        table.Rows(x).Item(1) = eleve.nom & " " & eleve.prenom
+                        index_ligne = table.Rows.Count - 1
+                        table.Rows(index_ligne).Item(0) = eleve.num_auto
+                        table.Rows(index_ligne).Item(1) = eleve.nom & " " & eleve.prenom
                         ' Column order Id, Nom_Prenom, Eleve is relied on here, by the
                         ' CheckedComboBox loop below and by charger_eleve.
-                        table.Rows(x).Item(2) = eleve
+                        table.Rows(index_ligne).Item(2) = eleve
 
                     Next
 
@@ -481,8 +481,6 @@ Partial Public Class Form_principale
     ''' </summary>
     Private Sub remplir_liste_eleves_listes()
 
-        Dim nb_eleves As Integer = 0
-
         Try
 
             If Cl_Commun.base_eleve Is Nothing Then
@@ -499,12 +497,11 @@ Partial Public Class Form_principale
                 table.Columns.Add(New DataColumn("Nom_Prenom", GetType(String)))
 
                 eleves.ChargerElevesClasses(New List(Of String), Cl_Commun.base_eleve, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.num_auto, Cl_Eleve.champ.num_auto)
-                nb_eleves = eleves.Count
 
                 For Each eleve As Cl_Eleve In eleves
 
                     table.Rows.Add(table.NewRow)
-                    table.Rows(table.Rows.Count - 1).Item(0) = eleve.num_auto.ToString
+                    table.Rows(table.Rows.Count - 1).Item(0) = eleve.num_auto
 
                     ' A student with an empty nom keeps a row with its Id but an empty label. For
                     ' nom "A", prenom "B", numero 12, classe "3A", the label is "A B  (12)  -
