@@ -352,7 +352,7 @@ Public Class Cl_Fonctions
         Dim eleves As Cl_Eleves
         Dim eleve As Cl_Eleve
         Dim chemin_photo As String
-        Dim tableau_photos As List(Of String)
+        Dim tableau_classes As List(Of String)
         Dim classe As String
         Dim existe_photo_classe As Boolean = False
         existe_photo_classe = False
@@ -377,8 +377,8 @@ Public Class Cl_Fonctions
                 eleves.Add(eleve)
             Else
                 'Parcours toutes les classes
-                tableau_photos = eleves.GetClasses(connexion, Nothing)
-                For Each classe In tableau_photos
+                tableau_classes = eleves.GetClasses(connexion, Nothing)
+                For Each classe In tableau_classes
                     If existe_photos_normales(classe, "", connexion, repertoire_bdd) Then
                         existe_photo_classe = True
                         Exit For
