@@ -564,12 +564,10 @@ Public Class Cl_Fonctions
     ''' Cette function renvoi un ArrayList de fichiers de type images avec pour objet System.IO.FileInfo dans un chemin donnée et correspondant au numéro d'élève recherché
     ''' </summary>
     Public Shared Function get_fichiers_images_dans_repertoire(ByVal chemin As String, ByVal numero_eleve As String, ByVal inclure_sous_repertoire As Boolean, Optional ByVal format_image As Cl_Commun.TypePhoto = TypePhoto.Normal) As ArrayList
-        Dim liste_fichiers As ArrayList
         ' The pattern is the student number, "-", any text, then the type suffix, with each
         ' extension added by the filter function. An unknown type gives an empty suffix, so any
         ' suffix matches.
-        liste_fichiers = get_fichiers_images_dans_repertoire_filtre(chemin, numero_eleve & "-*" & Cl_Fonctions.get_nom_type_photo(format_image), inclure_sous_repertoire)
-        Return liste_fichiers
+        Return get_fichiers_images_dans_repertoire_filtre(chemin, numero_eleve & "-*" & Cl_Fonctions.get_nom_type_photo(format_image), inclure_sous_repertoire)
     End Function
 
     ''' <summary>
@@ -1014,7 +1012,6 @@ Public Class Cl_Fonctions
     ''' </summary>
     Public Shared Function ExecuterSQLRetour(ByVal connexion As OleDb.OleDbConnection, ByVal sql As String, Optional ByVal ignorer_erreur As Boolean = False) As OleDbDataReader
         Dim commande As OleDbCommand
-        Dim reader As OleDb.OleDbDataReader
         Try
             commande = New OleDb.OleDbCommand()
             commande.Connection = connexion
@@ -1022,8 +1019,7 @@ Public Class Cl_Fonctions
             ' The caller owns the reader and must close it. On failure Nothing is returned, with
             ' the error box unless ignorer_erreur is True, so calling Read on the result then
             ' throws.
-            reader = commande.ExecuteReader
-            Return reader
+            Return commande.ExecuteReader
         Catch ex As Exception
             If Not ignorer_erreur Then
                 affiche_erreur(langue.get_texte("erreurExecutionRequeteSQL") & " " & sql, ex.Message, "ExecuterSQL", "Cl_Fonctions", True)
@@ -1095,9 +1091,7 @@ Public Class Cl_Fonctions
             ' GetElementsByTagName matches descendant cells by qualified name, and a cell with a
             ' repeat count counts once. The result is one less than the cell count: a row of 5
             ' cell elements gives 4. If there is no row, elem is Nothing and the Catch returns 0.
-            Dim nbCols = elem.GetElementsByTagName("table:table-cell").Count - 1
-
-            OdsCompterColonnes = nbCols
+            OdsCompterColonnes = elem.GetElementsByTagName("table:table-cell").Count - 1
 
         Catch ex As Exception
             affiche_erreur(langue.get_texte("erreurExecutionCountColOds"), ex.Message, "CountColOds", "Cl_Fonctions", True)
