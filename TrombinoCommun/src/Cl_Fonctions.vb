@@ -1071,11 +1071,11 @@ Public Class Cl_Fonctions
     End Sub
     Public Shared Function OdsCompterColonnes() As Integer
         Try
-            Dim RepertoireContents As String = infos_application.ods_chemin_xml
+            Dim CheminContent As String = infos_application.ods_chemin_xml
             Dim XmlDoc As New XmlDocument
             Dim nsmgr As New XmlNamespaceManager(New System.Xml.NameTable())
 
-            Using srReader As New StreamReader(RepertoireContents, System.Text.Encoding.UTF8)
+            Using srReader As New StreamReader(CheminContent, System.Text.Encoding.UTF8)
                 XmlDoc.Load(srReader)
             End Using
 
@@ -1107,10 +1107,10 @@ Public Class Cl_Fonctions
     Public Shared Function OdsGetOnglets() As List(Of String)
         Try
 
-            Dim RepertoireContents As String = infos_application.ods_chemin_xml
+            Dim CheminContent As String = infos_application.ods_chemin_xml
             Dim XmlDoc As New XmlDocument
 
-            Using srReader As New StreamReader(RepertoireContents, System.Text.Encoding.UTF8)
+            Using srReader As New StreamReader(CheminContent, System.Text.Encoding.UTF8)
                 XmlDoc.Load(srReader)
             End Using
 
@@ -1180,10 +1180,10 @@ Public Class Cl_Fonctions
     Public Shared Function OdsGetValeurs(ByVal prendreTousOnglets As Boolean) As List(Of List(Of String))
         Try
 
-            Dim RepertoireContents As String = infos_application.ods_chemin_xml
+            Dim CheminContent As String = infos_application.ods_chemin_xml
             Dim XmlDoc As New XmlDocument
 
-            Using srReader As New StreamReader(RepertoireContents, System.Text.Encoding.UTF8)
+            Using srReader As New StreamReader(CheminContent, System.Text.Encoding.UTF8)
                 XmlDoc.Load(srReader)
             End Using
 
