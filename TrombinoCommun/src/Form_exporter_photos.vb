@@ -173,12 +173,12 @@
     ' - > L'utilisateur veut exporter les photos 
     Private Sub exporter_photos()
         Dim format_export As String
-        Dim une_photo_export_ok As Boolean
+        Dim utilise_qualite_normale As Boolean
         Dim nb_photos_ok As Nb_photos
         Dim nb_photos_classe As Nb_photos
 
         Try
-            une_photo_export_ok = True
+            utilise_qualite_normale = True
 
             ' Déterminer le format d'exportation
             If opt_format1.Checked Then
@@ -203,24 +203,23 @@
 
                     ' Déterminer la qualité d'exportation
                     If opt_qualite_reduite.Checked Then
-                        ' une_photo_export_ok here means use normal, maximum quality; the reduced
-                        ' option sets it False.
-                        une_photo_export_ok = False
+                        ' The normal quality is the maximum one; the reduced option sets it False.
+                        utilise_qualite_normale = False
                     ElseIf opt_qualite_maximale.Checked Then
-                        une_photo_export_ok = True
+                        utilise_qualite_normale = True
                     End If
 
                     'Parcours des dossiers à exporter
                     '---------------------------------
                     ' renvoie le nombre de photo exportées.
-                    nb_photos_ok = exporter_photos_format(format_export, dlg_parcourir_export.SelectedPath, une_photo_export_ok, frm_principale.get_objet_lst_eleves().SelectedValue, frm_principale.get_objet_lst_classes().SelectedValue, coch_sous_repertoire.Checked, True)
+                    nb_photos_ok = exporter_photos_format(format_export, dlg_parcourir_export.SelectedPath, utilise_qualite_normale, frm_principale.get_objet_lst_eleves().SelectedValue, frm_principale.get_objet_lst_classes().SelectedValue, coch_sous_repertoire.Checked, True)
 
                     ' Exporter les photos de classes
                     '--------------------------------
                     If chk_inlcure_photo_classe.Checked Then
                         ' nb_photos_classe stays all zeros when class photos are not included, so
                         ' the sums below still hold.
-                        nb_photos_classe = exporter_photos_classe(dlg_parcourir_export.SelectedPath, une_photo_export_ok, coch_sous_repertoire.Checked)
+                        nb_photos_classe = exporter_photos_classe(dlg_parcourir_export.SelectedPath, utilise_qualite_normale, coch_sous_repertoire.Checked)
                     End If
 
                     ' Exporter les photos d'ardoises
@@ -264,9 +263,9 @@
                     Else
                         ' Nothing exported: if files exist in the quality not chosen, the quality
                         ' message is shown, otherwise the general failure message.
-                        If une_photo_export_ok And (nb_photos_ok.nb_photos_reduites_possible > 0 Or nb_photos_classe.nb_photos_reduites_possible > 0) Then
+                        If utilise_qualite_normale And (nb_photos_ok.nb_photos_reduites_possible > 0 Or nb_photos_classe.nb_photos_reduites_possible > 0) Then
                             Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("exportation0PhotosQualite"), "exporter_photos", Me.Name)
-                        ElseIf Not une_photo_export_ok And (nb_photos_ok.nb_photos_normales_possible > 0 Or nb_photos_classe.nb_photos_normales_possible > 0) Then
+                        ElseIf Not utilise_qualite_normale And (nb_photos_ok.nb_photos_normales_possible > 0 Or nb_photos_classe.nb_photos_normales_possible > 0) Then
                             Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("exportation0PhotosQualite"), "exporter_photos", Me.Name)
                         Else
                             Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("exportationTermineeErreur"), "exporter_photos", Me.Name)
