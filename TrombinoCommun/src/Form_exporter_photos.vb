@@ -483,11 +483,11 @@
     Public Function est_format_ok(ByVal format_export As String) As String
 
         ' Par défaut c'est OK 
-        Dim une_erreur As Boolean = True
+        Dim format_ok As Boolean = True
         Dim chaine_drt As Integer
         Dim chaine_gch As Integer
 
-        ' une_erreur True means the format is accepted. An empty format is refused, one with no
+        ' format_ok True means the format is accepted. An empty format is refused, one with no
         ' "[" is accepted, each "[" needs a later "]", and each bracketed token, brackets
         ' included, must equal a Texte value of lst_champs. The result comes back as the String
         ' "True" or "False", turned back by CBool in exporter_photos.
@@ -499,7 +499,7 @@
 
             If String.IsNullOrEmpty(format_export) Then
                 ' le champs est vide
-                une_erreur = False
+                format_ok = False
             Else
 
                 chaine_drt = format_export.IndexOf(chaine_drt_temoin)
@@ -511,12 +511,12 @@
                     chaine_gch = format_export.IndexOf(chaine_gch_temoin, chaine_drt + 1)
 
                     If chaine_gch < 0 Then
-                        une_erreur = False
+                        format_ok = False
                         Exit While
                     Else
                         ' Extraire le champ
                         Dim sous_chaine As String = format_export.Substring(chaine_drt, chaine_gch - chaine_drt + 1)
-                        une_erreur = False
+                        format_ok = False
 
                         ' vérifier si il fait partit des champs sélectionnables.
                         For i As Integer = 0 To lst_champs.Items.Count - 1
@@ -525,13 +525,13 @@
                             ' remplir_liste_champs; column 1 is "Texte", the bracketed code, so
                             ' this check needs that list filled first.
                             If lst_champs.Items(i).row(1).ToString = sous_chaine Then
-                                une_erreur = True
+                                format_ok = True
                                 Exit For
                             End If
                         Next
 
                         ' si le champs n'y es pas on sort de la boucle qui continue de tester 
-                        If une_erreur = False Then
+                        If format_ok = False Then
                             Exit While
                         End If
 
@@ -548,10 +548,10 @@
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurTestFormat"), ex.Message, "est_format_ok", Me.Name, True)
             ' Any exception rejects the format.
-            une_erreur = False
+            format_ok = False
         End Try
 
-        Return une_erreur
+        Return format_ok
     End Function
 
     '####################################################################################################################################################################################
@@ -626,7 +626,7 @@
             Dim chaine_gch_temoin As String = "]"
             Dim i As Integer
             Dim porte_champs As String
-            Dim une_erreur As Boolean = True
+            Dim champs_ok As Boolean = True
 
             ' Traduire les champs du format si la langue n'est pas le français
             If Cl_Langue.code <> "fr" Then
@@ -832,7 +832,7 @@
                                     End If
 
                                 Catch ex As Exception
-                                    une_erreur = False
+                                    champs_ok = False
                                 End Try
 
                                 index_drt = format_export.IndexOf(chaine_drt_temoin, index_gch)
@@ -1107,7 +1107,7 @@
             Dim sous_chaine As String
             Dim porte_champs As String
 
-            Dim un_erreur As Boolean = True
+            Dim champs_ok As Boolean = True
 
             ' Obtenir la liste des champs devant etre utilisé
             tab_champs = extraire_champs_format(format_export)
@@ -1197,7 +1197,7 @@
                                 ' adds nothing and makes the function return False.
                                 sous_chaine &= reader(porte_champs).ToString
                             Catch ex As Exception
-                                un_erreur = False
+                                champs_ok = False
                             End Try
 
                             chaine_drt = format_export.IndexOf(chaine_drt_temoin, chaine_gch)
@@ -1246,7 +1246,7 @@
             End If
 
             ' Renvoie un succès
-            succes = un_erreur
+            succes = champs_ok
 
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurExportationPhotos"), ex.Message, "exporter_photos_format", Me.Name, True)
