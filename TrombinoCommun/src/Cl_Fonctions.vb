@@ -352,7 +352,7 @@ Public Class Cl_Fonctions
         Dim eleves As Cl_Eleves
         Dim eleve As Cl_Eleve
         Dim chemin_photo As String
-        Dim tableau_photos As List(Of String)
+        Dim tableau_classes As List(Of String)
         Dim classe As String
         Dim existe_photo_classe As Boolean = False
         existe_photo_classe = False
@@ -377,8 +377,8 @@ Public Class Cl_Fonctions
                 eleves.Add(eleve)
             Else
                 'Parcours toutes les classes
-                tableau_photos = eleves.GetClasses(connexion, Nothing)
-                For Each classe In tableau_photos
+                tableau_classes = eleves.GetClasses(connexion, Nothing)
+                For Each classe In tableau_classes
                     If existe_photos_normales(classe, "", connexion, repertoire_bdd) Then
                         existe_photo_classe = True
                         Exit For
@@ -564,12 +564,10 @@ Public Class Cl_Fonctions
     ''' Cette function renvoi un ArrayList de fichiers de type images avec pour objet System.IO.FileInfo dans un chemin donnée et correspondant au numéro d'élève recherché
     ''' </summary>
     Public Shared Function get_fichiers_images_dans_repertoire(ByVal chemin As String, ByVal numero_eleve As String, ByVal inclure_sous_repertoire As Boolean, Optional ByVal format_image As Cl_Commun.TypePhoto = TypePhoto.Normal) As ArrayList
-        Dim liste_fichiers As ArrayList
         ' The pattern is the student number, "-", any text, then the type suffix, with each
         ' extension added by the filter function. An unknown type gives an empty suffix, so any
         ' suffix matches.
-        liste_fichiers = get_fichiers_images_dans_repertoire_filtre(chemin, numero_eleve & "-*" & Cl_Fonctions.get_nom_type_photo(format_image), inclure_sous_repertoire)
-        Return liste_fichiers
+        Return get_fichiers_images_dans_repertoire_filtre(chemin, numero_eleve & "-*" & Cl_Fonctions.get_nom_type_photo(format_image), inclure_sous_repertoire)
     End Function
 
     ''' <summary>
@@ -1014,7 +1012,6 @@ Public Class Cl_Fonctions
     ''' </summary>
     Public Shared Function ExecuterSQLRetour(ByVal connexion As OleDb.OleDbConnection, ByVal sql As String, Optional ByVal ignorer_erreur As Boolean = False) As OleDbDataReader
         Dim commande As OleDbCommand
-        Dim reader As OleDb.OleDbDataReader
         Try
             commande = New OleDb.OleDbCommand()
             commande.Connection = connexion
@@ -1022,8 +1019,7 @@ Public Class Cl_Fonctions
             ' The caller owns the reader and must close it. On failure Nothing is returned, with
             ' the error box unless ignorer_erreur is True, so calling Read on the result then
             ' throws.
-            reader = commande.ExecuteReader
-            Return reader
+            Return commande.ExecuteReader
         Catch ex As Exception
             If Not ignorer_erreur Then
                 affiche_erreur(langue.get_texte("erreurExecutionRequeteSQL") & " " & sql, ex.Message, "ExecuterSQL", "Cl_Fonctions", True)
@@ -1075,11 +1071,11 @@ Public Class Cl_Fonctions
     End Sub
     Public Shared Function OdsCompterColonnes() As Integer
         Try
-            Dim RepertoireContents As String = infos_application.ods_chemin_xml
+            Dim CheminContent As String = infos_application.ods_chemin_xml
             Dim XmlDoc As New XmlDocument
             Dim nsmgr As New XmlNamespaceManager(New System.Xml.NameTable())
 
-            Using srReader As New StreamReader(RepertoireContents, System.Text.Encoding.UTF8)
+            Using srReader As New StreamReader(CheminContent, System.Text.Encoding.UTF8)
                 XmlDoc.Load(srReader)
             End Using
 
@@ -1095,9 +1091,7 @@ Public Class Cl_Fonctions
             ' GetElementsByTagName matches descendant cells by qualified name, and a cell with a
             ' repeat count counts once. The result is one less than the cell count: a row of 5
             ' cell elements gives 4. If there is no row, elem is Nothing and the Catch returns 0.
-            Dim nbCols = elem.GetElementsByTagName("table:table-cell").Count - 1
-
-            OdsCompterColonnes = nbCols
+            OdsCompterColonnes = elem.GetElementsByTagName("table:table-cell").Count - 1
 
         Catch ex As Exception
             affiche_erreur(langue.get_texte("erreurExecutionCountColOds"), ex.Message, "CountColOds", "Cl_Fonctions", True)
@@ -1113,10 +1107,10 @@ Public Class Cl_Fonctions
     Public Shared Function OdsGetOnglets() As List(Of String)
         Try
 
-            Dim RepertoireContents As String = infos_application.ods_chemin_xml
+            Dim CheminContent As String = infos_application.ods_chemin_xml
             Dim XmlDoc As New XmlDocument
 
-            Using srReader As New StreamReader(RepertoireContents, System.Text.Encoding.UTF8)
+            Using srReader As New StreamReader(CheminContent, System.Text.Encoding.UTF8)
                 XmlDoc.Load(srReader)
             End Using
 
@@ -1186,10 +1180,10 @@ Public Class Cl_Fonctions
     Public Shared Function OdsGetValeurs(ByVal prendreTousOnglets As Boolean) As List(Of List(Of String))
         Try
 
-            Dim RepertoireContents As String = infos_application.ods_chemin_xml
+            Dim CheminContent As String = infos_application.ods_chemin_xml
             Dim XmlDoc As New XmlDocument
 
-            Using srReader As New StreamReader(RepertoireContents, System.Text.Encoding.UTF8)
+            Using srReader As New StreamReader(CheminContent, System.Text.Encoding.UTF8)
                 XmlDoc.Load(srReader)
             End Using
 

@@ -173,12 +173,12 @@
     ' - > L'utilisateur veut exporter les photos 
     Private Sub exporter_photos()
         Dim format_export As String
-        Dim une_photo_export_ok As Boolean
+        Dim utilise_qualite_normale As Boolean
         Dim nb_photos_ok As Nb_photos
         Dim nb_photos_classe As Nb_photos
 
         Try
-            une_photo_export_ok = True
+            utilise_qualite_normale = True
 
             ' Déterminer le format d'exportation
             If opt_format1.Checked Then
@@ -203,24 +203,23 @@
 
                     ' Déterminer la qualité d'exportation
                     If opt_qualite_reduite.Checked Then
-                        ' une_photo_export_ok here means use normal, maximum quality; the reduced
-                        ' option sets it False.
-                        une_photo_export_ok = False
+                        ' The normal quality is the maximum one; the reduced option sets it False.
+                        utilise_qualite_normale = False
                     ElseIf opt_qualite_maximale.Checked Then
-                        une_photo_export_ok = True
+                        utilise_qualite_normale = True
                     End If
 
                     'Parcours des dossiers à exporter
                     '---------------------------------
                     ' renvoie le nombre de photo exportées.
-                    nb_photos_ok = exporter_photos_format(format_export, dlg_parcourir_export.SelectedPath, une_photo_export_ok, frm_principale.get_objet_lst_eleves().SelectedValue, frm_principale.get_objet_lst_classes().SelectedValue, coch_sous_repertoire.Checked, True)
+                    nb_photos_ok = exporter_photos_format(format_export, dlg_parcourir_export.SelectedPath, utilise_qualite_normale, frm_principale.get_objet_lst_eleves().SelectedValue, frm_principale.get_objet_lst_classes().SelectedValue, coch_sous_repertoire.Checked, True)
 
                     ' Exporter les photos de classes
                     '--------------------------------
                     If chk_inlcure_photo_classe.Checked Then
                         ' nb_photos_classe stays all zeros when class photos are not included, so
                         ' the sums below still hold.
-                        nb_photos_classe = exporter_photos_classe(dlg_parcourir_export.SelectedPath, une_photo_export_ok, coch_sous_repertoire.Checked)
+                        nb_photos_classe = exporter_photos_classe(dlg_parcourir_export.SelectedPath, utilise_qualite_normale, coch_sous_repertoire.Checked)
                     End If
 
                     ' Exporter les photos d'ardoises
@@ -264,9 +263,9 @@
                     Else
                         ' Nothing exported: if files exist in the quality not chosen, the quality
                         ' message is shown, otherwise the general failure message.
-                        If une_photo_export_ok And (nb_photos_ok.nb_photos_reduites_possible > 0 Or nb_photos_classe.nb_photos_reduites_possible > 0) Then
+                        If utilise_qualite_normale And (nb_photos_ok.nb_photos_reduites_possible > 0 Or nb_photos_classe.nb_photos_reduites_possible > 0) Then
                             Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("exportation0PhotosQualite"), "exporter_photos", Me.Name)
-                        ElseIf Not une_photo_export_ok And (nb_photos_ok.nb_photos_normales_possible > 0 Or nb_photos_classe.nb_photos_normales_possible > 0) Then
+                        ElseIf Not utilise_qualite_normale And (nb_photos_ok.nb_photos_normales_possible > 0 Or nb_photos_classe.nb_photos_normales_possible > 0) Then
                             Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("exportation0PhotosQualite"), "exporter_photos", Me.Name)
                         Else
                             Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("exportationTermineeErreur"), "exporter_photos", Me.Name)
@@ -484,11 +483,11 @@
     Public Function est_format_ok(ByVal format_export As String) As String
 
         ' Par défaut c'est OK 
-        Dim une_erreur As Boolean = True
+        Dim format_ok As Boolean = True
         Dim chaine_drt As Integer
         Dim chaine_gch As Integer
 
-        ' une_erreur True means the format is accepted. An empty format is refused, one with no
+        ' format_ok True means the format is accepted. An empty format is refused, one with no
         ' "[" is accepted, each "[" needs a later "]", and each bracketed token, brackets
         ' included, must equal a Texte value of lst_champs. The result comes back as the String
         ' "True" or "False", turned back by CBool in exporter_photos.
@@ -500,7 +499,7 @@
 
             If String.IsNullOrEmpty(format_export) Then
                 ' le champs est vide
-                une_erreur = False
+                format_ok = False
             Else
 
                 chaine_drt = format_export.IndexOf(chaine_drt_temoin)
@@ -512,12 +511,12 @@
                     chaine_gch = format_export.IndexOf(chaine_gch_temoin, chaine_drt + 1)
 
                     If chaine_gch < 0 Then
-                        une_erreur = False
+                        format_ok = False
                         Exit While
                     Else
                         ' Extraire le champ
                         Dim sous_chaine As String = format_export.Substring(chaine_drt, chaine_gch - chaine_drt + 1)
-                        une_erreur = False
+                        format_ok = False
 
                         ' vérifier si il fait partit des champs sélectionnables.
                         For i As Integer = 0 To lst_champs.Items.Count - 1
@@ -526,13 +525,13 @@
                             ' remplir_liste_champs; column 1 is "Texte", the bracketed code, so
                             ' this check needs that list filled first.
                             If lst_champs.Items(i).row(1).ToString = sous_chaine Then
-                                une_erreur = True
+                                format_ok = True
                                 Exit For
                             End If
                         Next
 
                         ' si le champs n'y es pas on sort de la boucle qui continue de tester 
-                        If une_erreur = False Then
+                        If format_ok = False Then
                             Exit While
                         End If
 
@@ -549,10 +548,10 @@
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurTestFormat"), ex.Message, "est_format_ok", Me.Name, True)
             ' Any exception rejects the format.
-            une_erreur = False
+            format_ok = False
         End Try
 
-        Return une_erreur
+        Return format_ok
     End Function
 
     '####################################################################################################################################################################################
@@ -627,7 +626,7 @@
             Dim chaine_gch_temoin As String = "]"
             Dim i As Integer
             Dim porte_champs As String
-            Dim une_erreur As Boolean = True
+            Dim champs_ok As Boolean = True
 
             ' Traduire les champs du format si la langue n'est pas le français
             If Cl_Langue.code <> "fr" Then
@@ -833,7 +832,7 @@
                                     End If
 
                                 Catch ex As Exception
-                                    une_erreur = False
+                                    champs_ok = False
                                 End Try
 
                                 index_drt = format_export.IndexOf(chaine_drt_temoin, index_gch)
@@ -1108,7 +1107,7 @@
             Dim sous_chaine As String
             Dim porte_champs As String
 
-            Dim un_erreur As Boolean = True
+            Dim champs_ok As Boolean = True
 
             ' Obtenir la liste des champs devant etre utilisé
             tab_champs = extraire_champs_format(format_export)
@@ -1198,7 +1197,7 @@
                                 ' adds nothing and makes the function return False.
                                 sous_chaine &= reader(porte_champs).ToString
                             Catch ex As Exception
-                                un_erreur = False
+                                champs_ok = False
                             End Try
 
                             chaine_drt = format_export.IndexOf(chaine_drt_temoin, chaine_gch)
@@ -1247,7 +1246,7 @@
             End If
 
             ' Renvoie un succès
-            succes = un_erreur
+            succes = champs_ok
 
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurExportationPhotos"), ex.Message, "exporter_photos_format", Me.Name, True)
