@@ -484,8 +484,8 @@
 
         ' Par défaut c'est OK 
         Dim format_ok As Boolean = True
-        Dim chaine_drt As Integer
-        Dim chaine_gch As Integer
+        Dim index_crochet_ouvrant As Integer
+        Dim index_crochet_fermant As Integer
 
         ' format_ok True means the format is accepted. An empty format is refused, one with no
         ' "[" is accepted, each "[" needs a later "]", and each bracketed token, brackets
@@ -494,28 +494,28 @@
         Try
 
             ' Initialiser les chaines de caractères
-            Dim chaine_drt_temoin As String = "["
-            Dim chaine_gch_temoin As String = "]"
+            Dim crochet_ouvrant As String = "["
+            Dim crochet_fermant As String = "]"
 
             If String.IsNullOrEmpty(format_export) Then
                 ' le champs est vide
                 format_ok = False
             Else
 
-                chaine_drt = format_export.IndexOf(chaine_drt_temoin)
+                index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant)
 
                 ' Pour tous les crochets
-                While chaine_drt >= 0
+                While index_crochet_ouvrant >= 0
 
                     ' Tester si il y a un crochet fermant.
-                    chaine_gch = format_export.IndexOf(chaine_gch_temoin, chaine_drt + 1)
+                    index_crochet_fermant = format_export.IndexOf(crochet_fermant, index_crochet_ouvrant + 1)
 
-                    If chaine_gch < 0 Then
+                    If index_crochet_fermant < 0 Then
                         format_ok = False
                         Exit While
                     Else
                         ' Extraire le champ
-                        Dim sous_chaine As String = format_export.Substring(chaine_drt, chaine_gch - chaine_drt + 1)
+                        Dim sous_chaine As String = format_export.Substring(index_crochet_ouvrant, index_crochet_fermant - index_crochet_ouvrant + 1)
                         format_ok = False
 
                         ' vérifier si il fait partit des champs sélectionnables.
@@ -537,7 +537,7 @@
 
                         ' The search resumes at the "]", so text between fields is not checked:
                         ' "a[x]b[y]" tests "[x]" then "[y]".
-                        chaine_drt = format_export.IndexOf(chaine_drt_temoin, chaine_gch)
+                        index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant, index_crochet_fermant)
 
                     End If
 
@@ -565,29 +565,29 @@
 
         Try
             ' Initialiser les chaines de caractères
-            Dim chaine_drt_temoin As String = "["
-            Dim chaine_gch_temoin As String = "]"
+            Dim crochet_ouvrant As String = "["
+            Dim crochet_fermant As String = "]"
 
-            Dim chaine_drt As Integer = format_export.IndexOf(chaine_drt_temoin)
-            Dim chaine_gch As Integer
+            Dim index_crochet_ouvrant As Integer = format_export.IndexOf(crochet_ouvrant)
+            Dim index_crochet_fermant As Integer
             Dim sous_chaine As String
             Dim index_tab As Integer = 0
 
             ' Pour tous les crochets
-            While chaine_drt >= 0
+            While index_crochet_ouvrant >= 0
 
                 ' Trouver le crochet fermant.
-                chaine_gch = format_export.IndexOf(chaine_gch_temoin, chaine_drt + 1)
+                index_crochet_fermant = format_export.IndexOf(crochet_fermant, index_crochet_ouvrant + 1)
 
                 ' Extraire le champ
-                sous_chaine = format_export.Substring(chaine_drt, chaine_gch - chaine_drt + 1)
+                sous_chaine = format_export.Substring(index_crochet_ouvrant, index_crochet_fermant - index_crochet_ouvrant + 1)
 
                 ' Grows by one entry per field and keeps the brackets: "[a]-[b]" gives {"[a]",
                 ' "[b]"}.
                 ReDim Preserve tab_champs(index_tab)
                 tab_champs(index_tab) = sous_chaine
 
-                chaine_drt = format_export.IndexOf(chaine_drt_temoin, chaine_gch)
+                index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant, index_crochet_fermant)
                 index_tab += 1
 
             End While
@@ -616,14 +616,14 @@
     Public Function exporter_photos_format(ByVal format_export As String, ByVal repertoire_export As String, ByVal utilise_qualite_normale As Boolean, ByVal num_auto_eleve As String, ByVal nom_classe As String, ByVal creer_sous_repertoire_par_classe As Boolean, ByVal inclure_frere_soeur As Boolean) As Nb_photos
 
         Dim count_total As Nb_photos = New Nb_photos
-        Dim index_drt As Integer
-        Dim index_gch As Integer
+        Dim index_crochet_ouvrant As Integer
+        Dim index_crochet_fermant As Integer
 
         Try
             ' Champs a prendre en compte dans le format
             ' Doivent etre placés entre crochets droit et gauche : EX : [num]
-            Dim chaine_drt_temoin As String = "["
-            Dim chaine_gch_temoin As String = "]"
+            Dim crochet_ouvrant As String = "["
+            Dim crochet_fermant As String = "]"
             Dim i As Integer
             Dim porte_champs As String
             Dim champs_ok As Boolean = True
@@ -787,30 +787,30 @@
                             ' Remplacer les champs par les valeurs
 
                             ' Au début du format il y a de quoi modifier.
-                            index_drt = format_export.IndexOf(chaine_drt_temoin)
+                            index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant)
                             ' IndexOf is at least 0 here because extraire_champs_format found
                             ' fields; a format starting with "[" has no leading text.
-                            If index_drt <> 0 Then
-                                nouveau_format_0 = format_export.Substring(0, index_drt)
+                            If index_crochet_ouvrant <> 0 Then
+                                nouveau_format_0 = format_export.Substring(0, index_crochet_ouvrant)
                             End If
 
-                            index_drt = format_export.IndexOf(chaine_drt_temoin)
+                            index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant)
                             ' Fields are replaced in order. The text between two fields is added
                             ' only once something has already been written, so an empty first
                             ' value also drops the separator after it: with "x[nom]_[prenom]y",
                             ' nom "A" and prenom "B" give "xA_By", but an empty nom gives "xBy".
-                            While index_drt >= 0
+                            While index_crochet_ouvrant >= 0
 
                                 If Not nouveau_format_export = "" Then
                                     ' Il y a une valeure avant 
-                                    nouveau_format_export &= format_export.Substring(index_gch + 1, index_drt - index_gch - 1)
+                                    nouveau_format_export &= format_export.Substring(index_crochet_fermant + 1, index_crochet_ouvrant - index_crochet_fermant - 1)
                                 End If
 
                                 ' Trouver l'index du crochet fermant
-                                index_gch = format_export.IndexOf(chaine_gch_temoin, index_drt + 1)
+                                index_crochet_fermant = format_export.IndexOf(crochet_fermant, index_crochet_ouvrant + 1)
 
                                 ' Extraire le champs
-                                porte_champs = format_export.Substring(index_drt + 1, index_gch - index_drt - 1)
+                                porte_champs = format_export.Substring(index_crochet_ouvrant + 1, index_crochet_fermant - index_crochet_ouvrant - 1)
 
                                 Try
 
@@ -835,12 +835,12 @@
                                     champs_ok = False
                                 End Try
 
-                                index_drt = format_export.IndexOf(chaine_drt_temoin, index_gch)
+                                index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant, index_crochet_fermant)
                             End While
 
                             ' A la fin du format il y a de quoi modifier.
-                            If index_gch <> format_export.Length Then
-                                nouveau_format_1 = format_export.Substring(index_gch + 1, format_export.Length - index_gch - 1)
+                            If index_crochet_fermant <> format_export.Length Then
+                                nouveau_format_1 = format_export.Substring(index_crochet_fermant + 1, format_export.Length - index_crochet_fermant - 1)
                             End If
 
                             ' Ajouter au nom de fichier : une photo sur x
@@ -1094,14 +1094,14 @@
         Dim eleve As Cl_Eleve
         Dim chemin_photo, chemin_photo_exp, chemin_repertoire_exp As String
         Dim tab_champs() As String
-        Dim chaine_drt As Integer
-        Dim chaine_gch As Integer
+        Dim index_crochet_ouvrant As Integer
+        Dim index_crochet_fermant As Integer
 
         Try
 
             ' Initialiser les chaines de caractères
-            Dim chaine_drt_temoin As String = "["
-            Dim chaine_gch_temoin As String = "]"
+            Dim crochet_ouvrant As String = "["
+            Dim crochet_fermant As String = "]"
 
             Dim i As Integer
             Dim sous_chaine As String
@@ -1177,20 +1177,20 @@
                         sous_chaine = ""
 
                         ' Remplacer les champs par les valeurs
-                        chaine_drt = format_export.IndexOf(chaine_drt_temoin)
-                        While chaine_drt >= 0
+                        index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant)
+                        While index_crochet_ouvrant >= 0
 
                             ' Remplacer les valeurs
                             If Not sous_chaine = "" Then
                                 ' Il y a une valeure avant 
-                                sous_chaine &= format_export.Substring(chaine_gch + 1, chaine_drt - chaine_gch - 1)
+                                sous_chaine &= format_export.Substring(index_crochet_fermant + 1, index_crochet_ouvrant - index_crochet_fermant - 1)
                             End If
 
                             ' Trouver l'index du crochet fermant
-                            chaine_gch = format_export.IndexOf(chaine_gch_temoin, chaine_drt + 1)
+                            index_crochet_fermant = format_export.IndexOf(crochet_fermant, index_crochet_ouvrant + 1)
 
                             ' Extraire le champs
-                            porte_champs = format_export.Substring(chaine_drt + 1, chaine_gch - chaine_drt - 1)
+                            porte_champs = format_export.Substring(index_crochet_ouvrant + 1, index_crochet_fermant - index_crochet_ouvrant - 1)
 
                             Try
                                 ' est_frere_soeur is not selected here, so that field throws,
@@ -1200,7 +1200,7 @@
                                 champs_ok = False
                             End Try
 
-                            chaine_drt = format_export.IndexOf(chaine_drt_temoin, chaine_gch)
+                            index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant, index_crochet_fermant)
                         End While
 
                         ' Tester si le nom de l'élève existe
