@@ -1454,8 +1454,8 @@ Public Class Form_importer
 
     End Sub
     ''' <summary>
-    ''' numero_colonne walks the rows of lignes, and numero_ligne walks the values of one row. The
-    ''' error message reports numero_colonne, which is the row index.
+    ''' numero_ligne walks the rows of lignes, and numero_colonne walks the values of one row. The
+    ''' error message reports numero_ligne, which is the row index.
     ''' </summary>
     Private Sub importer_fichier_ods_thread()
 
@@ -1492,16 +1492,16 @@ Public Class Form_importer
                 Dim nom As String = Nothing
                 Dim prenom As String = Nothing
                 If Not est_update Then
-                    For numero_colonne = 0 To lignes.Count - 1
-                        valeurs = lignes.Item(numero_colonne)
-                        For numero_ligne = 0 To valeurs.Count - 1
-                            champ_source = lst_champs(numero_ligne)
+                    For numero_ligne = 0 To lignes.Count - 1
+                        valeurs = lignes.Item(numero_ligne)
+                        For numero_colonne = 0 To valeurs.Count - 1
+                            champ_source = lst_champs(numero_colonne)
                             ' VB compares a Nothing string equal to "", so this skips both
                             ' unmapped columns and the spare Nothing slot at the end of
                             ' lst_champs.
                             If champ_source <> Nothing Then
-                                sql_beg += lst_champs(numero_ligne) & ", "
-                                sql_end += valeur_transformee(champ_source, valeurs(numero_ligne)) & ", "
+                                sql_beg += lst_champs(numero_colonne) & ", "
+                                sql_end += valeur_transformee(champ_source, valeurs(numero_colonne)) & ", "
                             End If
                         Next
                         sql_beg = sql_beg.Substring(0, sql_beg.Length - 2)
@@ -1516,12 +1516,12 @@ Public Class Form_importer
                         sql_end = Nothing
                     Next
                 Else
-                    For numero_colonne = 0 To lignes.Count - 1
-                        valeurs = lignes.Item(numero_colonne)
-                        For numero_ligne = 0 To valeurs.Count - 1
-                            champ_source = lst_champs(numero_ligne)
-                            nom_champ = lst_champs(numero_ligne)
-                            donnee_transformee = valeur_transformee(champ_source, valeurs(numero_ligne))
+                    For numero_ligne = 0 To lignes.Count - 1
+                        valeurs = lignes.Item(numero_ligne)
+                        For numero_colonne = 0 To valeurs.Count - 1
+                            champ_source = lst_champs(numero_colonne)
+                            nom_champ = lst_champs(numero_colonne)
+                            donnee_transformee = valeur_transformee(champ_source, valeurs(numero_colonne))
                             ' As for an insert, a column not used stays out of the statement.
                             If champ_source <> Nothing Then sql_beg += nom_champ & " = " & donnee_transformee & ", "
                             If nom_champ = "numero" Then
@@ -1568,7 +1568,7 @@ Public Class Form_importer
             access_connexion.Close()
             traitements_post_importation()
         Catch ex As Exception
-            Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationTexte") & " " & nom_fichier_a_importer & " (" & CStr(numero_colonne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_ods_thread", Me.Name, True)
+            Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationTexte") & " " & nom_fichier_a_importer & " (" & CStr(numero_ligne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_ods_thread", Me.Name, True)
             importation_ok = False
             Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try
