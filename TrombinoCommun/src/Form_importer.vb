@@ -1921,15 +1921,15 @@ Public Class Form_importer
                 End If
                 ' dd/MM/yy gets its century: 20 below 30, 19 from 30 on.
                 If date_string.Length = 8 And date_string.Contains("/") And date_string.LastIndexOf("/") = 5 Then
-                    Dim annee_jour_mois As String = date_string.Replace("/", "")
-                    Dim annee As String = annee_jour_mois.Substring(0, 4)
-                    Dim jour_mois As String = annee_jour_mois.Substring(4, 2)
-                    If CInt(jour_mois) < 30 And CInt(jour_mois) < 80 Then
-                        annee_jour_mois = annee & "20" & jour_mois
+                    Dim jour_mois_annee As String = date_string.Replace("/", "")
+                    Dim jour_mois As String = jour_mois_annee.Substring(0, 4)
+                    Dim annee As String = jour_mois_annee.Substring(4, 2)
+                    If CInt(annee) < 30 And CInt(annee) < 80 Then
+                        jour_mois_annee = jour_mois & "20" & annee
                     Else
-                        annee_jour_mois = annee & "19" & jour_mois
+                        jour_mois_annee = jour_mois & "19" & annee
                     End If
-                    date_string = annee_jour_mois.Substring(0, 2) & "/" & annee_jour_mois.Substring(2, 2) & "/" & annee_jour_mois.Substring(4, 4)
+                    date_string = jour_mois_annee.Substring(0, 2) & "/" & jour_mois_annee.Substring(2, 2) & "/" & jour_mois_annee.Substring(4, 4)
                 End If
                 ' The date is stored as quoted text in whatever layout it has reached. It is never
                 ' parsed into a date type here.
