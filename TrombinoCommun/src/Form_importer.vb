@@ -2068,7 +2068,7 @@ erreurIFI: 'autentique ! pour cacher cette erreur de la méchante boite !
         Try
             Dim reader_classes As OleDbDataReader
             Dim nom_eleve_suivant As String
-            Dim libelle_classe_suivante As String = "Ardoise"
+            Dim prenom_eleve_suivant As String = "Ardoise"
             Dim sql As String
 
             sql = "SELECT DISTINCT classe FROM eleves;"
@@ -2076,7 +2076,7 @@ erreurIFI: 'autentique ! pour cacher cette erreur de la méchante boite !
             If Not reader_classes Is Nothing Then
                 While reader_classes.Read
                     nom_eleve_suivant = "AAA " & reader_classes.Item("classe").ToString
-                    sql = "INSERT INTO eleves (nom, prenom, classe) VALUES ('" & nom_eleve_suivant.Replace("'", "''") & "', '" & libelle_classe_suivante & "','" & reader_classes.Item("classe").ToString.Replace("'", "''") & "')"
+                    sql = "INSERT INTO eleves (nom, prenom, classe) VALUES ('" & nom_eleve_suivant.Replace("'", "''") & "', '" & prenom_eleve_suivant & "','" & reader_classes.Item("classe").ToString.Replace("'", "''") & "')"
                     Cl_Fonctions.ExecuterSQL(access_connexion, sql)
                 End While
             End If
