@@ -51,7 +51,7 @@ Public Class Form_importer
     ''' threads can switch panels on the UI thread.
     ''' </summary>
     Private Delegate Sub delegate_type()
-    Private Delegate Sub delegate_type_bool(ByVal arg1 As Boolean, ByVal arg2 As Boolean, ByVal arg3 As Boolean, ByVal arg4 As Boolean)
+    Private Delegate Sub delegate_type_bool(ByVal etat1 As Boolean, ByVal etat2 As Boolean, ByVal etat3_ok As Boolean, ByVal etat3_erreur As Boolean)
 
     ''' <summary>
     ''' The constructor runs the whole wizard. choisir_type_importation_preparation calls
