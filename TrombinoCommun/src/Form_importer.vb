@@ -308,8 +308,8 @@ Public Class Form_importer
             Dim fichier_source As FileInfo
             Dim type_fichier_source As String
             Dim i, j As Integer
-            Dim numero_champ As String
             Dim nom_champ As String
+            Dim nom_autre_champ As String
             Dim somme_champs As String = Nothing
             Dim est_colonne_numero_ok As Boolean = False
             Dim est_colonne_nom_ok As Boolean = False
@@ -338,13 +338,13 @@ Public Class Form_importer
                         est_premiere_fois_tour_boucle_selectionne_colonne_ok = False
                         Exit For
                     Else
-                        numero_champ = listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(0)
-                        If numero_champ <> "" Then
+                        nom_champ = listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(0)
+                        If nom_champ <> "" Then
                             For i = 0 To listes_deroulantes_champs.Length - 1
                                 If i <> j Then
                                     If listes_deroulantes_champs(i).SelectedIndex >= 0 Then
-                                        nom_champ = listes_deroulantes_champs(i).Items(listes_deroulantes_champs(i).SelectedIndex)(0)
-                                        If numero_champ = nom_champ Then
+                                        nom_autre_champ = listes_deroulantes_champs(i).Items(listes_deroulantes_champs(i).SelectedIndex)(0)
+                                        If nom_champ = nom_autre_champ Then
                                             Cl_Fonctions.affiche_erreur(langue.get_texte("selectionneChamp2FoisDebut") & " '" & listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(1) & "' " & langue.get_texte("selectionneChamp2FoisFin"), "", "choisir_type_importation", Me.Name, True)
                                             importation_ok = False
                                             est_premiere_fois_tour_boucle_selectionne_colonne_ok = False
@@ -355,7 +355,7 @@ Public Class Form_importer
                             Next
                         End If
                         If Not importation_ok Then Exit For
-                        somme_champs = somme_champs & numero_champ
+                        somme_champs = somme_champs & nom_champ
                     End If
                 Next
                 If est_premiere_fois_tour_boucle_selectionne_colonne_ok And somme_champs = "" Then
@@ -375,8 +375,8 @@ Public Class Form_importer
                 est_colonne_date_naissance_ok = False
 
                 For j = 0 To listes_deroulantes_champs.Length - 1
-                    numero_champ = listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(0)
-                    Select Case numero_champ
+                    nom_champ = listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(0)
+                    Select Case nom_champ
                         Case "numero"
                             est_colonne_numero_ok = True
                         Case "nom"
