@@ -599,7 +599,7 @@ Public Class Form_importer
     Private Function preparer_importation_dbf() As Boolean
         Try
             Dim chemin_base As String
-            Dim nom_base As String
+            Dim nom_table As String
             Dim sql As String
             Dim access_connexion As OleDbConnection
             Dim reader As OleDbDataReader
@@ -607,11 +607,11 @@ Public Class Form_importer
 
             access_connexion = New OleDbConnection
             chemin_base = Path.GetDirectoryName(nom_fichier_a_importer)
-            nom_base = Path.GetFileNameWithoutExtension(nom_fichier_a_importer)
+            nom_table = Path.GetFileNameWithoutExtension(nom_fichier_a_importer)
 
             access_connexion = Cl_Fonctions.ouvrir_connexion_dbase(chemin_base)
             Logger.info(Me.Name, "preparer_importation_dbf", "metadata extraites", Logger.TypeLog.Info)
-            sql = "SELECT * FROM [" & nom_base & "]"
+            sql = "SELECT * FROM [" & nom_table & "]"
             reader = Cl_Fonctions.ExecuterSQLRetour(access_connexion, sql, False)
             If Not reader.Read Then
                 Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneDonneesDansFichier"), "importer_fichier_dbf", Me.Name)
@@ -948,7 +948,7 @@ Public Class Form_importer
         Dim numero_ligne As Integer = 0
         Try
             Dim chemin_base_source As String
-            Dim nom_base_source As String
+            Dim nom_table_source As String
             Dim access_connexion_lecture As OleDbConnection
             Dim access_connexion_ecriture As OleDbConnection
             Dim sql As String
@@ -965,10 +965,10 @@ Public Class Form_importer
             access_connexion_ecriture = New OleDbConnection
 
             chemin_base_source = Path.GetDirectoryName(nom_fichier_a_importer)
-            nom_base_source = Path.GetFileNameWithoutExtension(nom_fichier_a_importer)
+            nom_table_source = Path.GetFileNameWithoutExtension(nom_fichier_a_importer)
 
             access_connexion_lecture = Cl_Fonctions.ouvrir_connexion_dbase(chemin_base_source)
-            sql = "SELECT * FROM [" & nom_base_source & "]"
+            sql = "SELECT * FROM [" & nom_table_source & "]"
             reader = Cl_Fonctions.ExecuterSQLRetour(access_connexion_lecture, sql, False)
             If Not reader.Read Then
                 Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneDonneesDansFichier"), "importer_fichier_dbf_thread", Me.Name)
