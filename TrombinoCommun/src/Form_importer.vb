@@ -51,7 +51,7 @@ Public Class Form_importer
     ''' threads can switch panels on the UI thread.
     ''' </summary>
     Private Delegate Sub delegate_type()
-    Private Delegate Sub delegate_type_bool(ByVal arg1 As Boolean, ByVal arg2 As Boolean, ByVal arg3 As Boolean, ByVal arg4 As Boolean)
+    Private Delegate Sub delegate_type_bool(ByVal etat1 As Boolean, ByVal etat2 As Boolean, ByVal etat3_ok As Boolean, ByVal etat3_erreur As Boolean)
 
     ''' <summary>
     ''' The constructor runs the whole wizard. choisir_type_importation_preparation calls
@@ -308,8 +308,8 @@ Public Class Form_importer
             Dim fichier_source As FileInfo
             Dim type_fichier_source As String
             Dim i, j As Integer
-            Dim numero_champ As String
             Dim nom_champ As String
+            Dim nom_autre_champ As String
             Dim somme_champs As String = Nothing
             Dim est_colonne_numero_ok As Boolean = False
             Dim est_colonne_nom_ok As Boolean = False
@@ -338,13 +338,13 @@ Public Class Form_importer
                         est_premiere_fois_tour_boucle_selectionne_colonne_ok = False
                         Exit For
                     Else
-                        numero_champ = listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(0)
-                        If numero_champ <> "" Then
+                        nom_champ = listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(0)
+                        If nom_champ <> "" Then
                             For i = 0 To listes_deroulantes_champs.Length - 1
                                 If i <> j Then
                                     If listes_deroulantes_champs(i).SelectedIndex >= 0 Then
-                                        nom_champ = listes_deroulantes_champs(i).Items(listes_deroulantes_champs(i).SelectedIndex)(0)
-                                        If numero_champ = nom_champ Then
+                                        nom_autre_champ = listes_deroulantes_champs(i).Items(listes_deroulantes_champs(i).SelectedIndex)(0)
+                                        If nom_champ = nom_autre_champ Then
                                             Cl_Fonctions.affiche_erreur(langue.get_texte("selectionneChamp2FoisDebut") & " '" & listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(1) & "' " & langue.get_texte("selectionneChamp2FoisFin"), "", "choisir_type_importation", Me.Name, True)
                                             importation_ok = False
                                             est_premiere_fois_tour_boucle_selectionne_colonne_ok = False
@@ -355,7 +355,7 @@ Public Class Form_importer
                             Next
                         End If
                         If Not importation_ok Then Exit For
-                        somme_champs = somme_champs & numero_champ
+                        somme_champs = somme_champs & nom_champ
                     End If
                 Next
                 If est_premiere_fois_tour_boucle_selectionne_colonne_ok And somme_champs = "" Then
@@ -375,8 +375,8 @@ Public Class Form_importer
                 est_colonne_date_naissance_ok = False
 
                 For j = 0 To listes_deroulantes_champs.Length - 1
-                    numero_champ = listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(0)
-                    Select Case numero_champ
+                    nom_champ = listes_deroulantes_champs(j).Items(listes_deroulantes_champs(j).SelectedIndex)(0)
+                    Select Case nom_champ
                         Case "numero"
                             est_colonne_numero_ok = True
                         Case "nom"
@@ -599,7 +599,7 @@ Public Class Form_importer
     Private Function preparer_importation_dbf() As Boolean
         Try
             Dim chemin_base As String
-            Dim nom_base As String
+            Dim nom_table As String
             Dim sql As String
             Dim access_connexion As OleDbConnection
             Dim reader As OleDbDataReader
@@ -607,11 +607,11 @@ Public Class Form_importer
 
             access_connexion = New OleDbConnection
             chemin_base = Path.GetDirectoryName(nom_fichier_a_importer)
-            nom_base = Path.GetFileNameWithoutExtension(nom_fichier_a_importer)
+            nom_table = Path.GetFileNameWithoutExtension(nom_fichier_a_importer)
 
             access_connexion = Cl_Fonctions.ouvrir_connexion_dbase(chemin_base)
             Logger.info(Me.Name, "preparer_importation_dbf", "metadata extraites", Logger.TypeLog.Info)
-            sql = "SELECT * FROM [" & nom_base & "]"
+            sql = "SELECT * FROM [" & nom_table & "]"
             reader = Cl_Fonctions.ExecuterSQLRetour(access_connexion, sql, False)
             If Not reader.Read Then
                 Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneDonneesDansFichier"), "importer_fichier_dbf", Me.Name)
@@ -948,7 +948,7 @@ Public Class Form_importer
         Dim numero_ligne As Integer = 0
         Try
             Dim chemin_base_source As String
-            Dim nom_base_source As String
+            Dim nom_table_source As String
             Dim access_connexion_lecture As OleDbConnection
             Dim access_connexion_ecriture As OleDbConnection
             Dim sql As String
@@ -965,10 +965,10 @@ Public Class Form_importer
             access_connexion_ecriture = New OleDbConnection
 
             chemin_base_source = Path.GetDirectoryName(nom_fichier_a_importer)
-            nom_base_source = Path.GetFileNameWithoutExtension(nom_fichier_a_importer)
+            nom_table_source = Path.GetFileNameWithoutExtension(nom_fichier_a_importer)
 
             access_connexion_lecture = Cl_Fonctions.ouvrir_connexion_dbase(chemin_base_source)
-            sql = "SELECT * FROM [" & nom_base_source & "]"
+            sql = "SELECT * FROM [" & nom_table_source & "]"
             reader = Cl_Fonctions.ExecuterSQLRetour(access_connexion_lecture, sql, False)
             If Not reader.Read Then
                 Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneDonneesDansFichier"), "importer_fichier_dbf_thread", Me.Name)
@@ -1454,8 +1454,8 @@ Public Class Form_importer
 
     End Sub
     ''' <summary>
-    ''' numero_colonne walks the rows of lignes, and numero_ligne walks the values of one row. The
-    ''' error message reports numero_colonne, which is the row index.
+    ''' numero_ligne walks the rows of lignes, and numero_colonne walks the values of one row. The
+    ''' error message reports numero_ligne, which is the row index.
     ''' </summary>
     Private Sub importer_fichier_ods_thread()
 
@@ -1492,16 +1492,16 @@ Public Class Form_importer
                 Dim nom As String = Nothing
                 Dim prenom As String = Nothing
                 If Not est_update Then
-                    For numero_colonne = 0 To lignes.Count - 1
-                        valeurs = lignes.Item(numero_colonne)
-                        For numero_ligne = 0 To valeurs.Count - 1
-                            champ_source = lst_champs(numero_ligne)
+                    For numero_ligne = 0 To lignes.Count - 1
+                        valeurs = lignes.Item(numero_ligne)
+                        For numero_colonne = 0 To valeurs.Count - 1
+                            champ_source = lst_champs(numero_colonne)
                             ' VB compares a Nothing string equal to "", so this skips both
                             ' unmapped columns and the spare Nothing slot at the end of
                             ' lst_champs.
                             If champ_source <> Nothing Then
-                                sql_beg += lst_champs(numero_ligne) & ", "
-                                sql_end += valeur_transformee(champ_source, valeurs(numero_ligne)) & ", "
+                                sql_beg += lst_champs(numero_colonne) & ", "
+                                sql_end += valeur_transformee(champ_source, valeurs(numero_colonne)) & ", "
                             End If
                         Next
                         sql_beg = sql_beg.Substring(0, sql_beg.Length - 2)
@@ -1516,12 +1516,12 @@ Public Class Form_importer
                         sql_end = Nothing
                     Next
                 Else
-                    For numero_colonne = 0 To lignes.Count - 1
-                        valeurs = lignes.Item(numero_colonne)
-                        For numero_ligne = 0 To valeurs.Count - 1
-                            champ_source = lst_champs(numero_ligne)
-                            nom_champ = lst_champs(numero_ligne)
-                            donnee_transformee = valeur_transformee(champ_source, valeurs(numero_ligne))
+                    For numero_ligne = 0 To lignes.Count - 1
+                        valeurs = lignes.Item(numero_ligne)
+                        For numero_colonne = 0 To valeurs.Count - 1
+                            champ_source = lst_champs(numero_colonne)
+                            nom_champ = lst_champs(numero_colonne)
+                            donnee_transformee = valeur_transformee(champ_source, valeurs(numero_colonne))
                             ' As for an insert, a column not used stays out of the statement.
                             If champ_source <> Nothing Then sql_beg += nom_champ & " = " & donnee_transformee & ", "
                             If nom_champ = "numero" Then
@@ -1568,7 +1568,7 @@ Public Class Form_importer
             access_connexion.Close()
             traitements_post_importation()
         Catch ex As Exception
-            Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationTexte") & " " & nom_fichier_a_importer & " (" & CStr(numero_colonne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_ods_thread", Me.Name, True)
+            Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationTexte") & " " & nom_fichier_a_importer & " (" & CStr(numero_ligne) & "). " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "importer_fichier_ods_thread", Me.Name, True)
             importation_ok = False
             Me.Invoke(New delegate_type_bool(AddressOf afficher_panel), False, False, False, True)
         End Try
@@ -1921,15 +1921,15 @@ Public Class Form_importer
                 End If
                 ' dd/MM/yy gets its century: 20 below 30, 19 from 30 on.
                 If date_string.Length = 8 And date_string.Contains("/") And date_string.LastIndexOf("/") = 5 Then
-                    Dim annee_jour_mois As String = date_string.Replace("/", "")
-                    Dim annee As String = annee_jour_mois.Substring(0, 4)
-                    Dim jour_mois As String = annee_jour_mois.Substring(4, 2)
-                    If CInt(jour_mois) < 30 And CInt(jour_mois) < 80 Then
-                        annee_jour_mois = annee & "20" & jour_mois
+                    Dim jour_mois_annee As String = date_string.Replace("/", "")
+                    Dim jour_mois As String = jour_mois_annee.Substring(0, 4)
+                    Dim annee As String = jour_mois_annee.Substring(4, 2)
+                    If CInt(annee) < 30 And CInt(annee) < 80 Then
+                        jour_mois_annee = jour_mois & "20" & annee
                     Else
-                        annee_jour_mois = annee & "19" & jour_mois
+                        jour_mois_annee = jour_mois & "19" & annee
                     End If
-                    date_string = annee_jour_mois.Substring(0, 2) & "/" & annee_jour_mois.Substring(2, 2) & "/" & annee_jour_mois.Substring(4, 4)
+                    date_string = jour_mois_annee.Substring(0, 2) & "/" & jour_mois_annee.Substring(2, 2) & "/" & jour_mois_annee.Substring(4, 4)
                 End If
                 ' The date is stored as quoted text in whatever layout it has reached. It is never
                 ' parsed into a date type here.
@@ -2068,7 +2068,7 @@ erreurIFI: 'autentique ! pour cacher cette erreur de la méchante boite !
         Try
             Dim reader_classes As OleDbDataReader
             Dim nom_eleve_suivant As String
-            Dim libelle_classe_suivante As String = "Ardoise"
+            Dim prenom_eleve_suivant As String = "Ardoise"
             Dim sql As String
 
             sql = "SELECT DISTINCT classe FROM eleves;"
@@ -2076,7 +2076,7 @@ erreurIFI: 'autentique ! pour cacher cette erreur de la méchante boite !
             If Not reader_classes Is Nothing Then
                 While reader_classes.Read
                     nom_eleve_suivant = "AAA " & reader_classes.Item("classe").ToString
-                    sql = "INSERT INTO eleves (nom, prenom, classe) VALUES ('" & nom_eleve_suivant.Replace("'", "''") & "', '" & libelle_classe_suivante & "','" & reader_classes.Item("classe").ToString.Replace("'", "''") & "')"
+                    sql = "INSERT INTO eleves (nom, prenom, classe) VALUES ('" & nom_eleve_suivant.Replace("'", "''") & "', '" & prenom_eleve_suivant & "','" & reader_classes.Item("classe").ToString.Replace("'", "''") & "')"
                     Cl_Fonctions.ExecuterSQL(access_connexion, sql)
                 End While
             End If
