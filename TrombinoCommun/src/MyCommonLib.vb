@@ -11,9 +11,9 @@ Public Module MyCommonLib
         ' 50 gives 200 - 25 = 175.
         Select Case (ctx.HAlign)
             Case "center"
-                Dim contextWidth As Single = (ctx.XMax + ctx.XMin) / 2
+                Dim contextCenterX As Single = (ctx.XMax + ctx.XMin) / 2
                 Dim elementHalfWidth As Single = elementWidth / 2
-                Return contextWidth - elementHalfWidth
+                Return contextCenterX - elementHalfWidth
 
             Case "right"
                 Return (ctx.XMax - elementWidth)
@@ -37,9 +37,9 @@ Public Module MyCommonLib
         ' An unknown VAlign falls back to top. Bottom example: YMax 500, height 80 gives 420.
         Select Case (ctx.VAlign)
             Case "middle"
-                Dim contextHeight As Single = (ctx.YMax + ctx.YMin) / 2
+                Dim contextCenterY As Single = (ctx.YMax + ctx.YMin) / 2
                 Dim elementHalfHeight As Single = elementHeight / 2
-                Return contextHeight - elementHalfHeight
+                Return contextCenterY - elementHalfHeight
 
             Case "bottom"
                 Return ctx.YMax - elementHeight
