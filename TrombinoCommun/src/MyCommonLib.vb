@@ -62,7 +62,6 @@ Public Module MyCommonLib
     ''' <returns> Pen </returns>
     Public Function getPen(ByVal borderColor As String, ByVal borderWidth As Integer) As Pen
         Dim myColor As Color
-        Dim myPen As Pen
 
         myColor = Color.Black
         ' Any other name, including Nothing, gives black.
@@ -74,8 +73,7 @@ Public Module MyCommonLib
             Case "yellow"
                 myColor = Color.Yellow
         End Select
-        myPen = New Pen(myColor, Int32.Parse(borderWidth))
-        Return myPen
+        Return New Pen(myColor, borderWidth)
     End Function
 
 End Module
