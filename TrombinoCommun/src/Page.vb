@@ -28,7 +28,6 @@ Public Class Page
     End Sub
 
     Protected Overrides Function updateContext(ByVal availableDrawingContext As TagContext) As TagContext
-        Dim ctx As TagContext = CType(availableDrawingContext.Clone(), TagContext)
         Return availableDrawingContext
     End Function
 
