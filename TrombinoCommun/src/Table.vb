@@ -35,24 +35,24 @@ Public Class Table
         Dim hauteur_totale_elements As Single
         '   Si Table = 100%
         If Me.IsWidthInPercentage Then
-            Dim largeur_ctx2 As Single = parentContext.Width
+            Dim largeur_ctx As Single = parentContext.Width
             ' Example: a parent width of 700 with width="50%" gives 350. If the widest row is 400,
             ' the table takes 400.
-            Dim largeur_table2 As Single = largeur_ctx2 * Width / 100
-            Dim largeur_totale_elements2 As Single = 0
+            Dim largeur_table As Single = largeur_ctx * Width / 100
+            Dim largeur_max_elements As Single = 0
 
             '   On calcule la plus grande largeur des éléments contenus dans la table
-            For Each element2 As Tr In elements
-                If largeur_totale_elements2 < element2.Width Then
-                    largeur_totale_elements2 = element2.Width
+            For Each element As Tr In elements
+                If largeur_max_elements < element.Width Then
+                    largeur_max_elements = element.Width
                 End If
             Next
 
-            If largeur_totale_elements2 < largeur_table2 Then
-                Width = largeur_table2
+            If largeur_max_elements < largeur_table Then
+                Width = largeur_table
             Else
                 'Si la largeur des éléments dépasse la largeur de la table, on la garde
-                Width = largeur_totale_elements2
+                Width = largeur_max_elements
             End If
         End If
 
@@ -61,16 +61,16 @@ Public Class Table
         hauteur_totale_elements = 0
         '   Si Table = 100%
         If Me.IsHeightInPercentage Then
-            Dim hauteur_ctx2 As Single = parentContext.Height
-            Dim hauteur_table2 As Single = hauteur_ctx2 * Height / 100
+            Dim hauteur_ctx As Single = parentContext.Height
+            Dim hauteur_table As Single = hauteur_ctx * Height / 100
 
             ' On calcule la somme des hauteurs des éléments contenus dans la table
-            For Each element2 As Tr In elements
-                hauteur_totale_elements += element2.Height
+            For Each element As Tr In elements
+                hauteur_totale_elements += element.Height
             Next
 
-            If hauteur_totale_elements < hauteur_table2 Then
-                Height = hauteur_table2
+            If hauteur_totale_elements < hauteur_table Then
+                Height = hauteur_table
             Else
                 Height = hauteur_totale_elements
             End If
@@ -81,7 +81,7 @@ Public Class Table
 
         ' Spare height is split evenly across the rows. Example: a context of 300 and rows
         ' totalling 240 over 3 rows gives each row 20 extra.
-        Dim temp As Single = (Me.GraphicalContext.Height - hauteur_totale_elements) / elements.Length
+        Dim hauteur_en_plus_par_ligne As Single = (Me.GraphicalContext.Height - hauteur_totale_elements) / elements.Length
         Dim new_context As TagContext
         '   il faut créer un nouveau contexte pour les éléments internes à la table
         For Each element As Tr In elements
@@ -89,7 +89,7 @@ Public Class Table
             new_context = CType(Me.GraphicalContext.Clone(), TagContext)
             new_context.YMin += Y_ad
             If hauteur_totale_elements <> 0 Then
-                new_context.YMax = new_context.YMin + element.Height + temp
+                new_context.YMax = new_context.YMin + element.Height + hauteur_en_plus_par_ligne
             Else
                 new_context.YMax = new_context.YMin + element.Height
             End If
