@@ -19,15 +19,15 @@ Public Class Text
         MyBase.New(node)
         ' InnerXml keeps any nested markup as literal text in the output.
         textContent = node.InnerXml
-        Dim tmpNode As XmlNode = node.Attributes.GetNamedItem("orientation")
-        If Not tmpNode Is Nothing Then
-            orientation = tmpNode.Value
+        Dim orientationNode As XmlNode = node.Attributes.GetNamedItem("orientation")
+        If Not orientationNode Is Nothing Then
+            orientation = orientationNode.Value
         End If
-        Dim myFontStyleString As XmlNode = node.Attributes.GetNamedItem("font-style")
+        Dim myFontStyleNode As XmlNode = node.Attributes.GetNamedItem("font-style")
         ' Only one of bold, italic or underline can apply. Any other value gives regular.
         Dim myFontStyle As Drawing.FontStyle
-        If Not myFontStyleString Is Nothing Then
-            Select Case myFontStyleString.Value
+        If Not myFontStyleNode Is Nothing Then
+            Select Case myFontStyleNode.Value
                 Case "bold"
                     myFontStyle = Drawing.FontStyle.Bold
                 Case "italic"
@@ -88,9 +88,9 @@ Public Class Text
 
         ' Text is drawn from the context's top-left corner and is not aligned inside the
         ' rectangle.
-        Dim r As New RectangleF(Me.GraphicalContext.XMin, Me.GraphicalContext.YMin, measuredWidth, measuredHeight)
+        Dim textRectangle As New RectangleF(Me.GraphicalContext.XMin, Me.GraphicalContext.YMin, measuredWidth, measuredHeight)
 
-        e.Graphics.DrawString(textContent, myFont, Me.color, r, myStringFormat)
+        e.Graphics.DrawString(textContent, myFont, Me.color, textRectangle, myStringFormat)
 
         Me.drawMe(e)
     End Sub
