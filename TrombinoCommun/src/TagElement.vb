@@ -60,10 +60,10 @@ Public MustInherit Class TagElement
         Dim currentElement As Integer = 1
         ' The array grows one slot per recognised child and stays Nothing when there are none, so
         ' callers must check for Nothing.
-        For Each node2 As XmlNode In node.ChildNodes
+        For Each childNode As XmlNode In node.ChildNodes
             ' Reconnaissance alpha-numérique du tag nommé par element_name
 
-            Dim oneElement As TagElement = ElementFactory.NewElement(node2)
+            Dim oneElement As TagElement = ElementFactory.NewElement(childNode)
             ' Nodes the factory does not recognise, such as plain text or comments, are skipped.
             If oneElement Is Nothing Then
                 Continue For
