@@ -31,7 +31,6 @@ Public Class Table
 
 #Region "Méthodes"
     Public Overrides Sub imprime(ByRef e As System.Drawing.Printing.PrintPageEventArgs, ByVal parentContext As TagContext)
-        Dim largeur_calculee_element As Single = 0
         Dim hauteur_totale_elements As Single
         '   Si Table = 100%
         If Me.IsWidthInPercentage Then

@@ -52,7 +52,6 @@ Public Class Td
 
         ' La plupart du temps, un seul element est présent
         If Not elements Is Nothing Then
-            Dim currentElement As Integer = 0
             Dim Y_ad As Single = 0
             For Each element As TagElement In elements
                 Dim new_context As TagContext = CType(GraphicalContext.Clone(), TagContext)
@@ -67,7 +66,6 @@ Public Class Td
                 new_context.YMin += Y_ad
                 new_context.YMax = new_context.YMin + element.Height
                 element.imprime(e, new_context)
-                currentElement += 1
                 Y_ad += new_context.Height
             Next
         End If

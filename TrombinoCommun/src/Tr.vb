@@ -42,7 +42,6 @@ Public Class Tr
         Me.GraphicalContext = CType(updateContext(parentContext).Clone(), TagContext)
         If Not elements Is Nothing Then
 
-            Dim currentElement As Integer = 0
             Dim X_ad As Single = 0
 
             For Each element As Td In elements
