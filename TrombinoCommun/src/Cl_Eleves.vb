@@ -36,16 +36,16 @@ Public Class Cl_Eleves
             sql &= ")"
         End If
 
-        ' Sorting stops at the first key equal to 0, so later keys are ignored even when set. The
+        ' Sorting stops at the first key equal to aucun, so later keys are ignored even when set. The
         ' enum member name is inserted as a column name, so the names must match columns of
         ' eleves.
-        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> 0 Then
+        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> Cl_Eleve.champ.aucun Then
             sql &= " ORDER BY " & nomChampTri1.ToString
-            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> 0 Then
+            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> Cl_Eleve.champ.aucun Then
                 sql &= ", " & nomChampTri2.ToString
-                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> 0 Then
+                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> Cl_Eleve.champ.aucun Then
                     sql &= ", " & nomChampTri3.ToString
-                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> 0 Then
+                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> Cl_Eleve.champ.aucun Then
                         sql &= ", " & nomChampTri4.ToString
                     End If
                 End If
@@ -89,13 +89,13 @@ Public Class Cl_Eleves
             sql &= ")"
         End If
 
-        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> 0 Then
+        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> Cl_Eleve.champ.aucun Then
             sql &= " ORDER BY " & nomChampTri1.ToString
-            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> 0 Then
+            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> Cl_Eleve.champ.aucun Then
                 sql &= ", " & nomChampTri2.ToString
-                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> 0 Then
+                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> Cl_Eleve.champ.aucun Then
                     sql &= ", " & nomChampTri3.ToString
-                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> 0 Then
+                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> Cl_Eleve.champ.aucun Then
                         sql &= ", " & nomChampTri4.ToString
                     End If
                 End If
@@ -167,13 +167,13 @@ Public Class Cl_Eleves
         Dim sql As String = "SELECT * FROM (SELECT * FROM eleves WHERE option1 = '" & nomOption.Replace("'", "''") & "'"
         sql &= " UNION SELECT * FROM eleves WHERE option2 = '" & nomOption.Replace("'", "''") & "')"
 
-        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> 0 Then
+        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> Cl_Eleve.champ.aucun Then
             sql &= " ORDER BY " & nomChampTri1.ToString
-            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> 0 Then
+            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> Cl_Eleve.champ.aucun Then
                 sql &= ", " & nomChampTri2.ToString
-                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> 0 Then
+                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> Cl_Eleve.champ.aucun Then
                     sql &= ", " & nomChampTri3.ToString
-                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> 0 Then
+                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> Cl_Eleve.champ.aucun Then
                         sql &= ", " & nomChampTri4.ToString
                     End If
                 End If
@@ -203,13 +203,13 @@ Public Class Cl_Eleves
         Dim sql As String = "SELECT * FROM (SELECT * FROM eleves WHERE option1 = '" & nomOption.Replace("'", "''") & "' AND classe LIKE '" & If(debutClasse, String.Empty).Replace("'", "''") & "%'"
         sql &= " UNION SELECT * FROM eleves WHERE option2 = '" & nomOption.Replace("'", "''") & "' AND classe LIKE '" & If(debutClasse, String.Empty).Replace("'", "''") & "%')"
 
-        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> 0 Then
+        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> Cl_Eleve.champ.aucun Then
             sql &= " ORDER BY " & nomChampTri1.ToString
-            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> 0 Then
+            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> Cl_Eleve.champ.aucun Then
                 sql &= ", " & nomChampTri2.ToString
-                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> 0 Then
+                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> Cl_Eleve.champ.aucun Then
                     sql &= ", " & nomChampTri3.ToString
-                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> 0 Then
+                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> Cl_Eleve.champ.aucun Then
                         sql &= ", " & nomChampTri4.ToString
                     End If
                 End If
@@ -238,13 +238,13 @@ Public Class Cl_Eleves
         ' prenom never join and are left out.
         Dim sql As String = "SELECT e.* FROM eleves e, (SELECT nom as nom_h, prenom as prenom_h, COUNT(*) FROM eleves GROUP BY nom, prenom HAVING COUNT(*) > 1 ) as h WHERE e.nom = h.nom_h AND e.prenom = h.prenom_h"
 
-        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> 0 Then
+        If Not String.IsNullOrEmpty(nomChampTri1.ToString) And nomChampTri1 <> Cl_Eleve.champ.aucun Then
             sql &= " ORDER BY " & nomChampTri1.ToString
-            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> 0 Then
+            If Not String.IsNullOrEmpty(nomChampTri2.ToString) And nomChampTri2 <> Cl_Eleve.champ.aucun Then
                 sql &= ", " & nomChampTri2.ToString
-                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> 0 Then
+                If Not String.IsNullOrEmpty(nomChampTri3.ToString) And nomChampTri3 <> Cl_Eleve.champ.aucun Then
                     sql &= ", " & nomChampTri3.ToString
-                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> 0 Then
+                    If Not String.IsNullOrEmpty(nomChampTri4.ToString) And nomChampTri4 <> Cl_Eleve.champ.aucun Then
                         sql &= ", " & nomChampTri4.ToString
                     End If
                 End If
