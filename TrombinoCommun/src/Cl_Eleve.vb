@@ -507,20 +507,20 @@ Imports System.Runtime.InteropServices
         ' Only Nothing gets the placeholder; an empty or blank string is trimmed to "" and
         ' kept as it is.
         If numero_eleve IsNot Nothing Then
-            p_numero = numero_eleve.ToString.Trim
+            p_numero = numero_eleve.Trim
         Else
             ' Built from num_auto_eleve, which is assigned just above, so the placeholder
             ' carries this record's ID.
             p_numero = pas_de_numero_debut & p_num_auto & pas_de_numero_fin
         End If
-        If numero_ine_eleve IsNot Nothing Then p_numero_ine = numero_ine_eleve.ToString.Trim
-        If numero_photo IsNot Nothing Then p_numero_photo = numero_photo.ToString.Trim
-        If nom_eleve IsNot Nothing Then p_nom = nom_eleve.ToString.Trim
-        If particule_eleve IsNot Nothing Then p_particule = particule_eleve.ToString.Trim
-        If prenom_eleve IsNot Nothing Then p_prenom = prenom_eleve.ToString.Trim
+        If numero_ine_eleve IsNot Nothing Then p_numero_ine = numero_ine_eleve.Trim
+        If numero_photo IsNot Nothing Then p_numero_photo = numero_photo.Trim
+        If nom_eleve IsNot Nothing Then p_nom = nom_eleve.Trim
+        If particule_eleve IsNot Nothing Then p_particule = particule_eleve.Trim
+        If prenom_eleve IsNot Nothing Then p_prenom = prenom_eleve.Trim
         ' A class of Nothing becomes the pas_de_classe marker rather than "".
         If classe_eleve IsNot Nothing Then
-            p_classe = classe_eleve.ToString.Trim
+            p_classe = classe_eleve.Trim
         Else
             p_classe = pas_de_classe
         End If
@@ -528,26 +528,26 @@ Imports System.Runtime.InteropServices
         ' False.
         p_est_frere_soeur = est_frere_soeur_eleve
         p_sexe_garcon = sexe_garcon_eleve
-        If date_naissance_eleve IsNot Nothing Then p_date_naissance = date_naissance_eleve.ToString.Trim
-        If lieu_naissance_eleve IsNot Nothing Then p_lieu_naissance = lieu_naissance_eleve.ToString.Trim
-        If langue1_eleve IsNot Nothing Then p_langue1 = langue1_eleve.ToString.Trim
-        If langue2_eleve IsNot Nothing Then p_langue2 = langue2_eleve.ToString.Trim
-        If option1_eleve IsNot Nothing Then p_option1 = option1_eleve.ToString.Trim
-        If option2_eleve IsNot Nothing Then p_option2 = option2_eleve.ToString.Trim
-        If etablissement_origine_eleve IsNot Nothing Then p_etablissement_origine = etablissement_origine_eleve.ToString.Trim
-        If ville_origine_eleve IsNot Nothing Then p_ville_origine = ville_origine_eleve.ToString.Trim
-        If formation_origine_eleve IsNot Nothing Then p_formation_origine = formation_origine_eleve.ToString.Trim
-        If nom_responsable_legal_eleve IsNot Nothing Then p_nom_responsable_legal = nom_responsable_legal_eleve.ToString.Trim
-        If prenom_responsable_legal_eleve IsNot Nothing Then p_prenom_responsable_legal = prenom_responsable_legal_eleve.ToString.Trim
-        If csp_responsable_legal_eleve IsNot Nothing Then p_csp_responsable_legal = csp_responsable_legal_eleve.ToString.Trim
-        If adresse1_responsable_legal_eleve IsNot Nothing Then p_adresse1_responsable_legal = adresse1_responsable_legal_eleve.ToString.Trim
-        If adresse2_responsable_legal_eleve IsNot Nothing Then p_adresse2_responsable_legal = adresse2_responsable_legal_eleve.ToString.Trim
-        If code_postal_responsable_legal_eleve IsNot Nothing Then p_code_postal_responsable_legal = code_postal_responsable_legal_eleve.ToString.Trim
-        If ville_responsable_legal_eleve IsNot Nothing Then p_ville_responsable_legal = ville_responsable_legal_eleve.ToString.Trim
-        If tel_domicile_responsable_legal_eleve IsNot Nothing Then p_tel_domicile_responsable_legal = tel_domicile_responsable_legal_eleve.ToString.Trim
-        If tel_travail_responsable_legal_eleve IsNot Nothing Then p_tel_travail_responsable_legal = tel_travail_responsable_legal_eleve.ToString.Trim
-        If tel_portable_responsable_legal_eleve IsNot Nothing Then p_tel_portable_responsable_legal = tel_portable_responsable_legal_eleve.ToString.Trim
-        If regime_eleve IsNot Nothing Then p_regime = regime_eleve.ToString.Trim
+        If date_naissance_eleve IsNot Nothing Then p_date_naissance = date_naissance_eleve.Trim
+        If lieu_naissance_eleve IsNot Nothing Then p_lieu_naissance = lieu_naissance_eleve.Trim
+        If langue1_eleve IsNot Nothing Then p_langue1 = langue1_eleve.Trim
+        If langue2_eleve IsNot Nothing Then p_langue2 = langue2_eleve.Trim
+        If option1_eleve IsNot Nothing Then p_option1 = option1_eleve.Trim
+        If option2_eleve IsNot Nothing Then p_option2 = option2_eleve.Trim
+        If etablissement_origine_eleve IsNot Nothing Then p_etablissement_origine = etablissement_origine_eleve.Trim
+        If ville_origine_eleve IsNot Nothing Then p_ville_origine = ville_origine_eleve.Trim
+        If formation_origine_eleve IsNot Nothing Then p_formation_origine = formation_origine_eleve.Trim
+        If nom_responsable_legal_eleve IsNot Nothing Then p_nom_responsable_legal = nom_responsable_legal_eleve.Trim
+        If prenom_responsable_legal_eleve IsNot Nothing Then p_prenom_responsable_legal = prenom_responsable_legal_eleve.Trim
+        If csp_responsable_legal_eleve IsNot Nothing Then p_csp_responsable_legal = csp_responsable_legal_eleve.Trim
+        If adresse1_responsable_legal_eleve IsNot Nothing Then p_adresse1_responsable_legal = adresse1_responsable_legal_eleve.Trim
+        If adresse2_responsable_legal_eleve IsNot Nothing Then p_adresse2_responsable_legal = adresse2_responsable_legal_eleve.Trim
+        If code_postal_responsable_legal_eleve IsNot Nothing Then p_code_postal_responsable_legal = code_postal_responsable_legal_eleve.Trim
+        If ville_responsable_legal_eleve IsNot Nothing Then p_ville_responsable_legal = ville_responsable_legal_eleve.Trim
+        If tel_domicile_responsable_legal_eleve IsNot Nothing Then p_tel_domicile_responsable_legal = tel_domicile_responsable_legal_eleve.Trim
+        If tel_travail_responsable_legal_eleve IsNot Nothing Then p_tel_travail_responsable_legal = tel_travail_responsable_legal_eleve.Trim
+        If tel_portable_responsable_legal_eleve IsNot Nothing Then p_tel_portable_responsable_legal = tel_portable_responsable_legal_eleve.Trim
+        If regime_eleve IsNot Nothing Then p_regime = regime_eleve.Trim
         p_redouble = redouble_eleve
     End Sub
 #End Region
