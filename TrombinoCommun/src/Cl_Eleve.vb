@@ -690,8 +690,7 @@ Imports System.Runtime.InteropServices
         Dim propriete As Reflection.PropertyInfo = type.GetProperty(nomPropriete.ToString)
         If propriete Is Nothing Then Return ""
         ' CStr turns booleans into "True"/"False" and num_auto into its digits.
-        Dim valeur As String = CStr(propriete.GetValue(Me, Nothing))
-        Return valeur
+        Return CStr(propriete.GetValue(Me, Nothing))
     End Function
 
     'Retourne le nombre de photos associees à un eleve
@@ -748,11 +747,9 @@ Imports System.Runtime.InteropServices
 
     'Retourne tous les noms de photos associes a cet eleve 
     Public Function get_toutes_photos(Optional ByVal type_photo As TypePhoto = TypePhoto.Normal) As ArrayList
-        Dim photos As ArrayList
         ' May return Nothing. Callers that use the list directly then fail inside their own
         ' Try.
-        photos = Cl_Fonctions.get_fichiers_images_dans_repertoire(Cl_InfosApplication.repertoire_en_cours & repertoire_photos, numero, False, type_photo)
-        Return photos
+        Return Cl_Fonctions.get_fichiers_images_dans_repertoire(Cl_InfosApplication.repertoire_en_cours & repertoire_photos, numero, False, type_photo)
     End Function
 
     'Retourne le prochain index libre pour un eleve donne
