@@ -267,16 +267,13 @@ Imports System.IO
             'proposer des actions à l'utilisateur
             image.ContextMenu = New System.Windows.Forms.ContextMenu()
 
-            Dim gestion_photo_eleves_menu_4_AddressOf As EventHandler = AddressOf sous_menu_absent_clic
-            Dim gestion_photo_eleves_sous_menu_4 As New MenuItem(langue.get_texte("menuClicPhotoEleveAbsent"), gestion_photo_eleves_menu_4_AddressOf)
+            Dim gestion_photo_eleves_sous_menu_4 As New MenuItem(langue.get_texte("menuClicPhotoEleveAbsent"), AddressOf sous_menu_absent_clic)
             image.ContextMenu.MenuItems.Add(gestion_photo_eleves_sous_menu_4)
 
-            Dim gestion_photo_eleves_menu_5_AddressOf As EventHandler = AddressOf sous_menu_ignorer_clic
-            Dim gestion_photo_eleves_sous_menu_5 As New MenuItem(langue.get_texte("menuClicIgnorerImportPhotos"), gestion_photo_eleves_menu_5_AddressOf)
+            Dim gestion_photo_eleves_sous_menu_5 As New MenuItem(langue.get_texte("menuClicIgnorerImportPhotos"), AddressOf sous_menu_ignorer_clic)
             image.ContextMenu.MenuItems.Add(gestion_photo_eleves_sous_menu_5)
 
-            Dim gestion_photo_eleves_menu_6_AddressOf As EventHandler = AddressOf sous_menu_pas_de_photo_clic
-            Dim gestion_photo_eleves_sous_menu_6 As New MenuItem(langue.get_texte("menuClicPasPhotoImportPhotos"), gestion_photo_eleves_menu_6_AddressOf)
+            Dim gestion_photo_eleves_sous_menu_6 As New MenuItem(langue.get_texte("menuClicPasPhotoImportPhotos"), AddressOf sous_menu_pas_de_photo_clic)
             image.ContextMenu.MenuItems.Add(gestion_photo_eleves_sous_menu_6)
         End If
 
