@@ -267,14 +267,14 @@ Imports System.IO
             'proposer des actions à l'utilisateur
             image.ContextMenu = New System.Windows.Forms.ContextMenu()
 
-            Dim gestion_photo_eleves_sous_menu_4 As New MenuItem(langue.get_texte("menuClicPhotoEleveAbsent"), AddressOf sous_menu_absent_clic)
-            image.ContextMenu.MenuItems.Add(gestion_photo_eleves_sous_menu_4)
+            Dim sous_menu_absent As New MenuItem(langue.get_texte("menuClicPhotoEleveAbsent"), AddressOf sous_menu_absent_clic)
+            image.ContextMenu.MenuItems.Add(sous_menu_absent)
 
-            Dim gestion_photo_eleves_sous_menu_5 As New MenuItem(langue.get_texte("menuClicIgnorerImportPhotos"), AddressOf sous_menu_ignorer_clic)
-            image.ContextMenu.MenuItems.Add(gestion_photo_eleves_sous_menu_5)
+            Dim sous_menu_ignorer As New MenuItem(langue.get_texte("menuClicIgnorerImportPhotos"), AddressOf sous_menu_ignorer_clic)
+            image.ContextMenu.MenuItems.Add(sous_menu_ignorer)
 
-            Dim gestion_photo_eleves_sous_menu_6 As New MenuItem(langue.get_texte("menuClicPasPhotoImportPhotos"), AddressOf sous_menu_pas_de_photo_clic)
-            image.ContextMenu.MenuItems.Add(gestion_photo_eleves_sous_menu_6)
+            Dim sous_menu_pas_de_photo As New MenuItem(langue.get_texte("menuClicPasPhotoImportPhotos"), AddressOf sous_menu_pas_de_photo_clic)
+            image.ContextMenu.MenuItems.Add(sous_menu_pas_de_photo)
         End If
 
     End Sub
