@@ -94,7 +94,6 @@ Public Class Logger
     Public Shared Function envoyerDebug(ByVal chemin_fichier_configuration As String) As Boolean
         Try
             Dim streamReader As IO.StreamReader
-            Dim reponse As Boolean = True
 
             Dim requete As System.Net.WebRequest
             ' type_logiciel is "1" for trombino scolaire and "2" otherwise. Everything travels in
@@ -121,10 +120,10 @@ Public Class Logger
             System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
             requete = System.Net.WebRequest.Create(Cl_Commun.site_envoi_debug & requete_message)
             ' The body is not read. A network error or HTTP error status throws and yields False;
-            ' otherwise reponse is always True.
+            ' otherwise the result is always True.
             requete.GetResponse()
 
-            Return reponse
+            Return True
         Catch ex As Exception
             Return False
         End Try
