@@ -126,12 +126,12 @@ Public Class Cl_BaseEleve : Inherits System.Windows.Forms.Panel
         compteur_position_py = position_y_panel
         ' Requires largeur_panel to be at least largeur_panel_effective. Otherwise this is 0 and
         ' the loop below cannot move x back.
-        Dim nb_eleve_par_ligne As Integer = Int(largeur_panel / largeur_panel_effective)
+        Dim nb_icones_par_ligne As Integer = Int(largeur_panel / largeur_panel_effective)
 
 
         While compteur_position_px + largeur_panel_effective > largeur_panel
             'ligne suivante
-            compteur_position_px -= largeur_panel_effective * nb_eleve_par_ligne
+            compteur_position_px -= largeur_panel_effective * nb_icones_par_ligne
             compteur_position_py += total_hauteur_panel
         End While
 
