@@ -18,14 +18,14 @@ Partial Public Class Form_principale
     Private Sub afficher_liste_complete_thread()
         Try
             'Déclarations
-            Dim act1 As OleDb.OleDbDataReader
-            Dim sql, code_xml, valeur_inscription, couleur_fond As String
+            Dim lecteur As OleDb.OleDbDataReader
+            Dim sql, code_xml, entete_etablissement, bordure_bas As String
 
             'Initialisations
             code_xml = "<document>"
-            valeur_inscription = ""
-            Dim ajout_hauteur_signatures As Integer = 40 + (Cl_Commun.taille_polices_listes * IIf(Cl_Commun.taille_polices_listes > 10, 2, 1))
-            Dim ajout_pied As Integer = 25 + Cl_Commun.taille_polices_listes
+            entete_etablissement = ""
+            Dim hauteur_titre As Integer = 40 + (Cl_Commun.taille_polices_listes * IIf(Cl_Commun.taille_polices_listes > 10, 2, 1))
+            Dim hauteur_pied_page As Integer = 25 + Cl_Commun.taille_polices_listes
             Dim largeur_presentation As Integer = 600
             Dim largeur_numero As Integer = 100
             Dim largeur_nom As Integer = 140
@@ -35,36 +35,36 @@ Partial Public Class Form_principale
 
             'Partie 1 : afficher l'entete de la liste : nom(s) et classe de l'école
             sql = "SELECT * FROM infos_etablissement;"
-            act1 = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
-            If (act1.Read) Then
-                valeur_inscription = "<table width=""100%"" height=""" & CStr(ajout_pied) & """ halign=""center"" valign=""bottom"">"
-                valeur_inscription &= "<tr>"
-                valeur_inscription &= "<td>"
+            lecteur = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
+            If (lecteur.Read) Then
+                entete_etablissement = "<table width=""100%"" height=""" & CStr(hauteur_pied_page) & """ halign=""center"" valign=""bottom"">"
+                entete_etablissement &= "<tr>"
+                entete_etablissement &= "<td>"
                 'Ligne 1
-                valeur_inscription &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
-                    IIf(act1.Item("libelle").Equals(System.DBNull.Value), "", act1.Item("libelle").ToString) & " - " &
-                    IIf(act1.Item("ville").Equals(System.DBNull.Value), "", act1.Item("ville").ToString) & "</font>"
+                entete_etablissement &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
+                    IIf(lecteur.Item("libelle").Equals(System.DBNull.Value), "", lecteur.Item("libelle").ToString) & " - " &
+                    IIf(lecteur.Item("ville").Equals(System.DBNull.Value), "", lecteur.Item("ville").ToString) & "</font>"
                 'Ligne 2
-                valeur_inscription &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
-                    langue.get_texte("anneeScolaire") & " " & IIf(act1.Item("annee_scolaire").Equals(System.DBNull.Value), "", act1.Item("annee_scolaire").ToString) & "</font>"
-                valeur_inscription &= "</td></tr></table>"
+                entete_etablissement &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" &
+                    langue.get_texte("anneeScolaire") & " " & IIf(lecteur.Item("annee_scolaire").Equals(System.DBNull.Value), "", lecteur.Item("annee_scolaire").ToString) & "</font>"
+                entete_etablissement &= "</td></tr></table>"
             End If
-            act1.Close()
+            lecteur.Close()
 
             'Définition du nombre de lignes par page et de la hauteur des lignes
             Dim compteur_eleves As Integer = 0
-            Dim paupieres_par_page As Integer = 63
-            Dim ligne_max_cadre_inscription As Integer = 15
+            Dim lignes_par_page As Integer = 63
+            Dim hauteur_ligne As Integer = 15
             Dim num_page As Integer = 1
             Dim compteur_eleves_total As Integer = 0
 
             'Compter le nombre d'élèves dans l'établissement
             sql = "SELECT count(*) as nb_eleves FROM eleves;"
-            act1 = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
-            If (act1.Read) Then
-                compteur_eleves_total += Integer.Parse(act1.Item("nb_eleves").ToString)
+            lecteur = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
+            If (lecteur.Read) Then
+                compteur_eleves_total += Integer.Parse(lecteur.Item("nb_eleves").ToString)
             End If
-            act1.Close()
+            lecteur.Close()
 
             sql = "SELECT numero, numero_photo, nom, prenom, classe FROM eleves "
             Dim nom_liste As String
@@ -75,16 +75,16 @@ Partial Public Class Form_principale
                 sql &= " ORDER BY nom, prenom, classe;"
                 nom_liste = langue.get_texte("listeElevesTriAlpha")
             End If
-            act1 = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
-            Do While (act1.Read)
-                If (compteur_eleves Mod paupieres_par_page = 0) Then
+            lecteur = Cl_Fonctions.ExecuterSQLRetour(base_eleve, sql, False)
+            Do While (lecteur.Read)
+                If (compteur_eleves Mod lignes_par_page = 0) Then
                     'Début et entete
                     code_xml &= "<page>"
                     code_xml &= "<table width=""" & largeur_presentation & """ halign=""center"" valign=""top"">"
                     'Entete
-                    code_xml &= "<tr height=""" & ajout_hauteur_signatures & """><td valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & nom_liste & "</font>"
+                    code_xml &= "<tr height=""" & hauteur_titre & """><td valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & nom_liste & "</font>"
 
-                    code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>page " & num_page & "/" & Math.Ceiling((compteur_eleves_total / paupieres_par_page)) & "</font></td></tr>"
+                    code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>page " & num_page & "/" & Math.Ceiling((compteur_eleves_total / lignes_par_page)) & "</font></td></tr>"
                     'Créer la ligne
                     code_xml &= "<tr>"
                     'Bordures gauche haut avec numero
@@ -102,39 +102,39 @@ Partial Public Class Form_principale
                 'Partie 3 : afficher la liste des données
                 code_xml &= "<tr>"
 
-                If ((compteur_eleves = compteur_eleves_total - 1) Or ((compteur_eleves + 1) Mod paupieres_par_page = 0)) Then
-                    couleur_fond = "border-bottom-width=""1"""
+                If ((compteur_eleves = compteur_eleves_total - 1) Or ((compteur_eleves + 1) Mod lignes_par_page = 0)) Then
+                    bordure_bas = "border-bottom-width=""1"""
                 Else
-                    couleur_fond = "border-bottom-width=""0"""
+                    bordure_bas = "border-bottom-width=""0"""
                 End If
                 'Columns
                 'Numero
-                code_xml &= "<td width=""" & largeur_numero & """ " & couleur_fond & " border-left-width=""1"" valign=""middle"" border-width=""0"" height=""" & ligne_max_cadre_inscription & """>" &
+                code_xml &= "<td width=""" & largeur_numero & """ " & bordure_bas & " border-left-width=""1"" valign=""middle"" border-width=""0"" height=""" & hauteur_ligne & """>" &
                 "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
-                IIf(act1.Item("numero").Equals(System.DBNull.Value), "", act1.Item("numero").ToString) & "</font></td>"
+                IIf(lecteur.Item("numero").Equals(System.DBNull.Value), "", lecteur.Item("numero").ToString) & "</font></td>"
                 'Numero photo
-                code_xml &= "<td width=""" & largeur_numero & """ " & couleur_fond & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
+                code_xml &= "<td width=""" & largeur_numero & """ " & bordure_bas & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
                 "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
-                IIf(act1.Item("numero_photo").Equals(System.DBNull.Value), "", act1.Item("numero_photo").ToString) & "</font></td>"
+                IIf(lecteur.Item("numero_photo").Equals(System.DBNull.Value), "", lecteur.Item("numero_photo").ToString) & "</font></td>"
                 'Nom
-                code_xml &= "<td width=""" & largeur_nom & """ " & couleur_fond & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
+                code_xml &= "<td width=""" & largeur_nom & """ " & bordure_bas & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
                 "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
-                act1.Item("nom").ToString & "</font></td>"
+                lecteur.Item("nom").ToString & "</font></td>"
                 'prenom
-                code_xml &= "<td width=""" & largeur_prenom & """ " & couleur_fond & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
+                code_xml &= "<td width=""" & largeur_prenom & """ " & bordure_bas & " border-left-width=""1"" valign=""middle"" border-width=""0"">" &
                 "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
-                IIf(act1.Item("prenom").Equals(System.DBNull.Value), "", act1.Item("prenom").ToString) & "</font></td>"
+                IIf(lecteur.Item("prenom").Equals(System.DBNull.Value), "", lecteur.Item("prenom").ToString) & "</font></td>"
                 'Classe
-                code_xml &= "<td width=""" & largeur_classe & """ " & couleur_fond & " border-left-width=""1"" border-right-width=""1"" valign=""middle"" border-width=""0"">" &
+                code_xml &= "<td width=""" & largeur_classe & """ " & bordure_bas & " border-left-width=""1"" border-right-width=""1"" valign=""middle"" border-width=""0"">" &
                 "<font family=""" & Cl_Commun.police_listes & """ size=""" & Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """> " &
-                IIf(act1.Item("classe").Equals(System.DBNull.Value), "", act1.Item("classe").ToString) & "</font></td>"
+                IIf(lecteur.Item("classe").Equals(System.DBNull.Value), "", lecteur.Item("classe").ToString) & "</font></td>"
 
                 'Fin de la ligne
                 code_xml &= "</tr>"
 
-                If ((compteur_eleves + 1) Mod paupieres_par_page = 0) Then
+                If ((compteur_eleves + 1) Mod lignes_par_page = 0) Then
                     code_xml &= "</table>"
-                    code_xml &= valeur_inscription
+                    code_xml &= entete_etablissement
                     If (infos_application.est_demo) Then
                         If (Not File.Exists(Cl_Commun.nom_image_pour_listes)) Then
                             Cl_Fonctions.affiche_erreur(langue.get_texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & langue.get_texte("estNecessaire") & " " & infos_application.titre_application & ".", "", "afficher_liste_complete_thread", Name, True)
@@ -147,11 +147,11 @@ Partial Public Class Form_principale
                 End If
                 compteur_eleves += 1
             Loop
-            act1.Close()
+            lecteur.Close()
 
             If (Not code_xml.EndsWith("</page>")) Then
                 code_xml &= "</table>"
-                code_xml &= valeur_inscription
+                code_xml &= entete_etablissement
                 If (infos_application.est_demo) Then
                     If (Not File.Exists(Cl_Commun.nom_image_pour_listes)) Then
                         Cl_Fonctions.affiche_erreur(langue.get_texte("impossibleAfficherListe") & " " & Cl_Commun.nom_image_pour_listes & " " & langue.get_texte("estNecessaire") & " " & infos_application.titre_application & ".", "", "afficher_liste_complete_thread", Name, True)
