@@ -66,9 +66,9 @@ ByVal est_qualite_normale As Boolean)
             End If
 
             If opt_liste_individuelle_tri_numero.Checked = True Then
-                LstEleves.Trier(1, 4, 6, 7)
+                LstEleves.Trier(Cl_Eleve.champ.numero, Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.classe)
             Else
-                LstEleves.Trier(4, 6, 7, Cl_Eleve.champ.aucun)
+                LstEleves.Trier(Cl_Eleve.champ.nom, Cl_Eleve.champ.prenom, Cl_Eleve.champ.classe, Cl_Eleve.champ.aucun)
             End If
 
 
