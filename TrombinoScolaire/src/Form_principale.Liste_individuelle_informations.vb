@@ -17,7 +17,7 @@ ByVal est_qualite_normale As Boolean)
 
         Try
 
-            Dim strTaille_page As String = "<document>"
+            Dim str_code_xml As String = "<document>"
             Dim str_entete_etablissement As String = ""
             Dim int_hauteur_entete As Integer = 25 + Cl_Commun.taille_polices_listes
             Dim str_tri As String = TrombinoCommun.Cl_Commun.langue.get_texte("listeElevesTri") & " "
@@ -79,33 +79,33 @@ ByVal est_qualite_normale As Boolean)
 
 
             'Taille des cellules
-            Dim larg_cel_photo As Integer = 200
+            Dim haut_cel_photo As Integer = 200
             Dim larg_cel_bordure As Integer = 160
 
             For Each Eleve In LstEleves
-                strTaille_page = strTaille_page & "<page>"
+                str_code_xml = str_code_xml & "<page>"
 
-                strTaille_page = strTaille_page & "<table>"
+                str_code_xml = str_code_xml & "<table>"
 
-                strTaille_page = strTaille_page & "<tr height=""" & larg_cel_photo & """>"
+                str_code_xml = str_code_xml & "<tr height=""" & haut_cel_photo & """>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<td width=""" & larg_cel_bordure & """></td>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<td width=""" & (largeur_page - larg_cel_bordure - larg_cel_bordure) & """ halign=""center"">"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""18"" font-style=""bold"">" & Eleve.nom & " " & Eleve.prenom & "</font>"
 
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""12"" font-style=""bold"">Classe : " & Eleve.classe & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "</td>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<td width=""" & larg_cel_bordure & """ halign=""right"">"
 
                 Dim str_path_pic As String
@@ -130,22 +130,22 @@ ByVal est_qualite_normale As Boolean)
                     Dim hauteur_redim As Integer
 
                     largeur_redim = larg_cel_bordure
-                    hauteur_redim = larg_cel_photo
+                    hauteur_redim = haut_cel_photo
 
-                    If largeur_initiale > larg_cel_bordure Or hauteur_initiale > larg_cel_photo Then
+                    If largeur_initiale > larg_cel_bordure Or hauteur_initiale > haut_cel_photo Then
 
-                        If larg_cel_photo < hauteur_initiale * (larg_cel_bordure / largeur_initiale) Then
+                        If haut_cel_photo < hauteur_initiale * (larg_cel_bordure / largeur_initiale) Then
                             'ON FIXE LA HAUTEUR
-                            hauteur_redim = larg_cel_photo
+                            hauteur_redim = haut_cel_photo
                             largeur_redim = largeur_initiale * hauteur_redim / hauteur_initiale
-                        ElseIf larg_cel_bordure < largeur_initiale * (larg_cel_photo / hauteur_initiale) Then
+                        ElseIf larg_cel_bordure < largeur_initiale * (haut_cel_photo / hauteur_initiale) Then
                             'ON FIXE LA LARGEUR
                             largeur_redim = larg_cel_bordure
                             hauteur_redim = hauteur_initiale * largeur_redim / largeur_initiale
                         Else
-                            If (larg_cel_bordure / largeur_initiale > larg_cel_photo / hauteur_initiale) Then
+                            If (larg_cel_bordure / largeur_initiale > haut_cel_photo / hauteur_initiale) Then
                                 'LARGEUR
-                                hauteur_redim = larg_cel_photo
+                                hauteur_redim = haut_cel_photo
                                 largeur_redim = largeur_initiale * hauteur_redim / hauteur_initiale
                             Else
                                 'HAUTEUR
@@ -159,167 +159,167 @@ ByVal est_qualite_normale As Boolean)
 
                     End If
 
-                    strTaille_page = strTaille_page &
+                    str_code_xml = str_code_xml &
                     "<img " & strhauteur & " " & strlargeur & " src=""" & str_path_pic & """/>"
 
                 End If
 
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "</td>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "</tr>"
 
-                strTaille_page = strTaille_page &
-                    "<tr height=""" & (hauteur_page - larg_cel_photo) & """>"
+                str_code_xml = str_code_xml &
+                    "<tr height=""" & (hauteur_page - haut_cel_photo) & """>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<td width=""" & largeur_page & """>"
 
                 'INFOS PERSO---------------------------------------
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"" font-style=""bold"">" & TrombinoCommun.Cl_Commun.langue.get_texte("infoPerso") & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("dateNaissanceLibelle") & " : " &
                         Eleve.date_naissance & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("lieuNaissanceLibelle") & " : " &
                         Eleve.lieu_naissance & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("sexeLibelle") & " : " &
                         IIf(Eleve.sexe_garcon = True, TrombinoCommun.Cl_Commun.langue.get_texte("sexeGarconLibelleCourt"),
                         TrombinoCommun.Cl_Commun.langue.get_texte("sexeFilleLibelleCourt")) & "</font>"
 
                 'INFOS SCOLAIRE---------------------------------------
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"" font-style=""bold"">" & TrombinoCommun.Cl_Commun.langue.get_texte("infoScolaire") & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("numeroLibelleEtablissement") & " : " &
                         Eleve.numero & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("numeroINELibelle") & " : " &
                         Eleve.numero_ine & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("langue1Libelle") & " : " &
                         Eleve.langue1 & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("langue2Libelle") & " : " &
                         Eleve.langue2 & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("regimeLibelle") & " : " &
                         Eleve.regime & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" &
                         IIf(Eleve.redouble = True, TrombinoCommun.Cl_Commun.langue.get_texte("redoubleLibelle"), "") & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("formationOrigineLibelle") & " : " &
                         Eleve.formation_origine & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("etablissementOrigineLibelle") & " : " &
                         Eleve.etablissement_origine & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("villeOrigineLibelle") & " : " &
                         Eleve.ville_origine & "</font>"
 
                 'INFOS REPRESENTANT LEGAL---------------------------------------
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"" font-style=""bold"">" & TrombinoCommun.Cl_Commun.langue.get_texte("infoRepresentantLegal") & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("nomLibelle") & " : " &
                         Eleve.nom_responsable_legal & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("prenomLibelle") & " : " &
                         Eleve.prenom_responsable_legal & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("adresse1RLLibelle2") & " :</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">     " & Eleve.adresse1_responsable_legal & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">     " & Eleve.adresse2_responsable_legal & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">     " &
                         Eleve.code_postal_responsable_legal & " " &
                         Eleve.ville_responsable_legal & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("telDomicileRLLibelle2") & " : " &
                         Eleve.tel_domicile_responsable_legal & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("telPortableRLLibelle2") & " : " &
                         Eleve.tel_portable_responsable_legal & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("telTravailRLLibelle2") & " : " &
                         Eleve.tel_travail_responsable_legal & "</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font font-color=""white"">.</font>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "<font size=""10"">" & TrombinoCommun.Cl_Commun.langue.get_texte("CSPRLLibelle2") & " : " &
                         Eleve.csp_responsable_legal & "</font>"
 
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "</td>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "</tr>"
 
-                strTaille_page = strTaille_page &
+                str_code_xml = str_code_xml &
                     "</table>"
 
-                strTaille_page = strTaille_page & str_entete_etablissement
+                str_code_xml = str_code_xml & str_entete_etablissement
 
                 If TrombinoCommun.Cl_Commun.infos_application.est_demo = True Then
 
@@ -330,19 +330,19 @@ ByVal est_qualite_normale As Boolean)
                     End If
 
 
-                    strTaille_page = strTaille_page &
+                    str_code_xml = str_code_xml &
                                 "<img height=""" & hauteur_page & """ width=""" & largeur_page & """ src=""" & Cl_Commun.nom_image_pour_listes & """/>"
 
                 End If
 
-                strTaille_page = strTaille_page & "</page>"
+                str_code_xml = str_code_xml & "</page>"
 
             Next
 
-            strTaille_page = strTaille_page & "</document>"
+            str_code_xml = str_code_xml & "</document>"
 
 
-            Dim rpt As New TrombinoCommun.XMLReport(strTaille_page, False)
+            Dim rpt As New TrombinoCommun.XMLReport(str_code_xml, False)
 
 
         Catch ex As Exception
