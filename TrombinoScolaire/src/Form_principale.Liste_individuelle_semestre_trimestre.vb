@@ -157,8 +157,8 @@ Partial Public Class Form_principale
                     code_photo = ""
                     taille_photo = ""
 
-                    hauteur_photo_reelle = CInt(photo.Height)
-                    largeur_photo_reelle = CInt(photo.Width)
+                    hauteur_photo_reelle = photo.Height
+                    largeur_photo_reelle = photo.Width
 
                     largeur_photo = largeur_zone_photo
                     hauteur_photo = hauteur_bandeau_nom
