@@ -19,16 +19,16 @@ Partial Public Class Form_principale
             Dim sql, code As String
             Dim lecteur As OleDb.OleDbDataReader
             Dim code_page_entete, texte_entete As String
-            Dim hauteur_page_en_cours As Integer
+            Dim hauteur_entete As Integer
             Dim eleves As Cl_Eleves
             Dim eleve As Cl_Eleve
             Dim hauteur_bandeau_nom, hauteur_bandeau_appreciations, hauteur_photo, largeur_photo As Integer
             Dim largeur_bandeau, largeur_titre, largeur_zone_photo, hauteur_orientation As Integer
-            Dim code_photo, taille_photo As String
+            Dim code_hauteur_photo, code_largeur_photo As String
             Dim hauteur_photo_reelle, largeur_photo_reelle As Integer
             Dim chemin_photo_eleve As String
             Dim largeur_case_trimestre_semestre, largeur_colonne_libelles As Integer
-            Dim hauteur_ligne_semestrielle_obs As Integer
+            Dim hauteur_ligne_trimestre_semestre As Integer
             Dim hauteur_titre_libelles As Integer
             Dim largeur_titre_libelles As Integer
             Dim Rapport As XMLReport
@@ -36,7 +36,7 @@ Partial Public Class Form_principale
             code = "<document>"
 
             code_page_entete = ""
-            hauteur_page_en_cours = 25 + Cl_Commun.taille_polices_listes
+            hauteur_entete = 25 + Cl_Commun.taille_polices_listes
             texte_entete = TrombinoCommun.Cl_Commun.langue.get_texte("listeElevesTri") & " "
 
             Cl_Commun.liste_ouverte_en_cours = True
@@ -48,7 +48,7 @@ Partial Public Class Form_principale
 
             If lecteur.Read Then
                 'Constitution du tableau de 2 lignes et 1 colonne : libellés établissement et année scolaire
-                code_page_entete = "<table width=""100%"" height=""" & hauteur_page_en_cours & """ halign=""center"" valign=""bottom"">"
+                code_page_entete = "<table width=""100%"" height=""" & hauteur_entete & """ halign=""center"" valign=""bottom"">"
                 'Ligne 1 : libellés établissement
                 code_page_entete = code_page_entete & "<tr>"
                 code_page_entete = code_page_entete & "<td>"
@@ -154,8 +154,8 @@ Partial Public Class Form_principale
                 If IO.File.Exists(chemin_photo_eleve) Then
                     'Traitement des photos
                     Dim photo As Bitmap = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(chemin_photo_eleve)))
-                    code_photo = ""
-                    taille_photo = ""
+                    code_hauteur_photo = ""
+                    code_largeur_photo = ""
 
                     hauteur_photo_reelle = photo.Height
                     largeur_photo_reelle = photo.Width
@@ -180,11 +180,11 @@ Partial Public Class Form_principale
                                 hauteur_photo = CInt((hauteur_photo_reelle * largeur_photo) / largeur_photo_reelle)
                             End If
                         End If
-                        code_photo = "height=""" & hauteur_photo & """"
-                        taille_photo = "width=""" & largeur_photo & """"
+                        code_hauteur_photo = "height=""" & hauteur_photo & """"
+                        code_largeur_photo = "width=""" & largeur_photo & """"
                     End If
 
-                    code = code & "<img " & code_photo & " " & taille_photo & " src=""" & chemin_photo_eleve & """/>"
+                    code = code & "<img " & code_hauteur_photo & " " & code_largeur_photo & " src=""" & chemin_photo_eleve & """/>"
                 End If
                 code = code & "</td></tr>"
 
@@ -207,7 +207,7 @@ Partial Public Class Form_principale
 
                 If opt_liste_individuelle_semestrielle.Checked Then
 
-                    hauteur_ligne_semestrielle_obs = CInt((hauteur_bandeau_appreciations - (hauteur_titre_libelles + hauteur_orientation)) / 2)
+                    hauteur_ligne_trimestre_semestre = CInt((hauteur_bandeau_appreciations - (hauteur_titre_libelles + hauteur_orientation)) / 2)
 
                     '------------------------------------
                     'ENTETE DU TABLEAU
@@ -230,7 +230,7 @@ Partial Public Class Form_principale
                     '------------------------------------
                     '1er SEMESTRE
                     '------------------------------------
-                    code = code & "<tr height=""" & hauteur_ligne_semestrielle_obs - 20 & """>"
+                    code = code & "<tr height=""" & hauteur_ligne_trimestre_semestre - 20 & """>"
 
                     'Colonne libellés
                     code = code & "<td halign=""center"" valign=""middle"" width=""" & largeur_colonne_libelles & """ border-width=""1"">"
@@ -248,7 +248,7 @@ Partial Public Class Form_principale
                     '------------------------------------
                     '2ND SEMESTRE
                     '------------------------------------
-                    code = code & "<tr height=""" & hauteur_ligne_semestrielle_obs - 20 & """>"
+                    code = code & "<tr height=""" & hauteur_ligne_trimestre_semestre - 20 & """>"
 
                     'Colonne libellés
                     code = code & "<td halign=""center"" valign=""middle"" width=""" & largeur_colonne_libelles & """ border-width=""1"">"
@@ -264,7 +264,7 @@ Partial Public Class Form_principale
                     code = code & "</tr>"
                 Else
 
-                    hauteur_ligne_semestrielle_obs = CInt((hauteur_bandeau_appreciations - (hauteur_titre_libelles + hauteur_orientation)) / 3)
+                    hauteur_ligne_trimestre_semestre = CInt((hauteur_bandeau_appreciations - (hauteur_titre_libelles + hauteur_orientation)) / 3)
 
                     '------------------------------------
                     'ENTETE DU TABLEAU
@@ -287,7 +287,7 @@ Partial Public Class Form_principale
                     '------------------------------------
                     '1er TRIMESTRE
                     '------------------------------------
-                    code = code & "<tr height=""" & hauteur_ligne_semestrielle_obs - 20 & """>"
+                    code = code & "<tr height=""" & hauteur_ligne_trimestre_semestre - 20 & """>"
 
                     'Colonne libellés
                     code = code & "<td halign=""center"" valign=""middle"" width=""" & largeur_colonne_libelles & """ border-width=""1"">"
@@ -305,7 +305,7 @@ Partial Public Class Form_principale
                     '------------------------------------
                     '2EME TRIMESTRE
                     '------------------------------------
-                    code = code & "<tr height=""" & hauteur_ligne_semestrielle_obs - 20 & """>"
+                    code = code & "<tr height=""" & hauteur_ligne_trimestre_semestre - 20 & """>"
 
                     'Colonne libellés
                     code = code & "<td halign=""center"" valign=""middle"" width=""" & largeur_colonne_libelles & """ border-width=""1"">"
@@ -323,7 +323,7 @@ Partial Public Class Form_principale
                     '------------------------------------
                     '3EME TRIMESTRE
                     '------------------------------------
-                    code = code & "<tr height=""" & hauteur_ligne_semestrielle_obs - 20 & """>"
+                    code = code & "<tr height=""" & hauteur_ligne_trimestre_semestre - 20 & """>"
 
                     'Colonne libellés
                     code = code & "<td halign=""center"" valign=""middle"" width=""" & largeur_colonne_libelles & """ border-width=""1"">"
