@@ -171,29 +171,29 @@ Partial Public Class Form_principale
                         Dim la_photo As New System.Drawing.Bitmap(New MemoryStream(File.ReadAllBytes(chemin_photo)))
                         Dim hauteur_parametre As String = ""
                         Dim largeur_parametre As String = ""
-                        Dim htp As Integer = la_photo.Height
-                        Dim wdt As Integer = la_photo.Width
+                        Dim hauteur_image As Integer = la_photo.Height
+                        Dim largeur_image As Integer = la_photo.Width
                         la_photo.Dispose()
-                        Dim hauteur_px As Integer = largeur_photo
-                        Dim largeur_px As Integer = hauteur_photo
-                        If wdt > largeur_photo Or htp > hauteur_photo Then
-                            If hauteur_photo < htp * (largeur_photo / wdt) Then
-                                largeur_px = hauteur_photo
-                                hauteur_px = CInt(wdt * largeur_px / htp)
+                        Dim largeur_px As Integer = largeur_photo
+                        Dim hauteur_px As Integer = hauteur_photo
+                        If largeur_image > largeur_photo Or hauteur_image > hauteur_photo Then
+                            If hauteur_photo < hauteur_image * (largeur_photo / largeur_image) Then
+                                hauteur_px = hauteur_photo
+                                largeur_px = CInt(largeur_image * hauteur_px / hauteur_image)
                             Else
-                                If largeur_photo < wdt * (hauteur_photo / htp) Then
-                                    hauteur_px = largeur_photo
-                                    largeur_px = CInt(htp * hauteur_px / wdt)
-                                ElseIf largeur_photo / wdt > hauteur_photo / htp Then
-                                    largeur_px = hauteur_photo
-                                    hauteur_px = CInt(wdt * largeur_px / htp)
+                                If largeur_photo < largeur_image * (hauteur_photo / hauteur_image) Then
+                                    largeur_px = largeur_photo
+                                    hauteur_px = CInt(hauteur_image * largeur_px / largeur_image)
+                                ElseIf largeur_photo / largeur_image > hauteur_photo / hauteur_image Then
+                                    hauteur_px = hauteur_photo
+                                    largeur_px = CInt(largeur_image * hauteur_px / hauteur_image)
                                 Else
-                                    hauteur_px = largeur_photo
-                                    largeur_px = CInt(htp * hauteur_px / wdt)
+                                    largeur_px = largeur_photo
+                                    hauteur_px = CInt(hauteur_image * largeur_px / largeur_image)
                                 End If
                             End If
-                            hauteur_parametre = "height=""" & largeur_px & """"
-                            largeur_parametre = "width=""" & hauteur_px & """"
+                            hauteur_parametre = "height=""" & hauteur_px & """"
+                            largeur_parametre = "width=""" & largeur_px & """"
                         End If
                         cod_html &= "<img " & hauteur_parametre & " " & largeur_parametre & " src=""" & chemin_photo & """/>"
                     End If
