@@ -9,7 +9,7 @@ Partial Public Class Form_principale
         Try
             'initialisation des variables
             Dim code_html As String = "<document>"
-            Dim page As String = ""
+            Dim libelle_classe As String = ""
             Dim hauteur_page As Integer = TrombinoCommun.Cl_Fonctions.get_nombre_pixels(TrombinoCommun.Cl_Commun.hauteur_page_A4_mm)
             Dim largeur_page As Integer = TrombinoCommun.Cl_Fonctions.get_nombre_pixels(TrombinoCommun.Cl_Commun.largeur_page_A4_mm)
             Dim hauteur_ligne_classe As Integer = 35 + TrombinoScolaire.Cl_Commun.taille_polices_listes
@@ -90,7 +90,7 @@ Partial Public Class Form_principale
                         code_html &= "<table halign=""center"" valign=""top"">"
                         code_html &= "<tr height=""" & hauteur_ligne_classe & """>"
                         code_html &= "<td width=""" & largeur_page & """ valign=""top"" halign=""center"">"
-                        code_html &= "<font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & page & IIf(reader.Item("classe").Equals(DBNull.Value), "", reader.Item("classe").ToString) & "</font>"
+                        code_html &= "<font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & libelle_classe & IIf(reader.Item("classe").Equals(DBNull.Value), "", reader.Item("classe").ToString) & "</font>"
                         code_html &= "</td></tr>"
 
                         code_html &= "<tr height=""" & hauteur_en_tete_tableau & """>"

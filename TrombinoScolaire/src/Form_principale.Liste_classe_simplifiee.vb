@@ -10,7 +10,7 @@ Partial Public Class Form_principale
         Try
 
             Dim cod_html As String = "<document>"
-            Dim cod_html_page As String = ""
+            Dim libelle_classe As String = ""
 
             'Taille de la page**************************************************
 
@@ -83,7 +83,7 @@ Partial Public Class Form_principale
 
                 cod_html += "<table halign=""center"" valign=""top"">"
 
-                cod_html += "<tr height=""" & hauteur_titre_liste & """><td width=""" & largeur_page_px & """ valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & cod_html_page & rd("classe").ToString & "</font>"
+                cod_html += "<tr height=""" & hauteur_titre_liste & """><td width=""" & largeur_page_px & """ valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & libelle_classe & rd("classe").ToString & "</font>"
                 cod_html += "</td></tr>"
 
                 Dim lesEleves As New Cl_Eleves
@@ -244,7 +244,7 @@ Partial Public Class Form_principale
 
                         cod_html &= "<page>"
                         cod_html &= "<table halign=""center"" valign=""top"">"
-                        cod_html &= "<tr height=""" & hauteur_titre_liste & """><td width=""" & largeur_page_px & """ valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & cod_html_page & rd("classe").ToString & "</font>"
+                        cod_html &= "<tr height=""" & hauteur_titre_liste & """><td width=""" & largeur_page_px & """ valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & """ size=""" & get_taille_police(14, Cl_Commun.taille_polices_listes) & """>" & libelle_classe & rd("classe").ToString & "</font>"
 
                         cod_html &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & Cl_Commun.langue.get_texte("page") & " " & compteur_page & "</font></td></tr>"
 
