@@ -30,7 +30,7 @@ Partial Public Class Form_principale
 
         Try
 
-            Dim res As String = "<document>"
+            Dim code_xml As String = "<document>"
             Dim libelle_classe As String = ""
 
             Dim nb_pixels_largeur As Integer = TrombinoCommun.Cl_Fonctions.get_nombre_pixels(TrombinoCommun.Cl_Commun.largeur_page_A4_mm)
@@ -49,7 +49,7 @@ Partial Public Class Form_principale
             End If
 
             Dim num_page_en_cours As Integer = 0
-            Dim num_ligne_en_cours As Integer = 0
+            Dim num_eleve_page As Integer = 0
             Dim num_colonne_en_cours As Integer = 0
             Dim num_eleve_en_cours As Integer = 0
 
@@ -66,16 +66,16 @@ Partial Public Class Form_principale
             Dim resultat As OleDb.OleDbDataReader
             resultat = TrombinoCommun.Cl_Fonctions.ExecuterSQLRetour(TrombinoCommun.Cl_Commun.base_eleve, chaine_sql, False)
 
-            Dim titre As String = ""
+            Dim entete_etablissement As String = ""
 
             If resultat.Read() Then
 
-                titre = "<table width="""
-                titre &= nb_pixels_largeur & """ height=""" & hauteur_pied_page & """ halign=""center"" valign=""bottom"">"
-                titre &= "<tr><td>"
-                titre &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & IIf(resultat("libelle").Equals(System.DBNull.Value), "", resultat("libelle").ToString()) & " - " & IIf(resultat("ville").Equals(System.DBNull.Value), "", resultat("ville").ToString()) & "</font>"
-                titre &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & TrombinoCommun.Cl_Commun.langue.get_texte("anneeScolaire") & " " & IIf(resultat("annee_scolaire").Equals(System.DBNull.Value), "", resultat("annee_scolaire").ToString()) & "</font>"
-                titre &= "</td></tr></table>"
+                entete_etablissement = "<table width="""
+                entete_etablissement &= nb_pixels_largeur & """ height=""" & hauteur_pied_page & """ halign=""center"" valign=""bottom"">"
+                entete_etablissement &= "<tr><td>"
+                entete_etablissement &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & IIf(resultat("libelle").Equals(System.DBNull.Value), "", resultat("libelle").ToString()) & " - " & IIf(resultat("ville").Equals(System.DBNull.Value), "", resultat("ville").ToString()) & "</font>"
+                entete_etablissement &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & TrombinoCommun.Cl_Commun.langue.get_texte("anneeScolaire") & " " & IIf(resultat("annee_scolaire").Equals(System.DBNull.Value), "", resultat("annee_scolaire").ToString()) & "</font>"
+                entete_etablissement &= "</td></tr></table>"
 
             End If
 
@@ -126,11 +126,11 @@ Partial Public Class Form_principale
             Dim chemin_photo As String
             Dim image As System.Drawing.Bitmap
 
-            Dim parametres_image As String
+            Dim parametres_image_height As String
             Dim parametres_image_width As String
 
-            Dim hauteur_reelle_photo As Integer
-            Dim largeur_reelle_photo As Integer
+            Dim hauteur_redim As Integer
+            Dim largeur_redim As Integer
             Dim hauteur_reelle_image As Integer
             Dim largeur_reelle_image As Integer
 
@@ -139,13 +139,13 @@ Partial Public Class Form_principale
                 num_page_en_cours = num_page_en_cours + 1
 
                 'On commence une nouvelle page
-                res &= "<page>"
+                code_xml &= "<page>"
                 'On ajoute le titre
-                res &= "<table halign=""center"" valign=""top"">"
-                res &= "<tr height=""" & hauteur_titre & """><td width=""" & nb_pixels_largeur & """ valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & _
+                code_xml &= "<table halign=""center"" valign=""top"">"
+                code_xml &= "<tr height=""" & hauteur_titre & """><td width=""" & nb_pixels_largeur & """ valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & _
                     """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(14, Cl_Commun.taille_polices_listes) & _
                     """>" & libelle_classe & IIf(resultat("classe").Equals(System.DBNull.Value), "", resultat("classe").ToString()) & "</font>"
-                res &= "</td></tr>"
+                code_xml &= "</td></tr>"
 
                 'On donne la liste des classes via la table eleves
                 eleves_classe = New TrombinoCommun.Cl_Eleves
@@ -174,7 +174,7 @@ Partial Public Class Form_principale
                 End If
 
                 Dim nombre_eleves_classe As Integer = eleves_classe.Count
-                num_ligne_en_cours = 0
+                num_eleve_page = 0
                 num_colonne_en_cours = 0
                 num_eleve_en_cours = 0
 
@@ -185,23 +185,23 @@ Partial Public Class Form_principale
 
                     If num_colonne_en_cours = 1 Then
 
-                        res &= "<tr height=""" & hauteur_cellule & """>"
+                        code_xml &= "<tr height=""" & hauteur_cellule & """>"
                         num_colonne_en_cours = 1
                     End If
 
-                    num_ligne_en_cours = num_ligne_en_cours + 1
+                    num_eleve_page = num_eleve_page + 1
 
-                    res &= "<td halign=""left"" width=""" & largeur_cellule & """ border-width=""1"">"
+                    code_xml &= "<td halign=""left"" width=""" & largeur_cellule & """ border-width=""1"">"
 
                     'On va construire le contenu de la cellule
                     '2 cellules : 1 pour la photo, 1 pour les infos
-                    res &= "<table width=""100%"">"
+                    code_xml &= "<table width=""100%"">"
 
                     'Première ligne
-                    res &= "<tr height=""" & hauteur_photo & """>"
+                    code_xml &= "<tr height=""" & hauteur_photo & """>"
 
                     'Photo
-                    res &= "<td halign=""center"" valign=""middle"" width=""" & largeur_photo & """>"
+                    code_xml &= "<td halign=""center"" valign=""middle"" width=""" & largeur_photo & """>"
 
                     If est_qualite_normale Then
                         chemin_photo = eleve.get_chemin_photo(Cl_Commun.TypePhoto.Normal, _
@@ -215,163 +215,163 @@ Partial Public Class Form_principale
 
                         image = New System.Drawing.Bitmap(New MemoryStream(File.ReadAllBytes(chemin_photo)))
 
-                        parametres_image = ""
+                        parametres_image_height = ""
                         parametres_image_width = ""
 
                         hauteur_reelle_image = image.Height
                         largeur_reelle_image = image.Width
 
-                        largeur_reelle_photo = largeur_photo
-                        hauteur_reelle_photo = hauteur_photo
+                        largeur_redim = largeur_photo
+                        hauteur_redim = hauteur_photo
 
                         If largeur_reelle_image > largeur_photo Or hauteur_reelle_image > hauteur_photo Then
 
                             If hauteur_photo < hauteur_reelle_image * (largeur_photo / largeur_reelle_image) Then
 
-                                hauteur_reelle_photo = hauteur_photo
-                                largeur_reelle_photo = (largeur_reelle_image * hauteur_reelle_photo) / hauteur_reelle_image
+                                hauteur_redim = hauteur_photo
+                                largeur_redim = (largeur_reelle_image * hauteur_redim) / hauteur_reelle_image
                             ElseIf largeur_photo < largeur_reelle_image * (hauteur_photo / hauteur_reelle_image) Then
 
-                                largeur_reelle_photo = largeur_photo
-                                hauteur_reelle_photo = (hauteur_reelle_image * largeur_reelle_photo) / largeur_reelle_image
+                                largeur_redim = largeur_photo
+                                hauteur_redim = (hauteur_reelle_image * largeur_redim) / largeur_reelle_image
                             ElseIf (largeur_photo / largeur_reelle_image > hauteur_photo / hauteur_reelle_image) Then
 
-                                hauteur_reelle_photo = hauteur_photo
-                                largeur_reelle_photo = (largeur_reelle_image * hauteur_reelle_photo) / hauteur_reelle_image
+                                hauteur_redim = hauteur_photo
+                                largeur_redim = (largeur_reelle_image * hauteur_redim) / hauteur_reelle_image
                             Else
 
-                                largeur_reelle_photo = largeur_photo
-                                hauteur_reelle_photo = (hauteur_reelle_image * largeur_reelle_photo) / largeur_reelle_image
+                                largeur_redim = largeur_photo
+                                hauteur_redim = (hauteur_reelle_image * largeur_redim) / largeur_reelle_image
                             End If
 
-                            parametres_image = "height=""" & hauteur_reelle_photo & """"
-                            parametres_image_width = "width=""" & largeur_reelle_photo & """"
+                            parametres_image_height = "height=""" & hauteur_redim & """"
+                            parametres_image_width = "width=""" & largeur_redim & """"
 
                         End If
 
-                        res &= "<img " & parametres_image & " " & parametres_image_width & " src=""" & chemin_photo & """/>"
+                        code_xml &= "<img " & parametres_image_height & " " & parametres_image_width & " src=""" & chemin_photo & """/>"
 
                     End If
 
-                    res &= "</td>"
+                    code_xml &= "</td>"
 
                     'Infos
-                    res &= "<td halign=""left"" width=""" & largeur_infos_eleve & """>"
+                    code_xml &= "<td halign=""left"" width=""" & largeur_infos_eleve & """>"
 
-                    res &= "<table width=""" & largeur_infos_eleve & """><tr height=""" & hauteur_moitie_1 & """>"
-                    res &= "<td halign=""left"" valign=""top"" width=""" & largeur_infos_eleve / 2 & """>"
-                    res &= "<font font-style=""bold"" family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(9, Cl_Commun.taille_polices_listes) & """>" & eleve.nom & " " & eleve.prenom & "</font></td>"
-                    res &= "<td halign=""right"" valign=""top"" width=""" & largeur_infos_eleve / 2 & """>"
-                    res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>" & eleve.regime & "</font>"
-                    res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>"
-                    res &= eleve.langue1
+                    code_xml &= "<table width=""" & largeur_infos_eleve & """><tr height=""" & hauteur_moitie_1 & """>"
+                    code_xml &= "<td halign=""left"" valign=""top"" width=""" & largeur_infos_eleve / 2 & """>"
+                    code_xml &= "<font font-style=""bold"" family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(9, Cl_Commun.taille_polices_listes) & """>" & eleve.nom & " " & eleve.prenom & "</font></td>"
+                    code_xml &= "<td halign=""right"" valign=""top"" width=""" & largeur_infos_eleve / 2 & """>"
+                    code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>" & eleve.regime & "</font>"
+                    code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>"
+                    code_xml &= eleve.langue1
                     If eleve.langue2 <> "" Then
-                        res &= " - " & eleve.langue2
+                        code_xml &= " - " & eleve.langue2
                     End If
-                    res &= "</font>"
+                    code_xml &= "</font>"
 
                     If eleve.redouble Then
 
-                        res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(9, Cl_Commun.taille_polices_listes) & """ font-color=""white"">.</font>"
-                        res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """ font-color=""white"">.</font>"
-                        res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>"
+                        code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(9, Cl_Commun.taille_polices_listes) & """ font-color=""white"">.</font>"
+                        code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """ font-color=""white"">.</font>"
+                        code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>"
                         If nom_option <> "" Then
-                            res &= eleve.classe & " - "
+                            code_xml &= eleve.classe & " - "
                         End If
-                        res &= Cl_Commun.langue.get_texte("redoubleLibelle") & "</font>"
+                        code_xml &= Cl_Commun.langue.get_texte("redoubleLibelle") & "</font>"
 
                     Else
 
                         If nom_option <> "" Then
 
-                            res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(9, Cl_Commun.taille_polices_listes) & """ font-color=""white"">.</font>"
-                            res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """ font-color=""white"">.</font>"
-                            res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>" & _
+                            code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(9, Cl_Commun.taille_polices_listes) & """ font-color=""white"">.</font>"
+                            code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """ font-color=""white"">.</font>"
+                            code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>" & _
                                 eleve.classe & "</font>"
 
                         End If
 
                     End If
 
-                    res &= "</td><td></td></tr>"
+                    code_xml &= "</td><td></td></tr>"
 
                     'Date de naissance
-                    res &= "<tr height=""" & hauteur_photo - hauteur_moitie_1 - 10 & """>"
-                    res &= "<td halign=""left"" valign=""top"" width=""100%"">"
-                    res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(6, Cl_Commun.taille_polices_listes) & """> " & Cl_Commun.langue.get_texte("ne")
+                    code_xml &= "<tr height=""" & hauteur_photo - hauteur_moitie_1 - 10 & """>"
+                    code_xml &= "<td halign=""left"" valign=""top"" width=""100%"">"
+                    code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(6, Cl_Commun.taille_polices_listes) & """> " & Cl_Commun.langue.get_texte("ne")
 
                     If eleve.sexe_garcon Then
                     Else
-                        res &= "e"
+                        code_xml &= "e"
                     End If
 
-                    res &= " le " & eleve.date_naissance & " "
+                    code_xml &= " le " & eleve.date_naissance & " "
                     If eleve.sexe_garcon Then
-                        res &= "(" & Cl_Commun.langue.get_texte("sexeGarconLibelleCourt") & ")"
+                        code_xml &= "(" & Cl_Commun.langue.get_texte("sexeGarconLibelleCourt") & ")"
                     Else
-                        res &= "(" & Cl_Commun.langue.get_texte("sexeFilleLibelleCourt") & ")"
+                        code_xml &= "(" & Cl_Commun.langue.get_texte("sexeFilleLibelleCourt") & ")"
                     End If
 
                     If Not String.IsNullOrEmpty(eleve.lieu_naissance) Then
-                        res &= " à " & eleve.lieu_naissance
+                        code_xml &= " à " & eleve.lieu_naissance
                     End If
 
-                    res &= "</font>"
+                    code_xml &= "</font>"
 
                     If Not String.IsNullOrEmpty(eleve.formation_origine) Or Not String.IsNullOrEmpty(eleve.etablissement_origine) Or Not String.IsNullOrEmpty(eleve.ville_origine) Then
-                        res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(6, Cl_Commun.taille_polices_listes) & """> " & eleve.formation_origine & " - " & eleve.etablissement_origine & " - " & eleve.ville_origine & "</font>"
+                        code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(6, Cl_Commun.taille_polices_listes) & """> " & eleve.formation_origine & " - " & eleve.etablissement_origine & " - " & eleve.ville_origine & "</font>"
                     End If
 
                     If Not String.IsNullOrEmpty(eleve.nom_responsable_legal) Or Not String.IsNullOrEmpty(eleve.prenom_responsable_legal) Or Not String.IsNullOrEmpty(eleve.csp_responsable_legal) Then
-                        res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """> " & eleve.nom_responsable_legal & " " & eleve.prenom_responsable_legal & " - " & eleve.csp_responsable_legal & "</font>"
+                        code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """> " & eleve.nom_responsable_legal & " " & eleve.prenom_responsable_legal & " - " & eleve.csp_responsable_legal & "</font>"
                     End If
 
                     If Not String.IsNullOrEmpty(eleve.adresse1_responsable_legal) Then
-                        res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """> " & eleve.adresse1_responsable_legal & "</font>"
+                        code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """> " & eleve.adresse1_responsable_legal & "</font>"
                     End If
 
                     If eleve.adresse2_responsable_legal <> "" Then
-                        res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>" & eleve.adresse2_responsable_legal & "</font>"
+                        code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """>" & eleve.adresse2_responsable_legal & "</font>"
                     End If
 
                     If Not String.IsNullOrEmpty(eleve.code_postal_responsable_legal) Or Not String.IsNullOrEmpty(eleve.ville_responsable_legal) Then
-                        res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """> " & eleve.code_postal_responsable_legal & " - " & eleve.ville_responsable_legal & "</font>"
+                        code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """> " & eleve.code_postal_responsable_legal & " - " & eleve.ville_responsable_legal & "</font>"
                     End If
 
-                    res &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """> "
+                    code_xml &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(7, Cl_Commun.taille_polices_listes) & """> "
                     If eleve.tel_domicile_responsable_legal <> "" Then
-                        res &= Cl_Commun.langue.get_texte("diminutifDomicile") & " " & eleve.tel_domicile_responsable_legal
+                        code_xml &= Cl_Commun.langue.get_texte("diminutifDomicile") & " " & eleve.tel_domicile_responsable_legal
                     End If
 
                     If eleve.tel_travail_responsable_legal <> "" Then
-                        If Not res.EndsWith("<font>") Then
-                            res &= " - "
+                        If Not code_xml.EndsWith("<font>") Then
+                            code_xml &= " - "
                         End If
 
-                        res &= Cl_Commun.langue.get_texte("diminutifTravail") & " " & eleve.tel_travail_responsable_legal
+                        code_xml &= Cl_Commun.langue.get_texte("diminutifTravail") & " " & eleve.tel_travail_responsable_legal
                     End If
 
                     If eleve.tel_portable_responsable_legal <> "" Then
-                        If Not res.EndsWith("<font>") Then
-                            res &= " - "
+                        If Not code_xml.EndsWith("<font>") Then
+                            code_xml &= " - "
                         End If
 
-                        res &= Cl_Commun.langue.get_texte("diminutifPortable") & " " & eleve.tel_portable_responsable_legal
+                        code_xml &= Cl_Commun.langue.get_texte("diminutifPortable") & " " & eleve.tel_portable_responsable_legal
                     End If
 
-                    res &= "</font></td></tr></table>"
+                    code_xml &= "</font></td></tr></table>"
 
-                    res &= "</td></tr></table></td>"
+                    code_xml &= "</td></tr></table></td>"
 
 
-                    If num_ligne_en_cours = nb_colonnes * nb_lignes And num_eleve_en_cours <> nombre_eleves_classe Then
-                        num_ligne_en_cours = 0
+                    If num_eleve_page = nb_colonnes * nb_lignes And num_eleve_en_cours <> nombre_eleves_classe Then
+                        num_eleve_page = 0
                         num_colonne_en_cours = 0
 
-                        res &= "</tr>"
-                        res &= "</table>"
+                        code_xml &= "</tr>"
+                        code_xml &= "</table>"
 
-                        res &= titre
+                        code_xml &= entete_etablissement
 
                         If TrombinoCommun.Cl_Commun.infos_application.est_demo Then
 
@@ -380,14 +380,14 @@ Partial Public Class Form_principale
                                 Exit Sub
                             End If
 
-                            res &= "<img height=""" & nb_pixels_hauteur & """ width=""" & nb_pixels_largeur & """ src=""" & Cl_Commun.nom_image_pour_listes & """/>"
+                            code_xml &= "<img height=""" & nb_pixels_hauteur & """ width=""" & nb_pixels_largeur & """ src=""" & Cl_Commun.nom_image_pour_listes & """/>"
 
                         End If
 
-                        res &= "</page>"
+                        code_xml &= "</page>"
 
                         num_page_en_cours = num_page_en_cours + 1
-                        res &= "<page>"
+                        code_xml &= "<page>"
 
                         'Dans le cas démo, on ajoute l'image pour préserver la démo sur la liste
                         If TrombinoCommun.Cl_Commun.infos_application.est_demo Then
@@ -397,34 +397,34 @@ Partial Public Class Form_principale
                                 Exit Sub
                             End If
 
-                            res &= "<img height=""" & nb_pixels_hauteur & """ width=""" & nb_pixels_largeur & """ src=""" & Cl_Commun.nom_image_pour_listes & """/>"
+                            code_xml &= "<img height=""" & nb_pixels_hauteur & """ width=""" & nb_pixels_largeur & """ src=""" & Cl_Commun.nom_image_pour_listes & """/>"
 
                         End If
 
-                        res &= "<table halign=""center"" valign=""top"">"
-                        res &= "<tr height=""" & hauteur_titre & """><td width=""" & nb_pixels_largeur & """ valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & _
+                        code_xml &= "<table halign=""center"" valign=""top"">"
+                        code_xml &= "<tr height=""" & hauteur_titre & """><td width=""" & nb_pixels_largeur & """ valign=""top"" halign=""center""><font font-style=""italic"" family=""" & Cl_Commun.police_listes & _
                         """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(14, Cl_Commun.taille_polices_listes) & _
                         """>" & libelle_classe & IIf(resultat("classe").Equals(System.DBNull.Value), "", resultat("classe").ToString()) & "</font>"
-                        res &= "</td></tr>"
+                        code_xml &= "</td></tr>"
 
                     End If
 
                     'On commence une nouvelle ligne si nécessaire
                     If num_colonne_en_cours = nb_colonnes And num_eleve_en_cours <> nombre_eleves_classe Then
 
-                        res &= "</tr>"
+                        code_xml &= "</tr>"
                         num_colonne_en_cours = 0
                     End If
 
                 Next
 
                 'On ferme la table ouverte
-                If Not res.EndsWith("</page>") Then
-                    res &= "</tr>"
+                If Not code_xml.EndsWith("</page>") Then
+                    code_xml &= "</tr>"
 
-                    res &= "</table>"
+                    code_xml &= "</table>"
 
-                    res &= titre
+                    code_xml &= entete_etablissement
 
                     If TrombinoCommun.Cl_Commun.infos_application.est_demo Then
 
@@ -433,11 +433,11 @@ Partial Public Class Form_principale
                             Exit Sub
                         End If
 
-                        res &= "<img height=""" & nb_pixels_hauteur & """ width=""" & nb_pixels_largeur & """ src=""" & Cl_Commun.nom_image_pour_listes & """/>"
+                        code_xml &= "<img height=""" & nb_pixels_hauteur & """ width=""" & nb_pixels_largeur & """ src=""" & Cl_Commun.nom_image_pour_listes & """/>"
 
                     End If
 
-                    res &= "</page>"
+                    code_xml &= "</page>"
 
                 End If
 
@@ -445,9 +445,9 @@ Partial Public Class Form_principale
 
             resultat.Close()
 
-            res &= "</document>"
+            code_xml &= "</document>"
 
-            Dim objEdition As New TrombinoCommun.XMLReport(res, Cl_Commun.impression_paysage, 0, 0)
+            Dim objEdition As New TrombinoCommun.XMLReport(code_xml, Cl_Commun.impression_paysage, 0, 0)
 
         Catch ex As Exception
             TrombinoCommun.Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurGenerationListeCompleteClasse"), ex.Message, "afficher_liste_classe_complete", Me.Name, True)
