@@ -15,21 +15,21 @@ Partial Public Class Form_principale
             Dim hauteur_ligne_classe As Integer = 35 + TrombinoScolaire.Cl_Commun.taille_polices_listes
             Dim hauteur_en_tete_tableau As Integer = 30 + TrombinoScolaire.Cl_Commun.taille_polices_listes
             Dim hauteur_footer As Integer = 25 + TrombinoScolaire.Cl_Commun.taille_polices_listes
-            Dim largeur_photo As Integer = 100
-            Dim largeur_nom As Integer = 550
+            Dim largeur_nom As Integer = 100
+            Dim largeur_colonnes_pochettes As Integer = 550
             Dim nb_lignes_tableau_eleves As Integer = 20
-            Dim largeur_cases_entete As Integer = CInt(largeur_nom / 7)
+            Dim largeur_cases_entete As Integer = CInt(largeur_colonnes_pochettes / 7)
             If TrombinoScolaire.Cl_Commun.impression_paysage = True Then
                 hauteur_page = TrombinoCommun.Cl_Fonctions.get_nombre_pixels(TrombinoCommun.Cl_Commun.largeur_page_A4_mm)
                 largeur_page = TrombinoCommun.Cl_Fonctions.get_nombre_pixels(TrombinoCommun.Cl_Commun.hauteur_page_A4_mm)
-                largeur_nom = 800
+                largeur_colonnes_pochettes = 800
                 nb_lignes_tableau_eleves = 15
             End If
             Dim nb_lignes_classe_par_page As Integer = 0
             Dim nb_lignes_eleves_par_page As Integer = 0
             Dim hauteur_ligne_eleve As Integer = CInt((hauteur_page - hauteur_ligne_classe - hauteur_en_tete_tableau - hauteur_footer) / nb_lignes_tableau_eleves)
-            Dim largeur_colonne_grande_photo As Integer = largeur_page - largeur_photo - largeur_nom
-            Dim largeur_entete_numero_colonne_photo As Integer = hauteur_ligne_eleve - 2
+            Dim largeur_colonne_grande_photo As Integer = largeur_page - largeur_nom - largeur_colonnes_pochettes
+            Dim hauteur_max_photo As Integer = hauteur_ligne_eleve - 2
 
             Dim avec_entetes_tableau As Boolean = True    'true si la première page rencontrée contient l'en-tête
             Dim requete As String = "SELECT * FROM infos_etablissement;"
@@ -94,7 +94,7 @@ Partial Public Class Form_principale
                         code_html &= "</td></tr>"
 
                         code_html &= "<tr height=""" & hauteur_en_tete_tableau & """>"
-                        code_html &= "<td width=""" & largeur_colonne_grande_photo + largeur_photo & """></td>"
+                        code_html &= "<td width=""" & largeur_colonne_grande_photo + largeur_nom & """></td>"
                         'on crée un en-tête de tableau de pochettes vierge
                         code_html &= "<td border-width=""0"" width=""" & largeur_cases_entete & """>"
                         code_html &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & TrombinoCommun.Cl_Commun.langue.get_texte("pochette") & "</font><font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & TrombinoCommun.Cl_Commun.langue.get_texte("distribueLe") & ":</font>"
@@ -137,46 +137,46 @@ Partial Public Class Form_principale
                     End If
                     If System.IO.File.Exists(chemin_photo) Then
                         Dim bmpsource As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(chemin_photo)))
-                        Dim pic_attributes As String = ""
-                        Dim style As String = ""
+                        Dim attribut_hauteur As String = ""
+                        Dim attribut_largeur As String = ""
                         Dim photo_hauteur As Integer = bmpsource.Height
                         Dim photo_largeur As Integer = bmpsource.Width
                         bmpsource.Dispose()
                         Dim new_width As Integer = largeur_colonne_grande_photo
-                        Dim new_height As Integer = largeur_entete_numero_colonne_photo
+                        Dim new_height As Integer = hauteur_max_photo
 
-                        If (photo_largeur > largeur_colonne_grande_photo) Or (photo_hauteur > largeur_entete_numero_colonne_photo) Then
-                            If largeur_entete_numero_colonne_photo < photo_hauteur * (largeur_colonne_grande_photo / photo_largeur) Then
-                                new_height = largeur_entete_numero_colonne_photo
+                        If (photo_largeur > largeur_colonne_grande_photo) Or (photo_hauteur > hauteur_max_photo) Then
+                            If hauteur_max_photo < photo_hauteur * (largeur_colonne_grande_photo / photo_largeur) Then
+                                new_height = hauteur_max_photo
                                 new_width = CInt(photo_largeur * new_height / photo_hauteur)
-                            ElseIf largeur_colonne_grande_photo < photo_largeur * (largeur_entete_numero_colonne_photo / photo_hauteur) Then
+                            ElseIf largeur_colonne_grande_photo < photo_largeur * (hauteur_max_photo / photo_hauteur) Then
                                 new_width = largeur_colonne_grande_photo
                                 new_height = CInt(photo_hauteur * new_width / photo_largeur)
                             Else
-                                If largeur_colonne_grande_photo / photo_largeur > largeur_entete_numero_colonne_photo / photo_hauteur Then
-                                    new_height = largeur_entete_numero_colonne_photo
+                                If largeur_colonne_grande_photo / photo_largeur > hauteur_max_photo / photo_hauteur Then
+                                    new_height = hauteur_max_photo
                                     new_width = CInt(photo_largeur * new_height / photo_hauteur)
                                 Else
                                     new_width = largeur_colonne_grande_photo
                                     new_height = CInt(photo_hauteur * new_width / photo_largeur)
                                 End If
                             End If
-                            pic_attributes = "height=""" & new_height & """"
-                            style = "width=""" & new_width & """"
+                            attribut_hauteur = "height=""" & new_height & """"
+                            attribut_largeur = "width=""" & new_width & """"
                         End If
-                        code_html &= "<img " & pic_attributes & " " & style & " src=""" & chemin_photo & """/>"
+                        code_html &= "<img " & attribut_hauteur & " " & attribut_largeur & " src=""" & chemin_photo & """/>"
                     End If
                     code_html &= "</td>"
 
                     'ajout du nom et du prénom
-                    code_html &= "<td valign=""top"" border-bottom-width=""1""  width=""" & largeur_photo & """>"
+                    code_html &= "<td valign=""top"" border-bottom-width=""1""  width=""" & largeur_nom & """>"
                     code_html &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & un_eleve.nom & "</font>"
                     code_html &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & un_eleve.prenom & "</font>"
                     code_html &= "<font family=""" & Cl_Commun.police_listes & """ size=""" & TrombinoCommun.Cl_Fonctions.get_taille_police(8, Cl_Commun.taille_polices_listes) & """>" & un_eleve.numero & "</font>"
                     code_html &= "</td>"
 
                     'ajout de la colonne grande
-                    code_html &= "<td border-bottom-width=""1"" width=""" & largeur_nom & """/>"
+                    code_html &= "<td border-bottom-width=""1"" width=""" & largeur_colonnes_pochettes & """/>"
 
                     code_html &= "</tr></table>"
                     code_html &= "</td></tr>"
