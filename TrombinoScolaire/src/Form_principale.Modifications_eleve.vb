@@ -22,7 +22,6 @@ Partial Public Class Form_principale
             Dim req As String
             Dim valeurs_base As List(Of String) = New List(Of String)
             Dim i_valeur As Integer
-            Dim sans_modif = True
 
             'Lecture de l'élève dans la base
             Dim eleve_base_donnees As Cl_Eleve = New Cl_Eleve
@@ -54,7 +53,7 @@ Partial Public Class Form_principale
             ' index, and the first difference asks the user.
             Do While lecteur.Read()
                 For i_valeur = 0 To valeurs_base.Count - 1 Step +1
-                    If CStr(lecteur(i_valeur).ToString()) <> CStr(valeurs_base(i_valeur).ToString()) Then
+                    If lecteur(i_valeur).ToString() <> valeurs_base(i_valeur) Then
                         Dim repdial As Form_MsgBox = New Form_MsgBox(Cl_Commun.langue.get_texte("attentionModificationsNonEnregistrer"), Cl_Commun.langue.get_texte("attention"), Cl_Commun.langue.get_texte("continuer"), Cl_Commun.langue.get_texte("arreter"), "")
                         ' Continue returns True so the caller may go on and drop the changes. Stop
                         ' returns False. Any other answer moves on to the next column.
@@ -68,7 +67,7 @@ Partial Public Class Form_principale
             Loop
             lecteur.Close()
             ' True when no difference prompted the user.
-            Return sans_modif
+            Return True
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurRechercheSiEleveModifie"), ex.Message, "chercher_modifications_eleve", "Cl_Fonctions", True)
             ' An error counts like Stop, so the caller does not discard anything.
