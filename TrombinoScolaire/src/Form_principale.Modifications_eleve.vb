@@ -82,25 +82,25 @@ Partial Public Class Form_principale
         Try
             ' Set when the log must be sent by hand: the user chose manual, the automatic send
             ' returned False, or it threw.
-            Dim auto_manu_echec_auto As Boolean = False
+            Dim envoi_manuel As Boolean = False
 
             Dim repdial As Form_MsgBox = New Form_MsgBox(Cl_Commun.langue.get_texte("typeEnvoiSupportTexte"), Cl_Commun.langue.get_texte("typeEnvoiSupportTitre"), Cl_Commun.langue.get_texte("typeEnvoiSupportAuto"), Cl_Commun.langue.get_texte("typeEnvoiSupportManuel"), "")
             If repdial.boutonClick = Form_MsgBox.bouton1 Then
                 Try
                     If Not Logger.envoyerDebug(Cl_Commun.chemin_fichier_configuration) Then
-                        auto_manu_echec_auto = True
+                        envoi_manuel = True
                     Else
                     End If
                 Catch ex As Exception
                     ' After the error is shown, the manual path still runs, so the user always has
                     ' a way to reach support.
                     Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurEnvoiDebugAuto"), ex.Message, "quitter", Name, True)
-                    auto_manu_echec_auto = True
+                    envoi_manuel = True
                 End Try
             Else
-                auto_manu_echec_auto = True
+                envoi_manuel = True
             End If
-            If auto_manu_echec_auto Then
+            If envoi_manuel Then
                 'bouton2, on envoie manuellement
                 Logger.info("", "", "", Logger.TypeLog.Info)
                 ' The support address goes into the log itself, so the user sees where to send it
