@@ -91,7 +91,7 @@ Public Class Form_modifier_classe
                 Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("saisirClasse"), "modifier_classe_eleve", Me.Name)
             Else
                 ' Mise à jour de la classe de l'élève
-                Dim sSQL As String = "UPDATE eleves SET classe = '" + lst_classes.Text.ToString.Replace("'", "''") + "' WHERE num_auto = " + CStr(num_eleve_modif) + ";"
+                Dim sSQL As String = "UPDATE eleves SET classe = '" + lst_classes.Text.Replace("'", "''") + "' WHERE num_auto = " + CStr(num_eleve_modif) + ";"
                 ' Single quotes in the typed class are doubled to keep the SQL literal intact.
                 ' num_eleve_modif is an Integer, so CStr yields only digits. The typed text may be
                 ' a class not yet in the list, which creates that class for this student.
