@@ -125,8 +125,8 @@ Public Class Form_modifier_classe
             If Cl_Commun.base_eleve Is Nothing Then
                 Cl_Fonctions.affiche_information(Cl_Commun.langue.get_texte("aucuneBDDOuverte"), "remplir_liste_classes", Me.Name)
             Else
-                Dim sql_sg_classes, sClasse As String
-                Dim lecteur_sg_classes As OleDbDataReader
+                Dim sql_classes, sClasse As String
+                Dim lecteur_classes As OleDbDataReader
                 Dim dt_classes As New DataTable
 
                 ' On vide la liste
@@ -137,22 +137,22 @@ Public Class Form_modifier_classe
                 dt_classes.Columns.Add(New DataColumn("Nom", GetType(String)))
 
                 ' Construction de la requête SQL
-                sql_sg_classes = "SELECT DISTINCT classe FROM eleves WHERE classe IS NOT NULL " + _
+                sql_classes = "SELECT DISTINCT classe FROM eleves WHERE classe IS NOT NULL " + _
                                 "UNION SELECT DISTINCT """" FROM eleves WHERE classe IS NULL ORDER BY classe;"
 
                 ' Lecture des données transférées de la base de données
-                lecteur_sg_classes = Cl_Fonctions.ExecuterSQLRetour(Cl_Commun.base_eleve, sql_sg_classes, False)
+                lecteur_classes = Cl_Fonctions.ExecuterSQLRetour(Cl_Commun.base_eleve, sql_classes, False)
 
-                While lecteur_sg_classes.Read()
+                While lecteur_classes.Read()
                     dt_classes.Rows.Add(dt_classes.NewRow())
 
                     ' A NULL class and an empty-string class both appear as
                     ' Cl_Eleve.pas_de_classe. The UNION branch of the query returns "" for
                     ' students with a NULL class, so the empty-string case is what makes that
                     ' entry appear.
-                    If Not lecteur_sg_classes.Item("classe").Equals(System.DBNull.Value) Then
-                        If lecteur_sg_classes.Item("classe").ToString <> "" Then
-                            sClasse = lecteur_sg_classes.Item("classe").ToString
+                    If Not lecteur_classes.Item("classe").Equals(System.DBNull.Value) Then
+                        If lecteur_classes.Item("classe").ToString <> "" Then
+                            sClasse = lecteur_classes.Item("classe").ToString
                         Else
                             sClasse = Cl_Eleve.pas_de_classe
                         End If
@@ -166,7 +166,7 @@ Public Class Form_modifier_classe
                 End While
 
                 ' Fermeture du lecteur
-                lecteur_sg_classes.Close()
+                lecteur_classes.Close()
 
                 ' Affectation de la source de liste et des valeurs à afficher et à mettre
                 ' dans les objets
