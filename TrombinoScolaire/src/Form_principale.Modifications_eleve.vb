@@ -22,7 +22,6 @@ Partial Public Class Form_principale
             Dim req As String
             Dim valeurs_base As List(Of String) = New List(Of String)
             Dim i_valeur As Integer
-            Dim sans_modif = True
 
             'Lecture de l'élève dans la base
             Dim eleve_base_donnees As Cl_Eleve = New Cl_Eleve
@@ -54,7 +53,7 @@ Partial Public Class Form_principale
             ' index, and the first difference asks the user.
             Do While lecteur.Read()
                 For i_valeur = 0 To valeurs_base.Count - 1 Step +1
-                    If CStr(lecteur(i_valeur).ToString()) <> CStr(valeurs_base(i_valeur).ToString()) Then
+                    If lecteur(i_valeur).ToString() <> valeurs_base(i_valeur) Then
                         Dim repdial As Form_MsgBox = New Form_MsgBox(Cl_Commun.langue.get_texte("attentionModificationsNonEnregistrer"), Cl_Commun.langue.get_texte("attention"), Cl_Commun.langue.get_texte("continuer"), Cl_Commun.langue.get_texte("arreter"), "")
                         ' Continue returns True so the caller may go on and drop the changes. Stop
                         ' returns False. Any other answer moves on to the next column.
@@ -68,7 +67,7 @@ Partial Public Class Form_principale
             Loop
             lecteur.Close()
             ' True when no difference prompted the user.
-            Return sans_modif
+            Return True
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurRechercheSiEleveModifie"), ex.Message, "chercher_modifications_eleve", "Cl_Fonctions", True)
             ' An error counts like Stop, so the caller does not discard anything.
@@ -83,25 +82,25 @@ Partial Public Class Form_principale
         Try
             ' Set when the log must be sent by hand: the user chose manual, the automatic send
             ' returned False, or it threw.
-            Dim auto_manu_echec_auto As Boolean = False
+            Dim envoi_manuel As Boolean = False
 
             Dim repdial As Form_MsgBox = New Form_MsgBox(Cl_Commun.langue.get_texte("typeEnvoiSupportTexte"), Cl_Commun.langue.get_texte("typeEnvoiSupportTitre"), Cl_Commun.langue.get_texte("typeEnvoiSupportAuto"), Cl_Commun.langue.get_texte("typeEnvoiSupportManuel"), "")
             If repdial.boutonClick = Form_MsgBox.bouton1 Then
                 Try
                     If Not Logger.envoyerDebug(Cl_Commun.chemin_fichier_configuration) Then
-                        auto_manu_echec_auto = True
+                        envoi_manuel = True
                     Else
                     End If
                 Catch ex As Exception
                     ' After the error is shown, the manual path still runs, so the user always has
                     ' a way to reach support.
                     Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurEnvoiDebugAuto"), ex.Message, "quitter", Name, True)
-                    auto_manu_echec_auto = True
+                    envoi_manuel = True
                 End Try
             Else
-                auto_manu_echec_auto = True
+                envoi_manuel = True
             End If
-            If auto_manu_echec_auto Then
+            If envoi_manuel Then
                 'bouton2, on envoie manuellement
                 Logger.info("", "", "", Logger.TypeLog.Info)
                 ' The support address goes into the log itself, so the user sees where to send it
