@@ -1,12 +1,5 @@
-Imports TrombinoCommun.Fonctions.Chaines
-Imports TrombinoCommun.Fonctions.Images
-Imports TrombinoCommun.Fonctions.OLE
-
 Imports System.IO
 
-Imports excel = Microsoft.Office.Interop.Excel
-Imports ppt = Microsoft.Office.Interop.PowerPoint
-Imports word = Microsoft.Office.Interop.Word
 Imports System.Runtime.InteropServices
 
 Imports OleDb

@@ -5,8 +5,6 @@ Imports TrombinoCommun
 Imports System.Math
 Imports System.Threading
 Imports System.Runtime.InteropServices
-Imports TrombinoCommun.Cl_Fonctions_fermeture
-Imports TrombinoCommun.Cl_Fenetre
 Imports TrombinoCommun.Cl_Fonctions
 Imports TrombinoCommun.Cl_Commun
 
