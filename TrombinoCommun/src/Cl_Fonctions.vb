@@ -1124,7 +1124,6 @@ Public Class Cl_Fonctions
 
             Dim nodeChild As XmlNode
             Dim myNodes As XmlNodeList
-            Dim lin As Integer
             Dim areaFound As Boolean
 
             Dim listOnglets As New List(Of String)

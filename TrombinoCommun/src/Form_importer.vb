@@ -806,8 +806,8 @@ Public Class Form_importer
     ''' </summary>
     Private Function preparer_importation_xlsx() As Boolean
         Try
-            Dim est_fichier_contient_des_donnees, est_ligne_correcte As Boolean
-            Dim i_ligne_courante, i_champ, nbColonnes, taille As Integer
+            Dim est_fichier_contient_des_donnees As Boolean
+            Dim i_ligne_courante, i_champ, nbColonnes As Integer
             Dim classeur As XLWorkbook
             Dim feuille_de_calcul As IXLWorksheet
             Dim champ_valeur As String
@@ -957,9 +957,7 @@ Public Class Form_importer
             Dim reader As OleDbDataReader
             Dim i_champ As Integer
             Dim nom_champ As String
-            Dim numero, nom, prenom, classe As String
-            Dim donnee_transformee As String
-            Dim reponse As Integer
+            Dim numero, nom, prenom As String
 
             access_connexion_lecture = New OleDbConnection
             access_connexion_ecriture = New OleDbConnection
@@ -1075,8 +1073,6 @@ Public Class Form_importer
             Dim nom_champ As String
             Dim separateur As String = Cl_Commun.separateur_csv
             Dim numero, nom, prenom As String
-            Dim donnee_transformee As String
-            Dim reponse As Integer
 
             access_connexion = New OleDbConnection
 

@@ -22,20 +22,17 @@ Partial Public Class Form_principale
             Dim di As DirectoryInfo
             Dim di_photos As DirectoryInfo
             Dim di_fichiers As DirectoryInfo
-            Dim fi As FileInfo
             Dim fi_photos() As FileInfo
             Dim fi_fichiers() As FileInfo
             Dim fi_fichier As FileInfo
             Dim nom_complet_base As String
             Dim nom_court_base As String
-            Dim nom_complet_destination As String
             Dim nom_photo_destination As String
             Dim reader As OleDbDataReader
             Dim requete As String
             Dim nom_etablissement As String = ""
             Dim repertoire_destination As String
             Dim repertoire_photos_destination As String
-            Dim fichier_photo_destination As String
             Dim copie_autorisee As Boolean = False
 
             'Recherche du nom de la base de données dans le répertoire du trombino photos :
