@@ -204,7 +204,7 @@ Public Class Form_importer
                 coch_creer_classe_enseignants.Checked Or _
                 coch_creer_classe_fratries.Checked Then
 
-                Dim eleve_suivant As String
+                Dim numero_eleve_suivant As String
                 Dim libelle_classe_singulier As String
                 Dim libelle_classe_pluriel As String
                 Dim access_connexion As OleDbConnection = Nothing
@@ -212,26 +212,26 @@ Public Class Form_importer
                 access_connexion = Cl_Fonctions.ouvrir_connexion_access(nom_nouvelle_base)
 
                 If coch_creer_classe_personnnel.Checked Then
-                    eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
+                    numero_eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
                     libelle_classe_singulier = Cl_Fonctions.premiere_lettre_majuscule(Cl_Commun.langue.get_texte("personnel"))
                     libelle_classe_pluriel = Cl_Fonctions.premiere_lettre_majuscule(Cl_Commun.langue.get_texte("personnels"))
-                    Dim personnel_suivant As Cl_Eleve = New Cl_Eleve(0, eleve_suivant, String.Empty, String.Empty, libelle_classe_singulier, String.Empty, "01", libelle_classe_pluriel, False, True, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", False)
+                    Dim personnel_suivant As Cl_Eleve = New Cl_Eleve(0, numero_eleve_suivant, String.Empty, String.Empty, libelle_classe_singulier, String.Empty, "01", libelle_classe_pluriel, False, True, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", False)
                     personnel_suivant.Inserer(access_connexion)
                 End If
 
                 If coch_creer_classe_enseignants.Checked Then
-                    eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
+                    numero_eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
                     libelle_classe_singulier = Cl_Fonctions.premiere_lettre_majuscule(Cl_Commun.langue.get_texte("enseignant"))
                     libelle_classe_pluriel = Cl_Fonctions.premiere_lettre_majuscule(Cl_Commun.langue.get_texte("enseignants"))
-                    Dim enseignants_suivant As Cl_Eleve = New Cl_Eleve(0, eleve_suivant, String.Empty, String.Empty, libelle_classe_singulier, String.Empty, "01", libelle_classe_pluriel, False, True, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", False)
+                    Dim enseignants_suivant As Cl_Eleve = New Cl_Eleve(0, numero_eleve_suivant, String.Empty, String.Empty, libelle_classe_singulier, String.Empty, "01", libelle_classe_pluriel, False, True, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", False)
                     enseignants_suivant.Inserer(access_connexion)
                 End If
 
                 If coch_creer_classe_fratries.Checked Then
-                    eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
+                    numero_eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
                     libelle_classe_singulier = Cl_Fonctions.premiere_lettre_majuscule(Cl_Commun.langue.get_texte("fratrie"))
                     libelle_classe_pluriel = Cl_Fonctions.premiere_lettre_majuscule(Cl_Commun.langue.get_texte("fratries"))
-                    Dim fratries_suivant As Cl_Eleve = New Cl_Eleve(0, eleve_suivant, String.Empty, String.Empty, libelle_classe_singulier, String.Empty, "01", libelle_classe_pluriel, False, True, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", False)
+                    Dim fratries_suivant As Cl_Eleve = New Cl_Eleve(0, numero_eleve_suivant, String.Empty, String.Empty, libelle_classe_singulier, String.Empty, "01", libelle_classe_pluriel, False, True, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", False)
                     fratries_suivant.Inserer(access_connexion)
                 End If
 
@@ -1961,7 +1961,7 @@ Public Class Form_importer
         Dim access_connexion As OleDbConnection = Nothing
         Dim reader As OleDbDataReader
         Dim reader_fils As OleDbDataReader
-        Dim eleve_suivant As String
+        Dim numero_eleve_suivant As String
         Dim sql As String
         Try
 
@@ -1975,14 +1975,14 @@ Public Class Form_importer
             While reader.Read
                 ' An empty generated number stops the post-processing and leads to the error
                 ' screen without a message box.
-                eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
-                If eleve_suivant = "" Then
+                numero_eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
+                If numero_eleve_suivant = "" Then
                     importation_ok = False
                     ' A GoTo out of a Try still runs the Finally block, so the connection is
                     ' closed before erreurIFI is reached.
                     GoTo erreurIFI 'GOTO autentique
                 End If
-                sql = "UPDATE eleves SET numero = '" & eleve_suivant & "' WHERE num_auto = " & reader.Item("num_auto").ToString & ";"
+                sql = "UPDATE eleves SET numero = '" & numero_eleve_suivant & "' WHERE num_auto = " & reader.Item("num_auto").ToString & ";"
                 Cl_Fonctions.ExecuterSQL(access_connexion, sql)
             End While
             'Renumérotation des numéros en double
@@ -1995,12 +1995,12 @@ Public Class Form_importer
                 reader_fils = Cl_Fonctions.ExecuterSQLRetour(access_connexion, sql, False)
                 reader_fils.Read()
                 While reader_fils.Read
-                    eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
-                    If eleve_suivant = "" Then
+                    numero_eleve_suivant = Cl_Fonctions.generer_numero_eleve(access_connexion)
+                    If numero_eleve_suivant = "" Then
                         importation_ok = False
                         GoTo erreurIFI 'GOTO autentique
                     End If
-                    sql = "UPDATE eleves SET numero = '" & eleve_suivant & "' WHERE num_auto = " & reader_fils.Item("num_auto").ToString & ";"
+                    sql = "UPDATE eleves SET numero = '" & numero_eleve_suivant & "' WHERE num_auto = " & reader_fils.Item("num_auto").ToString & ";"
                     Cl_Fonctions.ExecuterSQL(access_connexion, sql)
                 End While
             End While
