@@ -885,7 +885,7 @@ Public Class Form_importer
             Dim chemin_temp_commun As String = infos_application.ods_repertoire_extraction
             Dim chemin_xml_commun As String = infos_application.ods_chemin_xml
             Dim lignes As List(Of List(Of String))
-            Dim premieresValeurs As List(Of String)
+            Dim valeurs As List(Of String)
             Dim i_colonne_courante As Integer = 0
             Dim i_ligne_courante As Integer = 0
             Dim champ_valeur As String = ""
@@ -904,10 +904,10 @@ Public Class Form_importer
             Else
                 Me.remplir_datagrid(nbColonnes)
                 For i_ligne_courante = 0 To lignes.Count - 1
-                    premieresValeurs = lignes(i_ligne_courante)
+                    valeurs = lignes(i_ligne_courante)
                     liste_donnees.Rows.Add(liste_donnees.NewRow)
-                    For i_colonne_courante = 0 To premieresValeurs.Count - 1
-                        liste_donnees.Rows(liste_donnees.Rows.Count - 1).Item(i_colonne_courante) = premieresValeurs.Item(i_colonne_courante)
+                    For i_colonne_courante = 0 To valeurs.Count - 1
+                        liste_donnees.Rows(liste_donnees.Rows.Count - 1).Item(i_colonne_courante) = valeurs.Item(i_colonne_courante)
                     Next
                     ' The test runs after the row is added, so rows 0 to NB_LIGNES_ECHANTILLON are
                     ' kept. With the value 6 that is seven rows, one more than the other formats.
