@@ -874,7 +874,7 @@ Partial Public Class Form_principale
                     If resultat_confirmation = MsgBoxResult.Yes Then
                         TrombinoCommun.Logger.info(Me.Name, "supprimer_eleve", "eleve index=" + lst_eleves.SelectedIndex.ToString, TrombinoCommun.Logger.TypeLog.info)
                         ' suppression de l'eleve
-                        Dim index_nouveau_eleve As Integer
+                        Dim index_a_selectionner As Integer
                         ' The database row is removed first, then the student's photos.
                         Dim requete As String = "DELETE FROM eleves WHERE num_auto = " & lst_eleves.SelectedValue & ";"
                         TrombinoCommun.Cl_Fonctions.ExecuterSQL(TrombinoCommun.Cl_Commun.base_eleve, requete)
@@ -884,22 +884,22 @@ Partial Public Class Form_principale
 
                         ' rafraichir la liste des eleves ou des classes si il ne reste plus qu'un eleve dans la liste
                         If lst_eleves.Items.Count = 1 Then
-                            index_nouveau_eleve = lst_classes.SelectedIndex - 1
+                            index_a_selectionner = lst_classes.SelectedIndex - 1
                             ' The index is clamped to 0 so deleting from the first class or the
                             ' first student still selects the first entry.
-                            If index_nouveau_eleve < 0 Then index_nouveau_eleve = 0
+                            If index_a_selectionner < 0 Then index_a_selectionner = 0
 
                             ' rafraichir la liste des classes
                             remplir_liste_classes()
 
                             ' selectionne la classe precedente
-                            If index_nouveau_eleve < lst_classes.Items.Count Then lst_classes.SelectedIndex = index_nouveau_eleve
+                            If index_a_selectionner < lst_classes.Items.Count Then lst_classes.SelectedIndex = index_a_selectionner
                         Else
                             ' Otherwise the previous student is selected. Example: deleting the
                             ' student at index 3 selects index 2. Deleting index 0 keeps index 0,
                             ' which now holds the former second student.
-                            index_nouveau_eleve = lst_eleves.SelectedIndex - 1
-                            If index_nouveau_eleve < 0 Then index_nouveau_eleve = 0
+                            index_a_selectionner = lst_eleves.SelectedIndex - 1
+                            If index_a_selectionner < 0 Then index_a_selectionner = 0
 
                             ' rafraichir la liste des eleves
                             remplir_liste_eleves()
@@ -908,7 +908,7 @@ Partial Public Class Form_principale
                             remplir_liste_eleves_listes()
 
                             ' selectionne l'eleve precedent
-                            If index_nouveau_eleve < lst_eleves.Items.Count Then lst_eleves.SelectedIndex = index_nouveau_eleve
+                            If index_a_selectionner < lst_eleves.Items.Count Then lst_eleves.SelectedIndex = index_a_selectionner
                         End If
                     End If
                 End If
