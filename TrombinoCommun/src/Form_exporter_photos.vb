@@ -1081,7 +1081,7 @@
 
     '####################################################################################################################################################################################
     ' - > Supprimer des photos d'élèves à partir d'un format
-    Public Function supprimer_photos_format(ByVal format_export As String, ByVal repertoire_export As String, ByVal utilise_qualite_normale As Boolean, ByVal numero_eleve As String, ByVal nom_classe As String, ByVal creer_sous_repertoire_par_classe As Boolean) As Boolean
+    Public Function supprimer_photos_format(ByVal format_export As String, ByVal repertoire_export As String, ByVal utilise_qualite_normale As Boolean, ByVal num_auto_eleve As String, ByVal nom_classe As String, ByVal creer_sous_repertoire_par_classe As Boolean) As Boolean
 
         ' Deletes files whose names are rebuilt from the format. Only photo 1 is considered, and
         ' names here take only field values and the text between fields: no leading or trailing
@@ -1124,10 +1124,10 @@
 
                 ' Construire la requete
                 requete_sql = "SELECT num_auto, numero, nom, particule, prenom, classe, date_naissance, numero_photo, numero_ine FROM eleves"
-                ' numero_eleve wins when not empty, then nom_classe; both empty means every pupil.
-                If numero_eleve <> "" Then
-                    requete_sql &= " WHERE num_auto = " & CLng(Val(numero_eleve))
-                    requete_test &= " WHERE num_auto = " & CLng(Val(numero_eleve))
+                ' num_auto_eleve wins when not empty, then nom_classe; both empty means every pupil.
+                If num_auto_eleve <> "" Then
+                    requete_sql &= " WHERE num_auto = " & CLng(Val(num_auto_eleve))
+                    requete_test &= " WHERE num_auto = " & CLng(Val(num_auto_eleve))
                 ElseIf nom_classe <> "" Then
                     requete_sql &= " WHERE classe = '" & Replace(nom_classe, "'", "''") & "'"
                     requete_test &= " WHERE classe = '" & Replace(nom_classe, "'", "''") & "'"
