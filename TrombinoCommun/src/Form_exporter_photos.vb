@@ -1104,7 +1104,7 @@
             Dim crochet_fermant As String = "]"
 
             Dim i As Integer
-            Dim sous_chaine As String
+            Dim nouveau_format_export As String
             Dim porte_champs As String
 
             Dim champs_ok As Boolean = True
@@ -1174,16 +1174,16 @@
                     If IO.File.Exists(chemin_photo) Then
 
                         ' Déclaration des variables
-                        sous_chaine = ""
+                        nouveau_format_export = ""
 
                         ' Remplacer les champs par les valeurs
                         index_crochet_ouvrant = format_export.IndexOf(crochet_ouvrant)
                         While index_crochet_ouvrant >= 0
 
                             ' Remplacer les valeurs
-                            If Not sous_chaine = "" Then
+                            If Not nouveau_format_export = "" Then
                                 ' Il y a une valeure avant 
-                                sous_chaine &= format_export.Substring(index_crochet_fermant + 1, index_crochet_ouvrant - index_crochet_fermant - 1)
+                                nouveau_format_export &= format_export.Substring(index_crochet_fermant + 1, index_crochet_ouvrant - index_crochet_fermant - 1)
                             End If
 
                             ' Trouver l'index du crochet fermant
@@ -1195,7 +1195,7 @@
                             Try
                                 ' est_frere_soeur is not selected here, so that field throws,
                                 ' adds nothing and makes the function return False.
-                                sous_chaine &= reader(porte_champs).ToString
+                                nouveau_format_export &= reader(porte_champs).ToString
                             Catch ex As Exception
                                 champs_ok = False
                             End Try
@@ -1204,7 +1204,7 @@
                         End While
 
                         ' Tester si le nom de l'élève existe
-                        If sous_chaine <> "" Then
+                        If nouveau_format_export <> "" Then
 
                             ' Trouver le chemin de destination pour ce fichier 
                             chemin_repertoire_exp = repertoire_export & "\"
@@ -1221,15 +1221,15 @@
                             End If
 
                             ' Finaliser le chemin de la photo 
-                            chemin_photo_exp = chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(sous_chaine) & Cl_Commun.extension_photos
+                            chemin_photo_exp = chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(nouveau_format_export) & Cl_Commun.extension_photos
 
                             ' Prendre en compte les doublons
                             i = 2
                             ' Walks "(2)", "(3)", … as the export numbers copies, while each exists
                             ' and keeps the last one found; when "(2)" does not exist, the
                             ' unnumbered name is the one deleted.
-                            While IO.File.Exists(chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(sous_chaine) & "(" & i & ")" & Cl_Commun.extension_photos)
-                                chemin_photo_exp = chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(sous_chaine) & "(" & i & ")" & Cl_Commun.extension_photos
+                            While IO.File.Exists(chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(nouveau_format_export) & "(" & i & ")" & Cl_Commun.extension_photos)
+                                chemin_photo_exp = chemin_repertoire_exp & Cl_Fonctions.enlever_caracteres_speciaux(nouveau_format_export) & "(" & i & ")" & Cl_Commun.extension_photos
                                 i += 1
                             End While
 
