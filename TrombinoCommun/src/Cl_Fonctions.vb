@@ -950,8 +950,8 @@ Public Class Cl_Fonctions
                 connexionXls = New OleDbConnection(chaine_connexion)
                 connexionXls.Open()
                 dtSchema = connexionXls.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "table"})
-                For Each nomFeuille As DataRow In dtSchema.Rows
-                    nomFeuilles.Add(nomFeuille("table_name"))
+                For Each ligneSchema As DataRow In dtSchema.Rows
+                    nomFeuilles.Add(ligneSchema("table_name"))
                 Next
                 connexionXls.Close()
             Catch ex As Exception
