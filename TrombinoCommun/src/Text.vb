@@ -46,11 +46,11 @@ Public Class Text
         End If
         myFont = New Font(Me.m_fontFamily, CSng(Me.m_fontSize), myFontStyle)
 
-        Dim myFontColor As XmlNode = node.Attributes.GetNamedItem("font-color")
+        Dim myFontColorNode As XmlNode = node.Attributes.GetNamedItem("font-color")
         ' Black is the default and also the fallback for any colour other than red or white.
         color = Brushes.Black
-        If Not myFontColor Is Nothing Then
-            Select Case myFontColor.Value
+        If Not myFontColorNode Is Nothing Then
+            Select Case myFontColorNode.Value
                 Case "black"
                     color = Brushes.Black
                 Case "red"
