@@ -160,7 +160,7 @@
             pnl_dossiers.Controls.Clear()
 
             If IO.Directory.Exists(Cl_Commun.repertoire_travail) Then
-                Dim iterateur As Integer = 1
+                Dim compteur_position As Integer = 1
 
                 liste_repertoires = get_sous_repertoires_dans_repertoire(repertoire_travail, False)
                 For Each repertoire As String In liste_repertoires
@@ -185,8 +185,8 @@
                     ' Entries are numbered from 1 in the order they are accepted, and skipped
                     ' folders take no number. For folders A (no photos), B and C, B gets 1 and C
                     ' gets 2.
-                    pnl_dossiers.Controls.Add(New Cl_BaseEleve(Me, iterateur, mdb(0).FullName, pnl_dossiers.Width))
-                    iterateur += 1
+                    pnl_dossiers.Controls.Add(New Cl_BaseEleve(Me, compteur_position, mdb(0).FullName, pnl_dossiers.Width))
+                    compteur_position += 1
                 Next
             End If
         Catch ex As Exception
