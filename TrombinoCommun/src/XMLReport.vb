@@ -48,10 +48,10 @@ Public Class XMLReport
         Dim currentElement As Integer = 1
         elements = Nothing
         For Each node As Xml.XmlNode In xmlRoot.ChildNodes
-            Dim oneElement As Object = ElementFactory.NewElement(node)
+            Dim oneElement As TagElement = ElementFactory.NewElement(node)
             If Not oneElement Is Nothing Then
                 ReDim Preserve elements(currentElement - 1)
-                elements(currentElement - 1) = CType(oneElement, TagElement)
+                elements(currentElement - 1) = oneElement
                 currentElement += 1
             End If
         Next
