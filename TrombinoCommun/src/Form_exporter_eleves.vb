@@ -203,48 +203,48 @@ Public Class Form_exporter_eleves
             Dim eleve As Cl_Eleve
             Dim sql As String
 
-            ' créer le fichier xlx.
+            ' créer le fichier xlsx.
             Dim fichierXLS As New ClosedXML.Excel.XLWorkbook()
 
             ' créer la prmeière page.
-            Dim page_xlx As IXLWorksheet = fichierXLS.Worksheets.Add(Cl_Commun.langue.get_texte("nomFeuilleExcel"))
+            Dim page_xlsx As IXLWorksheet = fichierXLS.Worksheets.Add(Cl_Commun.langue.get_texte("nomFeuilleExcel"))
             ' Row 1 holds the headers, and pupils start on row 2.
             Dim ligne_courante As Integer = 1
 
             ' créer les entetes de colonnes en fonction du format
-            page_xlx.Cell(ligne_courante, 1).Value = Cl_Commun.langue.get_texte("numeroLibelle")
-            page_xlx.Cell(ligne_courante, 2).Value = Cl_Commun.langue.get_texte("nomLibelle")
-            page_xlx.Cell(ligne_courante, 3).Value = Cl_Commun.langue.get_texte("prenomLibelle")
-            page_xlx.Cell(ligne_courante, 4).Value = Cl_Commun.langue.get_texte("classeLibelle")
-            page_xlx.Cell(ligne_courante, 5).Value = Cl_Commun.langue.get_texte("dateNaissanceLibelle")
-            page_xlx.Cell(ligne_courante, 6).Value = Cl_Commun.langue.get_texte("sexeLibelle")
+            page_xlsx.Cell(ligne_courante, 1).Value = Cl_Commun.langue.get_texte("numeroLibelle")
+            page_xlsx.Cell(ligne_courante, 2).Value = Cl_Commun.langue.get_texte("nomLibelle")
+            page_xlsx.Cell(ligne_courante, 3).Value = Cl_Commun.langue.get_texte("prenomLibelle")
+            page_xlsx.Cell(ligne_courante, 4).Value = Cl_Commun.langue.get_texte("classeLibelle")
+            page_xlsx.Cell(ligne_courante, 5).Value = Cl_Commun.langue.get_texte("dateNaissanceLibelle")
+            page_xlsx.Cell(ligne_courante, 6).Value = Cl_Commun.langue.get_texte("sexeLibelle")
 
 
             ' Header columns 7 to 27 must stay in the same order as the data columns written for
             ' the full format below.
             If format_export_simple = False Then
                 ' format COMPLET.
-                page_xlx.Cell(ligne_courante, 7).Value = Cl_Commun.langue.get_texte("regimeLibelle")
-                page_xlx.Cell(ligne_courante, 8).Value = Cl_Commun.langue.get_texte("redoubleLibelle")
-                page_xlx.Cell(ligne_courante, 9).Value = Cl_Commun.langue.get_texte("numeroINELibelle")
-                page_xlx.Cell(ligne_courante, 10).Value = Cl_Commun.langue.get_texte("lieuNaissanceLibelle")
-                page_xlx.Cell(ligne_courante, 11).Value = Cl_Commun.langue.get_texte("langue1Libelle")
-                page_xlx.Cell(ligne_courante, 12).Value = Cl_Commun.langue.get_texte("langue2Libelle")
-                page_xlx.Cell(ligne_courante, 13).Value = Cl_Commun.langue.get_texte("option1Libelle")
-                page_xlx.Cell(ligne_courante, 14).Value = Cl_Commun.langue.get_texte("option2Libelle")
-                page_xlx.Cell(ligne_courante, 15).Value = Cl_Commun.langue.get_texte("etablissementOrigineLibelle")
-                page_xlx.Cell(ligne_courante, 16).Value = Cl_Commun.langue.get_texte("villeOrigineLibelle")
-                page_xlx.Cell(ligne_courante, 17).Value = Cl_Commun.langue.get_texte("formationOrigineLibelle")
-                page_xlx.Cell(ligne_courante, 18).Value = Cl_Commun.langue.get_texte("nomRLLibelle")
-                page_xlx.Cell(ligne_courante, 19).Value = Cl_Commun.langue.get_texte("prenomRLLibelle")
-                page_xlx.Cell(ligne_courante, 20).Value = Cl_Commun.langue.get_texte("CSPRLLibelle")
-                page_xlx.Cell(ligne_courante, 21).Value = Cl_Commun.langue.get_texte("adresse1RLLibelle")
-                page_xlx.Cell(ligne_courante, 22).Value = Cl_Commun.langue.get_texte("adresse2RLLibelle2")
-                page_xlx.Cell(ligne_courante, 23).Value = Cl_Commun.langue.get_texte("codePostalRLLibelle")
-                page_xlx.Cell(ligne_courante, 24).Value = Cl_Commun.langue.get_texte("villeRLLibelle")
-                page_xlx.Cell(ligne_courante, 25).Value = Cl_Commun.langue.get_texte("telDomicileRLLibelle")
-                page_xlx.Cell(ligne_courante, 26).Value = Cl_Commun.langue.get_texte("telTravailRLLibelle")
-                page_xlx.Cell(ligne_courante, 27).Value = Cl_Commun.langue.get_texte("telPortableRLLibelle")
+                page_xlsx.Cell(ligne_courante, 7).Value = Cl_Commun.langue.get_texte("regimeLibelle")
+                page_xlsx.Cell(ligne_courante, 8).Value = Cl_Commun.langue.get_texte("redoubleLibelle")
+                page_xlsx.Cell(ligne_courante, 9).Value = Cl_Commun.langue.get_texte("numeroINELibelle")
+                page_xlsx.Cell(ligne_courante, 10).Value = Cl_Commun.langue.get_texte("lieuNaissanceLibelle")
+                page_xlsx.Cell(ligne_courante, 11).Value = Cl_Commun.langue.get_texte("langue1Libelle")
+                page_xlsx.Cell(ligne_courante, 12).Value = Cl_Commun.langue.get_texte("langue2Libelle")
+                page_xlsx.Cell(ligne_courante, 13).Value = Cl_Commun.langue.get_texte("option1Libelle")
+                page_xlsx.Cell(ligne_courante, 14).Value = Cl_Commun.langue.get_texte("option2Libelle")
+                page_xlsx.Cell(ligne_courante, 15).Value = Cl_Commun.langue.get_texte("etablissementOrigineLibelle")
+                page_xlsx.Cell(ligne_courante, 16).Value = Cl_Commun.langue.get_texte("villeOrigineLibelle")
+                page_xlsx.Cell(ligne_courante, 17).Value = Cl_Commun.langue.get_texte("formationOrigineLibelle")
+                page_xlsx.Cell(ligne_courante, 18).Value = Cl_Commun.langue.get_texte("nomRLLibelle")
+                page_xlsx.Cell(ligne_courante, 19).Value = Cl_Commun.langue.get_texte("prenomRLLibelle")
+                page_xlsx.Cell(ligne_courante, 20).Value = Cl_Commun.langue.get_texte("CSPRLLibelle")
+                page_xlsx.Cell(ligne_courante, 21).Value = Cl_Commun.langue.get_texte("adresse1RLLibelle")
+                page_xlsx.Cell(ligne_courante, 22).Value = Cl_Commun.langue.get_texte("adresse2RLLibelle2")
+                page_xlsx.Cell(ligne_courante, 23).Value = Cl_Commun.langue.get_texte("codePostalRLLibelle")
+                page_xlsx.Cell(ligne_courante, 24).Value = Cl_Commun.langue.get_texte("villeRLLibelle")
+                page_xlsx.Cell(ligne_courante, 25).Value = Cl_Commun.langue.get_texte("telDomicileRLLibelle")
+                page_xlsx.Cell(ligne_courante, 26).Value = Cl_Commun.langue.get_texte("telTravailRLLibelle")
+                page_xlsx.Cell(ligne_courante, 27).Value = Cl_Commun.langue.get_texte("telPortableRLLibelle")
             End If
 
             ' construire le SQL.
@@ -277,39 +277,39 @@ Public Class Form_exporter_eleves
                 eleve.Charger(Long.Parse(dataReader("num_auto").ToString), Cl_Commun.base_eleve)
 
                 ' ajoute la ligne.
-                page_xlx.Cell(ligne_courante, 1).Value = eleve.numero
-                page_xlx.Cell(ligne_courante, 2).Value = eleve.nom
-                page_xlx.Cell(ligne_courante, 3).Value = eleve.prenom
-                page_xlx.Cell(ligne_courante, 4).Value = eleve.classe
+                page_xlsx.Cell(ligne_courante, 1).Value = eleve.numero
+                page_xlsx.Cell(ligne_courante, 2).Value = eleve.nom
+                page_xlsx.Cell(ligne_courante, 3).Value = eleve.prenom
+                page_xlsx.Cell(ligne_courante, 4).Value = eleve.classe
                 ' The birth date is written as text using French culture, whatever language the
                 ' interface uses.
-                page_xlx.Cell(ligne_courante, 5).Value = eleve.date_naissance.ToString(New System.Globalization.CultureInfo("fr-fr"))
-                page_xlx.Cell(ligne_courante, 6).Value = CStr(IIf(eleve.sexe_garcon, Cl_Commun.langue.get_texte("sexeGarconLibelle"), Cl_Commun.langue.get_texte("sexeFilleLibelle")))
+                page_xlsx.Cell(ligne_courante, 5).Value = eleve.date_naissance.ToString(New System.Globalization.CultureInfo("fr-fr"))
+                page_xlsx.Cell(ligne_courante, 6).Value = CStr(IIf(eleve.sexe_garcon, Cl_Commun.langue.get_texte("sexeGarconLibelle"), Cl_Commun.langue.get_texte("sexeFilleLibelle")))
 
                 If format_export_simple = False Then
                     ' format COMPLET.
-                    page_xlx.Cell(ligne_courante, 7).Value = eleve.regime
+                    page_xlsx.Cell(ligne_courante, 7).Value = eleve.regime
                     ' Pupils who are not repeating get an empty cell rather than a "no" value.
-                    page_xlx.Cell(ligne_courante, 8).Value = CStr(IIf(eleve.redouble, Cl_Commun.langue.get_texte("valeurRedouble2"), String.Empty))
-                    page_xlx.Cell(ligne_courante, 9).Value = eleve.numero_ine
-                    page_xlx.Cell(ligne_courante, 10).Value = eleve.lieu_naissance
-                    page_xlx.Cell(ligne_courante, 11).Value = eleve.langue1
-                    page_xlx.Cell(ligne_courante, 12).Value = eleve.langue2
-                    page_xlx.Cell(ligne_courante, 13).Value = eleve.option1
-                    page_xlx.Cell(ligne_courante, 14).Value = eleve.option2
-                    page_xlx.Cell(ligne_courante, 15).Value = eleve.etablissement_origine
-                    page_xlx.Cell(ligne_courante, 16).Value = eleve.ville_origine
-                    page_xlx.Cell(ligne_courante, 17).Value = eleve.formation_origine
-                    page_xlx.Cell(ligne_courante, 18).Value = eleve.nom_responsable_legal
-                    page_xlx.Cell(ligne_courante, 19).Value = eleve.prenom_responsable_legal
-                    page_xlx.Cell(ligne_courante, 20).Value = eleve.csp_responsable_legal
-                    page_xlx.Cell(ligne_courante, 21).Value = eleve.adresse1_responsable_legal
-                    page_xlx.Cell(ligne_courante, 22).Value = eleve.adresse2_responsable_legal
-                    page_xlx.Cell(ligne_courante, 23).Value = eleve.code_postal_responsable_legal
-                    page_xlx.Cell(ligne_courante, 24).Value = eleve.ville_responsable_legal
-                    page_xlx.Cell(ligne_courante, 25).Value = eleve.tel_domicile_responsable_legal
-                    page_xlx.Cell(ligne_courante, 26).Value = eleve.tel_travail_responsable_legal
-                    page_xlx.Cell(ligne_courante, 27).Value = eleve.tel_portable_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 8).Value = CStr(IIf(eleve.redouble, Cl_Commun.langue.get_texte("valeurRedouble2"), String.Empty))
+                    page_xlsx.Cell(ligne_courante, 9).Value = eleve.numero_ine
+                    page_xlsx.Cell(ligne_courante, 10).Value = eleve.lieu_naissance
+                    page_xlsx.Cell(ligne_courante, 11).Value = eleve.langue1
+                    page_xlsx.Cell(ligne_courante, 12).Value = eleve.langue2
+                    page_xlsx.Cell(ligne_courante, 13).Value = eleve.option1
+                    page_xlsx.Cell(ligne_courante, 14).Value = eleve.option2
+                    page_xlsx.Cell(ligne_courante, 15).Value = eleve.etablissement_origine
+                    page_xlsx.Cell(ligne_courante, 16).Value = eleve.ville_origine
+                    page_xlsx.Cell(ligne_courante, 17).Value = eleve.formation_origine
+                    page_xlsx.Cell(ligne_courante, 18).Value = eleve.nom_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 19).Value = eleve.prenom_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 20).Value = eleve.csp_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 21).Value = eleve.adresse1_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 22).Value = eleve.adresse2_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 23).Value = eleve.code_postal_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 24).Value = eleve.ville_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 25).Value = eleve.tel_domicile_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 26).Value = eleve.tel_travail_responsable_legal
+                    page_xlsx.Cell(ligne_courante, 27).Value = eleve.tel_portable_responsable_legal
 
                 End If
             End While
