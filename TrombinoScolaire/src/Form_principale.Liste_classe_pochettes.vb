@@ -26,7 +26,7 @@ Partial Public Class Form_principale
                 nb_lignes_tableau_eleves = 15
             End If
             Dim nb_lignes_classe_par_page As Integer = 0
-            Dim nb_lignes_eleves_par_page As Integer = 0
+            Dim num_ligne_eleve_page As Integer = 0
             Dim hauteur_ligne_eleve As Integer = CInt((hauteur_page - hauteur_ligne_classe - hauteur_en_tete_tableau - hauteur_footer) / nb_lignes_tableau_eleves)
             Dim largeur_colonne_grande_photo As Integer = largeur_page - largeur_nom - largeur_colonnes_pochettes
             Dim hauteur_max_photo As Integer = hauteur_ligne_eleve - 2
@@ -66,7 +66,7 @@ Partial Public Class Form_principale
             While reader.Read
 
                 'on ajoute l'en-tête du tableau de la liste
-                nb_lignes_eleves_par_page = 1
+                num_ligne_eleve_page = 1
                 Dim les_eleves As New Cl_Eleves
                 Dim un_eleve As New Cl_Eleve
                 If Not String.IsNullOrEmpty(nom_option) Then
@@ -83,7 +83,7 @@ Partial Public Class Form_principale
 
                 For Each un_eleve In les_eleves
 
-                    If nb_lignes_eleves_par_page = 1 Then
+                    If num_ligne_eleve_page = 1 Then
 
                         code_html &= "<page>"
                         'pour chaque page, on ajoute un en-tête tableau
@@ -181,7 +181,7 @@ Partial Public Class Form_principale
                     code_html &= "</tr></table>"
                     code_html &= "</td></tr>"
 
-                    If nb_lignes_eleves_par_page = nb_lignes_tableau_eleves Then
+                    If num_ligne_eleve_page = nb_lignes_tableau_eleves Then
                         'on ajoute le footer au tableau 
                         code_html &= "</table>"
                         code_html &= footer
@@ -196,10 +196,10 @@ Partial Public Class Form_principale
                             code_html &= pied_image
                         End If
                         code_html &= "</page>"
-                        nb_lignes_eleves_par_page = 1 'on remet le compteur à 1 pour la page suivante
+                        num_ligne_eleve_page = 1 'on remet le compteur à 1 pour la page suivante
 
                     Else
-                        nb_lignes_eleves_par_page += 1 'on incrémente le compteur
+                        num_ligne_eleve_page += 1 'on incrémente le compteur
                     End If 'fin du test de fin de page
                 Next
 
