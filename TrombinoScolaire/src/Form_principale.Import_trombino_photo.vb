@@ -76,11 +76,11 @@ Partial Public Class Form_principale
             ' path separator.
             repertoire_photos_destination = repertoire_destination & Cl_Commun.repertoire_photos
             If Directory.Exists(repertoire_destination) Then 'le répertoire existe déjà ...
-                Dim fm As Form_MsgBox = New Form_MsgBox(Cl_Commun.langue.get_texte("repertoireDestinationDonnees") & " (" & repertoire_destination & ") " & Cl_Commun.langue.get_texte("repertoireExisteDeja") & ControlChars.NewLine & " " & Cl_Commun.langue.get_texte("vouloirRajouterPhotosTP"), Cl_Commun.langue.get_texte("donneesExistante"), Cl_Commun.langue.get_texte("rajouter"), Cl_Commun.langue.get_texte("vider"), Cl_Commun.langue.get_texte("renommer"))
+                Dim message_box As Form_MsgBox = New Form_MsgBox(Cl_Commun.langue.get_texte("repertoireDestinationDonnees") & " (" & repertoire_destination & ") " & Cl_Commun.langue.get_texte("repertoireExisteDeja") & ControlChars.NewLine & " " & Cl_Commun.langue.get_texte("vouloirRajouterPhotosTP"), Cl_Commun.langue.get_texte("donneesExistante"), Cl_Commun.langue.get_texte("rajouter"), Cl_Commun.langue.get_texte("vider"), Cl_Commun.langue.get_texte("renommer"))
                 ' Button 1 (add) deletes only the .mdb files and keeps the existing photos. If the
                 ' dialog closes without any of the three buttons, copie_autorisee stays False and
                 ' nothing is copied.
-                If fm.boutonClick = Form_MsgBox.bouton1 Then
+                If message_box.boutonClick = Form_MsgBox.bouton1 Then
                     'on supprime le fichier de base de données :
                     di_fichiers = New DirectoryInfo(repertoire_destination)
                     fi_fichiers = di_fichiers.GetFiles("*.mdb")
@@ -92,7 +92,7 @@ Partial Public Class Form_principale
                         Cl_Fonctions.creer_repertoire(repertoire_destination & Cl_Commun.repertoire_photos)
                     End If
                     copie_autorisee = True
-                ElseIf fm.boutonClick = Form_MsgBox.bouton2 Then
+                ElseIf message_box.boutonClick = Form_MsgBox.bouton2 Then
                     'on supprime le répertoire et on le crée :
                     System.IO.Directory.Delete(repertoire_destination, True)
                     ' Delete with True removes the whole tree, photos included, so both folders
@@ -100,7 +100,7 @@ Partial Public Class Form_principale
                     Cl_Fonctions.creer_repertoire(repertoire_destination)
                     Cl_Fonctions.creer_repertoire(repertoire_photos_destination)
                     copie_autorisee = True
-                ElseIf fm.boutonClick = Form_MsgBox.bouton3 Then
+                ElseIf message_box.boutonClick = Form_MsgBox.bouton3 Then
                     'on renomme le répertoire
                     Dim nom_sauvegarde_anterieur As String
                     ' The InputBox returns an empty string on Cancel as well as on empty input.
