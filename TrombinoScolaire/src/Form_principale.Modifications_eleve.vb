@@ -17,7 +17,6 @@ Partial Public Class Form_principale
     ''' <returns></returns>
     Public Shared Function chercher_modifications_eleve() As Boolean
         Try
-            Dim base_utilisee As OleDbConnection
             Dim lecteur As OleDbDataReader
             Dim req As String
             Dim valeurs_base As List(Of String) = New List(Of String)
@@ -32,8 +31,7 @@ Partial Public Class Form_principale
             ' Only the parsed Long is put into the SQL text, so nothing but digits from the
             ' selection reaches the query.
             req = "SELECT * FROM eleves WHERE num_auto = " & Long.Parse(CStr(Form_principale.lst_eleves.SelectedValue)) & " "
-            base_utilisee = Cl_Commun.base_eleve
-            lecteur = Cl_Fonctions.ExecuterSQLRetour(base_utilisee, req, False)
+            lecteur = Cl_Fonctions.ExecuterSQLRetour(Cl_Commun.base_eleve, req, False)
 
             'Lecture des infos de l'élève en cours
             ' particule and est_frere_soeur are not on the form, so they keep the base's values.
