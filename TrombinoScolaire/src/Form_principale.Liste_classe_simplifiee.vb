@@ -25,7 +25,6 @@ Partial Public Class Form_principale
 
             Dim hauteur_titre_liste As Integer = 35 + Cl_Commun.taille_polices_listes
             Dim hauteur_entete_liste As Integer = 30 + Cl_Commun.taille_polices_listes
-            Dim hauteur_nom As Integer = Cl_Commun.hauteur_nom
 
             Dim marge_cadre_eleve As Integer = 4
 
