@@ -87,25 +87,25 @@ Imports System.IO
                             'calculer la dimension de la photo
                             Dim largeur_calculee As Integer
                             Dim hauteur_calculee As Integer
-                            ' With no rotation, width and height are swapped before fitting; with
-                            ' a rotation they are used as-is.
+                            ' With a rotation, width and height are swapped before fitting; with
+                            ' no rotation they are used as-is.
                             If Me.rotation_photo <> 0 Then
-                                largeur_calculee = bm.Width
-                                hauteur_calculee = bm.Height
-                            Else
                                 largeur_calculee = bm.Height
                                 hauteur_calculee = bm.Width
+                            Else
+                                largeur_calculee = bm.Width
+                                hauteur_calculee = bm.Height
                             End If
 
                             ' Example with a 100 frame, no rotation and a 300x400 photo: the
-                            ' calculated width is 400 and the height 300, so Width becomes 75 and
+                            ' calculated width is 300 and the height 400, so Width becomes 75 and
                             ' Left becomes CInt(12.5), which is 12 with banker's rounding.
-                            If hauteur_calculee > largeur_calculee Then
-                                Me.image.Height = CInt(largeur_calculee / hauteur_calculee * COTE_CADRE_IMAGE)
-                                Me.image.Top = CInt((COTE_CADRE_IMAGE - largeur_calculee / hauteur_calculee * COTE_CADRE_IMAGE) / 2)
-                            ElseIf largeur_calculee > hauteur_calculee Then
-                                Me.image.Width = CInt(hauteur_calculee / largeur_calculee * COTE_CADRE_IMAGE)
-                                Me.image.Left = CInt((COTE_CADRE_IMAGE - hauteur_calculee / largeur_calculee * COTE_CADRE_IMAGE) / 2)
+                            If largeur_calculee > hauteur_calculee Then
+                                Me.image.Height = CInt(hauteur_calculee / largeur_calculee * COTE_CADRE_IMAGE)
+                                Me.image.Top = CInt((COTE_CADRE_IMAGE - hauteur_calculee / largeur_calculee * COTE_CADRE_IMAGE) / 2)
+                            ElseIf hauteur_calculee > largeur_calculee Then
+                                Me.image.Width = CInt(largeur_calculee / hauteur_calculee * COTE_CADRE_IMAGE)
+                                Me.image.Left = CInt((COTE_CADRE_IMAGE - largeur_calculee / hauteur_calculee * COTE_CADRE_IMAGE) / 2)
                             ElseIf largeur_calculee = hauteur_calculee Then
                                 Me.image.Top = 0
                                 Me.image.Left = 0
