@@ -114,30 +114,30 @@ Public Class Cl_BaseEleve : Inherits System.Windows.Forms.Panel
         Me.image.SizeMode = PictureBoxSizeMode.CenterImage
         Me.image.Location = New Point(0, 0)
 
-        largeur_panel_effective = (largeur_image + 2 * marge_panel) + marge_texte
-        total_largeur_panel = (largeur_image + 2 * marge_panel)
+        total_largeur_panel = (largeur_image + 2 * marge_panel) + marge_texte
+        largeur_panel_effective = (largeur_image + 2 * marge_panel)
 
         total_hauteur_panel = (largeur_image + largeur_icone + 2 * marge_image + espacement)
         hauteur_panel_effective = (largeur_image + largeur_icone + 2 * marge_image)
 
-        ' Example with a 48 px icon: effective width 48+2+6=56, row step 48+52+2+8=110. In a 300
+        ' Example with a 48 px icon: total width 48+2+6=56, row step 48+52+2+8=110. In a 300
         ' px panel, Int(300/56)=5 icons fit, so position 6 gives x=288, wraps to x=8, y=118.
-        compteur_position_px = position_x_panel + (compteur_position - 1) * largeur_panel_effective
+        compteur_position_px = position_x_panel + (compteur_position - 1) * total_largeur_panel
         compteur_position_py = position_y_panel
-        ' Requires largeur_panel to be at least largeur_panel_effective. Otherwise this is 0 and
+        ' Requires largeur_panel to be at least total_largeur_panel. Otherwise this is 0 and
         ' the loop below cannot move x back.
-        Dim nb_icones_par_ligne As Integer = Int(largeur_panel / largeur_panel_effective)
+        Dim nb_icones_par_ligne As Integer = Int(largeur_panel / total_largeur_panel)
 
 
-        While compteur_position_px + largeur_panel_effective > largeur_panel
+        While compteur_position_px + total_largeur_panel > largeur_panel
             'ligne suivante
-            compteur_position_px -= largeur_panel_effective * nb_icones_par_ligne
+            compteur_position_px -= total_largeur_panel * nb_icones_par_ligne
             compteur_position_py += total_hauteur_panel
         End While
 
         Me.BorderStyle = BorderStyle.None
         ' The height leaves out espacement, so the gap between rows comes only from the row step.
-        Me.Size = New System.Drawing.Size(total_largeur_panel, hauteur_panel_effective)
+        Me.Size = New System.Drawing.Size(largeur_panel_effective, hauteur_panel_effective)
         Me.Location = New Point(compteur_position_px, compteur_position_py)
 
         Dim fich As New FileInfo(chemin_base_de_donnees)
