@@ -176,7 +176,7 @@ Imports System.IO
         Dim champs_brut As String
 
         Dim est_champsLibre As Boolean = False
-        Dim chaine_temp As String = ""
+        Dim texte_libre As String = ""
         Dim champs_modifie As String = ""
 
         Try
@@ -212,10 +212,10 @@ Imports System.IO
                     ' between fields falls back to "".
                     Try
                         'on récupère le texte qui n'a pas été récupéré auparavant, qui par exemple peut avoir lieu quand l'utilisateur a séparé avec '-'
-                        chaine_temp = chaine.Substring(index_crochet_2 + 1, index_crochet_1 - index_crochet_2 - 1)
+                        texte_libre = chaine.Substring(index_crochet_2 + 1, index_crochet_1 - index_crochet_2 - 1)
 
                     Catch ex As Exception
-                        chaine_temp = ""
+                        texte_libre = ""
                     End Try
                 End If
 
@@ -245,7 +245,7 @@ Imports System.IO
 
                 ' Example: "x[A]-[B]y" builds "[A']-[B']" here, then the line below gives
                 ' "x[A']-[B']y", where A' and B' are the mapped names.
-                champs_modifie = champs_modifie & "[" & champs_brut & "]" & chaine_temp
+                champs_modifie = champs_modifie & "[" & champs_brut & "]" & texte_libre
 
             Loop
 
