@@ -134,7 +134,7 @@ Public Class Logger
     ''' file and returns the zip path. Returns an empty string on any failure.
     ''' </summary>
     Public Shared Function genererFichierArborescence() As String
-        Dim fichier_sauvegardes As IO.StreamWriter = Nothing
+        Dim fichier_arborescence As IO.StreamWriter = Nothing
         Try
             Dim nom_fichier_temporaire As String = "arborescense.log"
             Dim fichier_temporaire As String
@@ -150,12 +150,12 @@ Public Class Logger
             End If
 
             ' Initialisation du fichier.
-            fichier_sauvegardes = IO.File.CreateText(fichier_temporaire)
+            fichier_arborescence = IO.File.CreateText(fichier_temporaire)
 
             repertoires.Add(Cl_Commun.repertoire_travail)
             repertoires.AddRange(Cl_Fonctions.get_sous_repertoires_dans_repertoire(Cl_Commun.repertoire_travail, True))
 
-            Dim tabReplacement As String
+            Dim indentation As String
             Dim nbTabs As Integer
             ' Counted on the root with its trailing backslash, as the loop below writes it.
             Dim nbOccurenceRepertoireRacine As Integer = Cl_Fonctions.nb_occurence(Cl_Commun.repertoire_travail.TrimEnd("\"c) & "\", "\")
@@ -171,21 +171,21 @@ Public Class Logger
                 nbTabs = Cl_Fonctions.nb_occurence(repertoire_courant, "\")
                 ' Indentation is the backslash depth relative to the root, so each folder level
                 ' adds one tab.
-                tabReplacement = String.Empty.PadLeft(nbTabs - nbOccurenceRepertoireRacine, Chr(9))
-                fichier_sauvegardes.WriteLine(tabReplacement & repertoire_courant)
+                indentation = String.Empty.PadLeft(nbTabs - nbOccurenceRepertoireRacine, Chr(9))
+                fichier_arborescence.WriteLine(indentation & repertoire_courant)
 
                 explorateur_repertoire = New System.IO.DirectoryInfo(repertoire_courant)
                 fichiers_existants = explorateur_repertoire.GetFiles()
                 ' Files are listed one tab deeper than their folder.
-                tabReplacement &= vbTab
+                indentation &= vbTab
                 For Each fichier_courant In fichiers_existants
-                    fichier_sauvegardes.WriteLine(tabReplacement & fichier_courant.Name)
+                    fichier_arborescence.WriteLine(indentation & fichier_courant.Name)
                 Next
             Next
 
             ' Marks that the listing was written to the end.
-            fichier_sauvegardes.WriteLine("-FIN-")
-            fichier_sauvegardes.Close()
+            fichier_arborescence.WriteLine("-FIN-")
+            fichier_arborescence.Close()
 
 
             ' Removed first so the archive holds only the new listing.
@@ -206,7 +206,7 @@ Public Class Logger
             Return fichier_temporaire & ".zip"
         Catch ex As Exception
             ' The listing file is released, so the next call can delete it.
-            If fichier_sauvegardes IsNot Nothing Then fichier_sauvegardes.Close()
+            If fichier_arborescence IsNot Nothing Then fichier_arborescence.Close()
             Return String.Empty
         End Try
     End Function
