@@ -801,7 +801,7 @@ Imports System.Runtime.InteropServices
     'Renomme les photos associees a l'eleve en cours
     Public Sub renommer_photos(ByVal nouveau_eleve As Cl_Eleve)
         Dim anciennes_photos As ArrayList
-        Dim photo_en_cours As String
+        Dim nouveau_nom_photo As String
         Try
             ' Only Normal and Reduit photos are renamed; Miniature files keep the old numero.
             anciennes_photos = get_toutes_photos(TypePhoto.Normal)
@@ -809,10 +809,10 @@ Imports System.Runtime.InteropServices
             For Each photo As FileInfo In anciennes_photos
                 ' Replaces every occurrence of "numero-" in the file name, for example "123-1"
                 ' becomes "456-1" when the new numero is "456".
-                photo_en_cours = photo.Name.Replace(numero & "-", nouveau_eleve.numero & "-")
+                nouveau_nom_photo = photo.Name.Replace(numero & "-", nouveau_eleve.numero & "-")
                 ' A failed rename, for example when the target already exists, stops the loop.
                 ' Files renamed before it stay renamed.
-                Rename(photo.FullName, photo.DirectoryName & "\" & photo_en_cours)
+                Rename(photo.FullName, photo.DirectoryName & "\" & nouveau_nom_photo)
             Next
         Catch ex As Exception
             affiche_erreur(langue.get_texte("erreurRenommerPhotoEleve") & " " & numero, ex.Message, "renommer_photos", name, True)
