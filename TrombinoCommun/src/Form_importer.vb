@@ -162,10 +162,9 @@ Public Class Form_importer
             Else
                 afficher_panel(True, False, False, False)
             End If
-            ' Saves the current Jet 4.0 Excel TypeGuessRows value so that annuler,
-            ' fermer_importation_ok and the end of choisir_type_importation_preparation can put it
-            ' back. It then sets the value to 0, which widens the rows Jet scans to guess each
-            ' column's type.
+            ' Saves the current Jet 4.0 Excel TypeGuessRows value so that the end of
+            ' choisir_type_importation_preparation can put it back. It then sets the value to 0,
+            ' which widens the rows Jet scans to guess each column's type.
             Cl_BaseDeRegistre.ReadValueStr(Cl_BaseDeRegistre.HKeyLocalMachine, "SOFTWARE\Microsoft\Jet\4.0\Engines\Excel", "TypeGuessRows", typeGuessRows)
             Cl_BaseDeRegistre.WriteDoubleValue(Cl_BaseDeRegistre.HKeyLocalMachine, "SOFTWARE\Microsoft\Jet\4.0\Engines\Excel", "TypeGuessRows", 0)
             est_typeGuessRows_modifie = True
@@ -180,12 +179,11 @@ Public Class Form_importer
         End Try
     End Sub
     ''' <summary>
-    ''' Puts back the saved TypeGuessRows before closing. Integer.Parse requires the saved text to
-    ''' be a whole number.
+    ''' Closes the wizard; choisir_type_importation_preparation then puts back the saved
+    ''' TypeGuessRows.
     ''' </summary>
     Private Sub annuler()
         Try
-            Cl_BaseDeRegistre.WriteDoubleValue(Cl_BaseDeRegistre.HKeyLocalMachine, "SOFTWARE\Microsoft\Jet\4.0\Engines\Excel", "TypeGuessRows", Integer.Parse(typeGuessRows))
             Me.Close()
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurAnnulationFenetre"), ex.Message, "annuler", Me.Name, True)
@@ -194,8 +192,7 @@ Public Class Form_importer
     ''' <summary>
     ''' Creates up to three group records in the new database, one per checked box, each with a
     ''' freshly generated number and labels from the localized singular and plural words. It then
-    ''' restores TypeGuessRows and closes. The connection is opened only when at least one box is
-    ''' checked.
+    ''' closes. The connection is opened only when at least one box is checked.
     ''' </summary>
     Private Sub fermer_importation_ok()
         Try
@@ -239,7 +236,6 @@ Public Class Form_importer
 
             End If
 
-            Cl_BaseDeRegistre.WriteDoubleValue(Cl_BaseDeRegistre.HKeyLocalMachine, "SOFTWARE\Microsoft\Jet\4.0\Engines\Excel", "TypeGuessRows", Integer.Parse(typeGuessRows))
             Me.Close()
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurFermetureFenetre"), ex.Message, "fermer_importation_ok", Me.Name, True)
@@ -292,8 +288,9 @@ Public Class Form_importer
         Catch ex As Exception
             Cl_Fonctions.affiche_erreur(Cl_Commun.langue.get_texte("erreurImportationFichier") & " " & nom_fichier_a_importer & ". " & Cl_Commun.langue.get_texte("veuillezRecommencer"), ex.Message, "choisir_type_importation_preparation", Me.Name, True)
         Finally
-            ' A failed preparation shows no dialog, and closing the window directly passes neither
-            ' annuler nor fermer_importation_ok: the saved TypeGuessRows is put back here too.
+            ' However the wizard ends (Annuler, the last screen, the window closed, or a failed
+            ' preparation), the saved TypeGuessRows is put back here, once. Integer.Parse requires
+            ' the saved text to be a whole number.
             If est_typeGuessRows_modifie Then Cl_BaseDeRegistre.WriteDoubleValue(Cl_BaseDeRegistre.HKeyLocalMachine, "SOFTWARE\Microsoft\Jet\4.0\Engines\Excel", "TypeGuessRows", Integer.Parse(typeGuessRows))
         End Try
 
